@@ -1,0 +1,57 @@
+Partial Class genOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents btCancel As System.Windows.Forms.Button
+    Friend WithEvents TabMainToolbar As System.Windows.Forms.TabPage
+    Friend WithEvents chkToolbarTable As System.Windows.Forms.CheckBox
+    Friend WithEvents chkToolbarSettings As System.Windows.Forms.CheckBox
+    Friend WithEvents chkToolbarWindows As System.Windows.Forms.CheckBox
+    Friend WithEvents chkToolbarMeasure As System.Windows.Forms.CheckBox
+    Friend WithEvents chkToolbarClipboard As System.Windows.Forms.CheckBox
+    Friend WithEvents btReset As System.Windows.Forms.Button
+    Friend WithEvents TabGeneral As System.Windows.Forms.TabPage
+    Friend WithEvents btResetToolbar As System.Windows.Forms.Button
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents TabSpecific As System.Windows.Forms.TabPage
+    Friend WithEvents grDot2Pol As System.Windows.Forms.GroupBox
+    Friend WithEvents sldMinMixed As System.Windows.Forms.TrackBar
+    Friend WithEvents lblDot2SegMixed As System.Windows.Forms.Label
+    Friend WithEvents sldMinSingle As System.Windows.Forms.TrackBar
+    Friend WithEvents lblDot2SegSingle As System.Windows.Forms.Label
+    Friend WithEvents TabActionsTree As System.Windows.Forms.TabPage
+    Friend WithEvents lblActionsTree As System.Windows.Forms.Label
+    Friend WithEvents btMoveUp As System.Windows.Forms.Button
+    Friend WithEvents btMoveDown As System.Windows.Forms.Button
+    Friend WithEvents btResetActionsTree As System.Windows.Forms.Button
+    Friend WithEvents btDel As System.Windows.Forms.Button
+    Friend WithEvents lstActions As System.Windows.Forms.ListView
+    Friend WithEvents TabLegends As System.Windows.Forms.TabPage
+    Friend WithEvents btResetLegend As System.Windows.Forms.Button
+    Friend WithEvents btResetLegendTheme As System.Windows.Forms.Button
+    Friend WithEvents lvLegendSettings As System.Windows.Forms.ListView
+    Friend WithEvents radioView3 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioView2 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioView1 As System.Windows.Forms.RadioButton
+    Friend WithEvents radioView0 As System.Windows.Forms.RadioButton
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents chkStandardSingle As System.Windows.Forms.CheckBox
+    Friend WithEvents lblStandardSingle As System.Windows.Forms.Label
+    Friend WithEvents chkVelmelinSingle As System.Windows.Forms.CheckBox
+    Friend WithEvents lblVelmelinSingle As System.Windows.Forms.Label
+    Friend WithEvents chkVelmelinMultiple As System.Windows.Forms.CheckBox
+    Friend WithEvents lblVelmelinMultiple As System.Windows.Forms.Label
+    Friend WithEvents chkToolbarSymbologyType As System.Windows.Forms.CheckBox
+    Friend WithEvents grpSelection As System.Windows.Forms.GroupBox
+    Friend WithEvents sldRubberSize As System.Windows.Forms.TrackBar
+    Friend WithEvents lblRubberSize As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents radioOutline As System.Windows.Forms.RadioButton
+    Friend WithEvents radioTransparent As System.Windows.Forms.RadioButton
+    Friend WithEvents radioFill As System.Windows.Forms.RadioButton
+    Friend WithEvents picSelectionColor As System.Windows.Forms.PictureBox
+    Friend WithEvents lblSelectionColor As System.Windows.Forms.Label
+    Friend WithEvents grpEnvironment As System.Windows.Forms.GroupBox
+    Friend WithEvents chkShowBars As System.Windows.Forms.CheckBox
+    Friend WithEvents lblShowBars As System.Windows.Forms.Label
+End Class
