@@ -43,7 +43,7 @@ namespace ObteRia
 		//Release any connections
 		public void Dispose()
 		{ 
-			this.Finalize();
+			this.ReleaseConnections();
 			// Keeps the garbage collector from finalizing this object again after Dispose has
 			// released the connections.
 			System.GC.SuppressFinalize(this); 

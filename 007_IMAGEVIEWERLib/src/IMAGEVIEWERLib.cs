@@ -17,7 +17,11 @@ namespace IMAGEVIEWERLib
         ZOOM_INOUT,
         ZOOM_RECT,
         ZOOM_PANNING,
-        ZOOM_DINAMIC
+        ZOOM_DINAMIC,
+        imvwIMODE_ZOOM_INOUT = ZOOM_INOUT,
+        imvwIMODE_ZOOM_WINDOW = ZOOM_RECT,
+        imvwIMODE_PANABLE = ZOOM_PANNING,
+        imvwIMODE_ZOOMABLE = ZOOM_DINAMIC
     }
 
     /// <summary>
@@ -69,6 +73,24 @@ namespace IMAGEVIEWERLib
     {
 
         #region Implementation of ImageViewer
+
+        [DispId(1)]
+        public virtual extern double Scale { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(2)]
+        public virtual extern bool TooltipEnabled { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(3)]
+        public virtual extern int TooltipDelay { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(4)]
+        public virtual extern int ImageWidth { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(5)]
+        public virtual extern int ImageHeight { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        public virtual extern event _DImageViewerEvents_CoordinateChangedEventHandler CoordinateChanged;
+        public virtual extern event _DImageViewerEvents_ZoomChangedEventHandler ZoomChanged;
+        public virtual extern event _DImageViewerEvents_TooltipNeededEventHandler TooltipNeeded;
+        public virtual extern event _DImageViewerEvents_LeftClickEventHandler LeftClick;
+        public virtual extern event _DImageViewerEvents_RightClickEventHandler RightClick;
+        public virtual extern event _DImageViewerEvents_DrawingFinishedEventHandler DrawingFinished;
+        public virtual extern event _DImageViewerEvents_DoppioClickEventHandler DoppioClick;
 
         /// <summary>
         /// Each extern member is bound to the control by its DispId, not by name or position. The
@@ -143,6 +165,16 @@ namespace IMAGEVIEWERLib
     }
 
     /// <summary>
+    /// The coclass interface: New on it creates ImageViewerClass.
+    /// </summary>
+    [ComImport]
+    [Guid("F707962C-6F3D-472D-8843-6ADA5A8F170A")]
+    [CoClass(typeof(ImageViewerClass))]
+    public interface ImageViewer : _DImageViewer, _DImageViewerEvents_Event
+    {
+    }
+
+    /// <summary>
     /// Managed event view of the same source interface. Each event here matches one sink method and
     /// one delegate field in _DImageViewerEvents_SinkHelper, and all three must change together.
     /// </summary>
@@ -163,23 +195,4 @@ namespace IMAGEVIEWERLib
 
         #endregion
     }
-
-    #region Event delegate APIs per event interface
-
-    public delegate void _DImageViewerEvents_LeftClickEventHandler();
-
-    public delegate void _DImageViewerEvents_DoppioClickEventHandler(double x, double y);
-    public delegate void _DImageViewerEvents_TooltipNeededEventHandler(double x, double y);
-
-    public delegate void _DImageViewerEvents_RightClickEventHandler();
-    public delegate void _DImageViewerEvents_ZoomChangedEventHandler(double xmin, double ymin, double xmax, double ymax, double ScaleFactor);
-
-    /// <summary>
-    /// The delegate's parameter list must match DrawingFinished in _DImageViewerEvents exactly, or
-    /// the sink helper's forwarding call will not compile.
-    /// </summary>
-    public delegate void _DImageViewerEvents_DrawingFinishedEventHandler([ComAliasName("stdole.OLE_HANDLE")] int hdc, int w, int h, double xmin, double ymin, double xmax, double ymax, 
-		double cellsize);
-
-    #endregion
 }

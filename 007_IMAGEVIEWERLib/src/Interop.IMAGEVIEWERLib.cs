@@ -130,6 +130,21 @@ namespace IMAGEVIEWERLib {
     ]
     public interface _DImageViewer {
         
+        [System.Runtime.InteropServices.DispIdAttribute(1)]
+        double Scale { get; set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(2)]
+        bool TooltipEnabled { get; set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(3)]
+        int TooltipDelay { get; set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(4)]
+        int ImageWidth { get; set; }
+        
+        [System.Runtime.InteropServices.DispIdAttribute(5)]
+        int ImageHeight { get; set; }
+        
         // Thin wrapper for COM native API.
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(6)]

@@ -15,6 +15,60 @@ namespace TNXEDITORLib
 	[ComImport]
 	public class TNxeditorClass : _DTNxeditor, TNxeditor, _DTNxeditorEvents_Event
 	{
+		[DispId(1)]
+		public virtual extern string CryptingPassword { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(2)]
+		[ComAliasName("stdole.OLE_COLOR")] public virtual extern uint OverviewRectColor { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(3)]
+		public virtual extern int OverviewRectWidth { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(4)]
+		public virtual extern bool OverviewRectActive { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(5)]
+		public virtual extern bool Redraw { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(6)]
+		public virtual extern bool EnableLButtonDown { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(7)]
+		public virtual extern bool EnableLButtonUp { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(8)]
+		public virtual extern bool EnableMouseMove { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(9)]
+		public virtual extern bool EnableRButtonDown { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(10)]
+		public virtual extern bool EnableRButtonUp { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(11)]
+		public virtual extern bool EnableLButtonDblClk { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(12)]
+		public virtual extern bool PaintEventWanted { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(13)]
+		public virtual extern bool WantEventPolygonSplitting { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(14)]
+		public virtual extern bool WantEventPolygonsMerging { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(15)]
+		public virtual extern bool MultiWindowIsSubwindow1 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(16)]
+		public virtual extern bool MultiWindowIsSubwindow2 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(17)]
+		public virtual extern bool MultiWindowIsSubwindow3 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(18)]
+		public virtual extern bool MultiWindowIsMain { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(19)]
+		public virtual extern int MultiWindowView { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(20)]
+		public virtual extern int MultiWindowDocument { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(21)]
+		public virtual extern SyncMode MultiWindowSyncModeMain1 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(22)]
+		public virtual extern SyncMode MultiWindowSyncModeMain2 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(23)]
+		public virtual extern SyncMode MultiWindowSyncModeMain3 { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(24)]
+		public virtual extern SyncMode MultiWindowSyncMode1Main { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(25)]
+		public virtual extern SyncMode MultiWindowSyncMode2Main { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(26)]
+		public virtual extern SyncMode MultiWindowSyncMode3Main { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(27)]
+		public virtual extern double MultiWindowRasterConvertFactor { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
 		/// <summary>
 		/// Each DispId must match the dispatch table of the control's type library, since calls are
 		/// routed by number and not by name.
@@ -163,5 +217,36 @@ namespace TNXEDITORLib
 		[DispId(-552)]
 		[MethodImpl(MethodImplOptions.InternalCall|MethodImplOptions.PreserveSig)]
 		public virtual extern void AboutBox();
+		public virtual extern event _DTNxeditorEvents_CoordinateChangeEventHandler CoordinateChange;
+		public virtual extern event _DTNxeditorEvents_MessageChangeEventHandler MessageChange;
+		public virtual extern event _DTNxeditorEvents_StatusBarChangeEventHandler StatusBarChange;
+		public virtual extern event _DTNxeditorEvents_ExtentChangeEventHandler ExtentChange;
+		public virtual extern event _DTNxeditorEvents_IdentifiedPointEventHandler IdentifiedPoint;
+		public virtual extern event _DTNxeditorEvents_IdentifiedRectEventHandler IdentifiedRect;
+		public virtual extern event _DTNxeditorEvents_DrawingFinishedEventHandler DrawingFinished;
+		public virtual extern event _DTNxeditorEvents_DrawingStartedEventHandler DrawingStarted;
+		public virtual extern event _DTNxeditorEvents_CoordinateAddingEventHandler CoordinateAdding;
+		public virtual extern event _DTNxeditorEvents_ArcAddedEventHandler ArcAdded;
+		public virtual extern event _DTNxeditorEvents_PointAddedEventHandler PointAdded;
+		public virtual extern event _DTNxeditorEvents_PolygonAddedEventHandler PolygonAdded;
+		public virtual extern event _DTNxeditorEvents_InteractStateChangedEventHandler InteractStateChanged;
+		public virtual extern event _DTNxeditorEvents_MeasuredLineEventHandler MeasuredLine;
+		public virtual extern event _DTNxeditorEvents_MeasuredRectEventHandler MeasuredRect;
+		public virtual extern event _DTNxeditorEvents_PaintEventHandler Paint;
+		public virtual extern event _DTNxeditorEvents_ZoomRectStartedEventHandler ZoomRectStarted;
+		public virtual extern event _DTNxeditorEvents_ThemeWindowOpenedEventHandler ThemeWindowOpened;
+		public virtual extern event _DTNxeditorEvents_ThemeWindowClosedEventHandler ThemeWindowClosed;
+		public virtual extern event _DTNxeditorEvents_SelectWindowOpenedEventHandler SelectWindowOpened;
+		public virtual extern event _DTNxeditorEvents_SelectWindowClosedEventHandler SelectWindowClosed;
+		public virtual extern event _DTNxeditorEvents_GraphWindowOpenedEventHandler GraphWindowOpened;
+		public virtual extern event _DTNxeditorEvents_GraphWindowClosedEventHandler GraphWindowClosed;
+		public virtual extern event _DTNxeditorEvents_ActiveThemeChangedEventHandler ActiveThemeChanged;
+		public virtual extern event _DTNxeditorEvents_PolygonSplittingEventHandler PolygonSplitting;
+		public virtual extern event _DTNxeditorEvents_PolygonSplittedEventHandler PolygonSplitted;
+		public virtual extern event _DTNxeditorEvents_PolygonsMergingEventHandler PolygonsMerging;
+		public virtual extern event _DTNxeditorEvents_PolygonsMergedEventHandler PolygonsMerged;
+		public virtual extern event _DTNxeditorEvents_FeatureAttributeEditingEventHandler FeatureAttributeEditing;
+		public virtual extern event _DTNxeditorEvents_GpsFixEventHandler GpsFix;
+		public virtual extern event _DTNxeditorEvents_GpsPointCapturedEventHandler GpsPointCaptured;
 	}
 }

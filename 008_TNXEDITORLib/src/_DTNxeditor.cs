@@ -14,6 +14,60 @@ namespace TNXEDITORLib
 	[TypeLibType(TypeLibTypeFlags.FHidden|TypeLibTypeFlags.FDispatchable)]
 	public interface _DTNxeditor
 	{
+		[DispId(1)]
+		string CryptingPassword { get; set; }
+		[DispId(2)]
+		[ComAliasName("stdole.OLE_COLOR")] uint OverviewRectColor { get; set; }
+		[DispId(3)]
+		int OverviewRectWidth { get; set; }
+		[DispId(4)]
+		bool OverviewRectActive { get; set; }
+		[DispId(5)]
+		bool Redraw { get; set; }
+		[DispId(6)]
+		bool EnableLButtonDown { get; set; }
+		[DispId(7)]
+		bool EnableLButtonUp { get; set; }
+		[DispId(8)]
+		bool EnableMouseMove { get; set; }
+		[DispId(9)]
+		bool EnableRButtonDown { get; set; }
+		[DispId(10)]
+		bool EnableRButtonUp { get; set; }
+		[DispId(11)]
+		bool EnableLButtonDblClk { get; set; }
+		[DispId(12)]
+		bool PaintEventWanted { get; set; }
+		[DispId(13)]
+		bool WantEventPolygonSplitting { get; set; }
+		[DispId(14)]
+		bool WantEventPolygonsMerging { get; set; }
+		[DispId(15)]
+		bool MultiWindowIsSubwindow1 { get; set; }
+		[DispId(16)]
+		bool MultiWindowIsSubwindow2 { get; set; }
+		[DispId(17)]
+		bool MultiWindowIsSubwindow3 { get; set; }
+		[DispId(18)]
+		bool MultiWindowIsMain { get; set; }
+		[DispId(19)]
+		int MultiWindowView { get; set; }
+		[DispId(20)]
+		int MultiWindowDocument { get; set; }
+		[DispId(21)]
+		SyncMode MultiWindowSyncModeMain1 { get; set; }
+		[DispId(22)]
+		SyncMode MultiWindowSyncModeMain2 { get; set; }
+		[DispId(23)]
+		SyncMode MultiWindowSyncModeMain3 { get; set; }
+		[DispId(24)]
+		SyncMode MultiWindowSyncMode1Main { get; set; }
+		[DispId(25)]
+		SyncMode MultiWindowSyncMode2Main { get; set; }
+		[DispId(26)]
+		SyncMode MultiWindowSyncMode3Main { get; set; }
+		[DispId(27)]
+		double MultiWindowRasterConvertFactor { get; set; }
 		/// <summary>
 		/// These DispIds are repeated on TNxeditorClass and the two lists must stay the same, or
 		/// the class and the interface reach different members.

@@ -2384,12 +2384,12 @@ namespace TNXEDITORLib
         }
 
         /// <summary>
-        /// Calls Finalize directly, then GC.SuppressFinalize, so the runtime does not run the
+        /// Releases the connections now, then GC.SuppressFinalize, so the runtime does not run the
         /// finalizer for this object again later.
         /// </summary>
         public void Dispose()
         {
-            this.Finalize();
+            this.ReleaseConnections();
             GC.SuppressFinalize(this);
         }
     }
