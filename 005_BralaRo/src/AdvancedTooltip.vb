@@ -454,6 +454,27 @@ Partial Friend Class AdvancedTooltip
         Return BuildTooltip(String.Empty, labels, values)
     End Function
 
+    ''' <summary>
+    ''' builds the tooltip from the title (kept as caption when not empty), the labels and the
+    ''' values shown beside them
+    ''' </summary>
+    ''' <returns>False, with the current state unchanged, when there is no label</returns>
+    Public Function BuildTooltip(ByVal title As String, ByVal labels() As String, ByVal values() As String) As Boolean
+        If labels Is Nothing OrElse labels.Length = 0 Then Return False
+        Dim labelsSize As Size = CalculateSimpleSize(String.Join(vbCrLf, labels))
+        Dim valuesSize As Size = Size.Empty
+        If title <> String.Empty Then m_info.Caption = title
+        m_info.Labels = String.Join(vbCrLf, labels)
+        m_info.Values = Nothing
+        m_info.ValuesOffset = labelsSize.Width
+        If values IsNot Nothing AndAlso values.Length > 0 Then
+            m_info.Values = String.Join(vbCrLf, values)
+            valuesSize = CalculateSimpleSize(m_info.Values)
+        End If
+        m_info.Size = New Size(labelsSize.Width + valuesSize.Width, Math.Max(labelsSize.Height, valuesSize.Height))
+        Return True
+    End Function
+
 #End Region
 
 #Region "tooltip related functions and properties"

@@ -610,7 +610,7 @@ L0:
         Next
 
         Dim sharc As AxTNXEDITORLib.AxTNxeditor = Nothing
-        Dim theme As Theme = Nothing
+        Dim theme As ViewerTheme = Nothing
         Dim activeThemes As Themes = Nothing
 
         ' The same engine is configured first with this view's theme visibility and legends, then
@@ -629,7 +629,7 @@ L0:
                 activeThemes = CType(activeFrame.Themes, Themes)
             End If
 
-            For Each tpair As KeyValuePair(Of String, Theme) In parentFrame
+            For Each tpair As KeyValuePair(Of String, ViewerTheme) In parentFrame
                 theme = tpair.Value
                 If theme IsNot Nothing Then
                     ' Put on ShArc the original one
@@ -697,7 +697,7 @@ L0:
             ' suspend redraw
             Utility.ShArcRedrawSetValue(m_sharc, False)
 
-            For Each tpair As KeyValuePair(Of String, Theme) In activeThemes
+            For Each tpair As KeyValuePair(Of String, ViewerTheme) In activeThemes
                 theme = Nothing
                 theme = tpair.Value
                 If theme IsNot Nothing Then

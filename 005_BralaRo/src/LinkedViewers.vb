@@ -8,7 +8,7 @@ Friend Class LinkedViewers
     Private Shared m_cellSize As Double = -1.0R
     Private Shared m_viewers As IList(Of Viewer) = New List(Of Viewer)(4)
     Private Shared m_themes As New Themes
-    Private Shared m_refreshBehavior As ViewsRefreshBehavior = Global.ViewsRefreshBehavior.SameCellsize
+    Private Shared m_refreshBehavior As ViewsRefreshBehavior = GeoVIS.ViewsRefreshBehavior.SameCellsize
     Public Shared SkipRefreshLinked As Boolean = False
 
     Friend Shared ReadOnly Property ShArcThemes() As Themes

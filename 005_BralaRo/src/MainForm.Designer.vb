@@ -848,7 +848,7 @@ Partial Class MainForm
         Me.AxVelmelin3base1.Enabled = True
         Me.AxVelmelin3base1.Location = New System.Drawing.Point(6, 83)
         Me.AxVelmelin3base1.Name = "AxVelmelin3base1"
-        Me.AxVelmelin3base1.OcxState = CType(resources.GetObject("AxVelmelin3base1.OcxState"), System.Windows.Forms.AxHost.State)
+        Me.AxVelmelin3base1.OcxState = resources.GetObject("AxVelmelin3base1.OcxState")
         Me.AxVelmelin3base1.Size = New System.Drawing.Size(100, 50)
         Me.AxVelmelin3base1.TabIndex = 2
         Me.AxVelmelin3base1.Visible = False

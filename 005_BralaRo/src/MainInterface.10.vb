@@ -845,7 +845,7 @@ Partial Module MainInterface
                     ExecuteFunction_Base = True
                     Exit Function
                 Else
-                    Dim ValueToSet As Long
+                    Dim ValueToSet As Integer
                     ' "LCCSenableSetting" has 17 characters, so Mid from 18 takes the trailing
                     ' digit: "LCCSenableSetting3" gives index 2. The same index picks the viewer
                     ' below, so the four commands map to viewers 0 to 3.

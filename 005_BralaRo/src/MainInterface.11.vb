@@ -56,7 +56,7 @@ Partial Module MainInterface
             Case "MADCATloadRDE"
 
                 ' controlla se è già presente uno strumento della categoria
-                If GeneralThemes.CountThemes(False, False, True, False) > 0 Then
+                If Settings.GeneralThemes.CountThemes(False, False, True, False) > 0 Then
                     ' Only one RaDEx connection is allowed. If a theme of that kind already
                     ' exists, the command reports it and stops.
                     MsgBox(My.Resources.Resources.ErrorRaDExAlreadyConnected)
@@ -74,7 +74,7 @@ Partial Module MainInterface
                     ' The temporary name is numbered one past the current count. Str puts a
                     ' leading space before positive numbers, so Trim is needed: with two rasters
                     ' loaded, i = 3 gives "#RASTER#3".
-                    i = GeneralThemes.CountThemes(False, True, True, False) + 1
+                    i = Settings.GeneralThemes.CountThemes(False, True, True, False) + 1
 
                     sNomeTheme = "#RASTER#" & Trim(Str(i))
 
@@ -107,14 +107,14 @@ Partial Module MainInterface
                         ' name without extension plus a counter. For "c.tif" that is "c_1", then
                         ' "c_2", until a free key is found. The loop never runs when the first
                         ' name is free.
-                        While GeneralThemes.ListThemes.ContainsKey(sNome)
+                        While Settings.GeneralThemes.ListThemes.ContainsKey(sNome)
                             j = j + 1
                             sNome = System.IO.Path.GetFileNameWithoutExtension(sResult) & "_" & CStr(j)
                         End While
 
                         ' rinomina nel nome univoco
                         ThemeRename(sNomeTheme, sNome)
-                        GeneralThemes.Item(sNome).Path = sResult
+                        Settings.GeneralThemes.Item(sNome).Path = sResult
                         ' sCodiceTheme is always empty at this point, so the lookup always runs.
                         ' It first tries with True and falls back to False. The first five
                         ' characters of the theme name are taken, which needs a name at least five
@@ -123,11 +123,11 @@ Partial Module MainInterface
                         If sCodiceTheme = String.Empty Then
                             sCodiceTheme = GetRasterShortName(sResult, IO.Path.GetFileName(sNome).Substring(0, 5), False)
                         End If
-                        GeneralThemes.Item(sNome).ShortName = sCodiceTheme
+                        Settings.GeneralThemes.Item(sNome).ShortName = sCodiceTheme
                         ' sDataReference is always empty here, so the date is always derived from
                         ' the theme name.
                         If sDataReference = String.Empty Then sDataReference = GetRasterDataReference(IO.Path.GetFileName(sNome), False)
-                        GeneralThemes.Item(sNome).DateReference = sDataReference
+                        Settings.GeneralThemes.Item(sNome).DateReference = sDataReference
                     Else
                         ThemeDelete(sNomeTheme)
                     End If
@@ -144,7 +144,7 @@ Partial Module MainInterface
                         If i = ActiveViewIndex() Then
                             ComponentSetVisibility(i, sNome, VisibilityCompTypeSet.RasterHideOther, True)
                         Else
-                            If GeneralThemes.CountThemes(False, True, True, False) > 1 Then
+                            If Settings.GeneralThemes.CountThemes(False, True, True, False) > 1 Then
                                 MainForm.ShArcMultiViewerMain(i)(sNome).InternalObjects.RasterVisible = False
                             Else
                                 MainForm.ShArcMultiViewerMain(i)(sNome).InternalObjects.RasterVisible = True
@@ -396,18 +396,18 @@ Partial Module MainInterface
                         End Select
                     Else
 
-                        MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & LayerMain & "| |" & MainForm.OpenFileDialog1.FileName & "| POLYGON")
+                        MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & Settings.LayerMain & "| |" & MainForm.OpenFileDialog1.FileName & "| POLYGON")
                         If File.Exists(Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att")) Then
-                            MainForm.ShArcMF.TNLexecute("THEME_LOADATTRIBUTES |" & LayerMain & "| |" & Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
+                            MainForm.ShArcMF.TNLexecute("THEME_LOADATTRIBUTES |" & Settings.LayerMain & "| |" & Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
                         End If
-                        GeneralThemes.Item(LayerMain).Path = MainForm.OpenFileDialog1.FileName
-                        HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & LayerMain & ")")
+                        Settings.GeneralThemes.Item(Settings.LayerMain).Path = MainForm.OpenFileDialog1.FileName
+                        HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & Settings.LayerMain & ")")
 
                     End If
                     ' The fill type is refreshed from the legend after any load, so the toggles
                     ' match what is drawn.
-                    LegendSetFillTypeFromLegend(LayerMain)
-                    MainForm.ShArcMF.TNLexecute("ZOOM_THEME |" & LayerMain & "|")
+                    LegendSetFillTypeFromLegend(Settings.LayerMain)
+                    MainForm.ShArcMF.TNLexecute("ZOOM_THEME |" & Settings.LayerMain & "|")
                 End If
 
             Case "MCMLdefineTable" ' MODIFICA DELLA TABELLA
@@ -497,9 +497,9 @@ Partial Module MainInterface
                                     velmelinLegend.Refresh()
                                     ' All three working layers are reset to their default legends
                                     ' before the current theme receives the chosen one.
-                                    LoadLegendSHO(LayerMain, FeatureType.Polygons)
-                                    LoadLegendSHO(LayerSamples, FeatureType.Polygons)
-                                    LoadLegendSHO(LayerExtra, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerSamples, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerExtra, FeatureType.Polygons)
                                     LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons, VELMELINLegendType.StandardSingle, DichiarazioniGeoVIS.Settings.DirSupport + "\DefaultMain.sho")
                                     DichiarazioniGeoVIS.Settings.GeneralThemes.Item(Theme.CurTheme).FillType = BralaRo.GeoVISpro.FillType.ColoredOutline
                                     ToolMenuCheck("MCMLcoloredOutline", True)
@@ -519,9 +519,9 @@ Partial Module MainInterface
                                     velmelinLegend.Visible = False
                                     velmelinLegend.Refresh()
 
-                                    LoadLegendSHO(LayerMain, FeatureType.Polygons)
-                                    LoadLegendSHO(LayerSamples, FeatureType.Polygons)
-                                    LoadLegendSHO(LayerExtra, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerSamples, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerExtra, FeatureType.Polygons)
                                     ' The base legend is loaded before the random-colour command
                                     ' and read back after it. The random colours are built on top
                                     ' of the base legend file.
@@ -547,9 +547,9 @@ Partial Module MainInterface
                                     velmelinLegend.Visible = False
                                     velmelinLegend.Refresh()
 
-                                    LoadLegendSHO(LayerMain, FeatureType.Polygons)
-                                    LoadLegendSHO(LayerSamples, FeatureType.Polygons)
-                                    LoadLegendSHO(LayerExtra, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerSamples, FeatureType.Polygons)
+                                    LoadLegendSHO(Settings.LayerExtra, FeatureType.Polygons)
 
                                     ' The ramp dialog is preset to five classes, border width 1,
                                     ' light green to red. The dialog's Tag must equal "UPDATE" for
@@ -626,7 +626,7 @@ Partial Module MainInterface
 
                 ' With no themes at all there is no current theme to style, so the command ends at
                 ' once.
-                If GeneralThemes.CountThemes(True, True, True, True) = 0 Then
+                If Settings.GeneralThemes.CountThemes(True, True, True, True) = 0 Then
                     sReturn = True
                     ExecuteFunction_MadCat = sReturn
                     Exit Function
@@ -740,8 +740,8 @@ Partial Module MainInterface
                 ' On cancel, only a layer created here is removed, so a pre-existing one survives.
                 bReProject = False
 
-                sLayer = LayerSegmentatedRaster
-                If Not GeneralThemes.ListThemes.ContainsKey(sLayer) Then
+                sLayer = Settings.LayerSegmentatedRaster
+                If Not Settings.GeneralThemes.ListThemes.ContainsKey(sLayer) Then
                     sLayer = Theme.ThemeNew(sLayer, False, ThemeType.SamplesLayer, 9999)
                     If sLayer = "" Then
                         sReturn = True
@@ -755,14 +755,14 @@ Partial Module MainInterface
                 sShapefile = String.Empty
 
                 ' verifica l'opzione tagliati a una roi
-                If Not ROIcurrent = String.Empty Then
+                If Not Settings.ROIcurrent = String.Empty Then
 
                     ' determina il tipo di ROI da considerare (lo memorizza e lo riapplica in caso di uscita dal menu)
                     If madROItype.ShowDialog(MainForm) = Windows.Forms.DialogResult.Yes Then
 
                         ' legge la ROI e la ritaglia
-                        If LoadCurrentROI(LayerMain, ROIcurrent) <= 0 Then
-                            MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & ROIcurrent)
+                        If LoadCurrentROI(Settings.LayerMain, Settings.ROIcurrent) <= 0 Then
+                            MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & Settings.ROIcurrent)
                             ' rimuove tema dal GeoVIS
                             ThemeDelete(sLayer)
                             sReturn = True
@@ -794,13 +794,13 @@ Partial Module MainInterface
                         Select Case sResult
 
                             Case "INN"
-                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(ROIcurrent, "shp") & "| CLIP")
+                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(Settings.ROIcurrent, "shp") & "| CLIP")
 
                                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_UNIONSHAPE")
 
 
                             Case "INS"
-                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(ROIcurrent, "shp") & "| CLIP")
+                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(Settings.ROIcurrent, "shp") & "| CLIP")
 
 
                                 ' Inverting, saving only the selected polygons and inverting back
@@ -808,56 +808,56 @@ Partial Module MainInterface
                                 ' selection is left as it was. The two inversions must stay
                                 ' paired.
                                 sShapefile = GetTempFileName(".shp")
-                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & LayerMain & "| POLYGON")
-                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerMain & "| |" & sShapefile & "| POLYGON ONLYSELECTED")
-                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & LayerMain & "| POLYGON")
+                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & Settings.LayerMain & "| POLYGON")
+                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerMain & "| |" & sShapefile & "| POLYGON ONLYSELECTED")
+                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & Settings.LayerMain & "| POLYGON")
                                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_UNIONSHAPE |" & sShapefile & "|")
 
                             Case "ISN"
-                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(ROIcurrent, "shp") & "| CLIPPRESERVE")
+                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(Settings.ROIcurrent, "shp") & "| CLIPPRESERVE")
 
                                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_UNIONSHAPE")
 
 
                             Case "ISS"
-                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(ROIcurrent, "shp") & "| CLIPPRESERVE")
+                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(Settings.ROIcurrent, "shp") & "| CLIPPRESERVE")
 
                                 sShapefile = GetTempFileName(".shp")
-                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & LayerMain & "| POLYGON")
-                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerMain & "| |" & sShapefile & "| POLYGON ONLYSELECTED")
-                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & LayerMain & "| POLYGON")
+                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & Settings.LayerMain & "| POLYGON")
+                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerMain & "| |" & sShapefile & "| POLYGON ONLYSELECTED")
+                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & Settings.LayerMain & "| POLYGON")
                                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_UNIONSHAPE |" & sShapefile & "|")
 
                             Case "ONN"
-                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(ROIcurrent, "shp") & "| ERASE")
+                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(Settings.ROIcurrent, "shp") & "| ERASE")
 
                                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_UNIONSHAPE")
 
 
                             Case "ONS"
-                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(ROIcurrent, "shp") & "| ERASE")
+                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(Settings.ROIcurrent, "shp") & "| ERASE")
 
                                 sShapefile = GetTempFileName(".shp")
-                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & LayerMain & "| POLYGON")
-                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerMain & "| |" & sShapefile & "| POLYGON ONLYSELECTED")
-                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & LayerMain & "| POLYGON")
+                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & Settings.LayerMain & "| POLYGON")
+                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerMain & "| |" & sShapefile & "| POLYGON ONLYSELECTED")
+                                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_INVERT |" & Settings.LayerMain & "| POLYGON")
                                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_UNIONSHAPE |" & sShapefile & "|")
 
                             Case "OSN"
-                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(ROIcurrent, "shp") & "| ERASE")
+                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(Settings.ROIcurrent, "shp") & "| ERASE")
 
                                 ' Here the current selection itself is exported, not its inverse.
                                 sShapefile = GetTempFileName(".shp")
-                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerMain & "| |" & sShapefile & "| POLYGON ONLYSELECTED")
+                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerMain & "| |" & sShapefile & "| POLYGON ONLYSELECTED")
                                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_UNIONSHAPE |" & sShapefile & "|")
 
                             Case "OSS"
-                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(ROIcurrent, "shp") & "| ERASE")
+                                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & Path.ChangeExtension(Settings.ROIcurrent, "shp") & "| ERASE")
 
                                 sShapefile = GetTempFileName(".shp")
                                 ' Without ONLYSELECTED, every polygon of the main layer is
                                 ' exported.
-                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerMain & "| |" & sShapefile & "| POLYGON")
+                                MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerMain & "| |" & sShapefile & "| POLYGON")
                                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_UNIONSHAPE |" & sShapefile & "|")
 
                         End Select
@@ -870,14 +870,14 @@ Partial Module MainInterface
                     ' are selected. sResult stays empty on this path.
                     If MsgBox(My.Resources.Resources.InfoSegmentationUpdate, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         sShapefile = GetTempFileName(".shp")
-                        MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerMain & "| |" & sShapefile & "| POLYGON")
+                        MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerMain & "| |" & sShapefile & "| POLYGON")
                         MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_ROISHAPE |" & sShapefile & "| CLIPPRESERVE")
-                        MainForm.ShArcMF.TNLexecute("THEME_SELECTION_ALL |" & LayerMain & "| POLYGON")
+                        MainForm.ShArcMF.TNLexecute("THEME_SELECTION_ALL |" & Settings.LayerMain & "| POLYGON")
                     End If
                 End If
 
                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_RASTER |" & sLayer & "|")
-                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_POLIGONI |" & LayerMain & "|")
+                MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_POLIGONI |" & Settings.LayerMain & "|")
 
 
                 ' avvia dialogo
@@ -900,7 +900,7 @@ Partial Module MainInterface
                     ' On confirmation the segmentation layer is deleted whether or not it was
                     ' created here, and the main-layer polygons are made visible.
                     ThemeDelete(sLayer)
-                    ComponentSetVisibility(ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
+                    ComponentSetVisibility(ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
                 Else
                     If bReProject Then
                         ThemeDelete(sLayer)
@@ -933,8 +933,8 @@ Partial Module MainInterface
                 ' prepara i dati
 
                 bReProject = False
-                sLayer = LayerClassifiedRaster
-                If Not GeneralThemes.ListThemes.ContainsKey(sLayer) Then
+                sLayer = Settings.LayerClassifiedRaster
+                If Not Settings.GeneralThemes.ListThemes.ContainsKey(sLayer) Then
                     sLayer = Theme.ThemeNew(sLayer, False, ThemeType.SamplesLayer, 9999)
                     If sLayer = "" Then
                         sReturn = True
@@ -944,9 +944,9 @@ Partial Module MainInterface
                     bReProject = True
                 End If
 
-                MainForm.ShArcMF.TNLexecute("RASTERS_CLASSIFY_FIRME |" & LayerSamples & "|")
+                MainForm.ShArcMF.TNLexecute("RASTERS_CLASSIFY_FIRME |" & Settings.LayerSamples & "|")
                 MainForm.ShArcMF.TNLexecute("RASTERS_CLASSIFY_RASTER |" & sLayer & "|")
-                MainForm.ShArcMF.TNLexecute("RASTERS_CLASSIFY_POLIGONI |" & LayerMain & "|")
+                MainForm.ShArcMF.TNLexecute("RASTERS_CLASSIFY_POLIGONI |" & Settings.LayerMain & "|")
 
 
                 ' avvia dialogo
@@ -960,7 +960,7 @@ Partial Module MainInterface
 
                 If CDbl(MainForm.ShArcMF.TNLrequest("IMAGEPROCESSING_DIALOG_RESULT RasterClassify")) = 1 Then
                     ThemeDelete(sLayer)
-                    ComponentSetVisibility(ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
+                    ComponentSetVisibility(ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
                 Else
                     If bReProject Then
                         ThemeDelete(sLayer)
@@ -983,7 +983,7 @@ Partial Module MainInterface
                 End If
 
                 ' Raster-to-polygon output goes to the extra layer.
-                MainForm.ShArcMF.TNLexecute("RASTER2POLYGONS_POLIGONI |" & LayerExtra & "|")
+                MainForm.ShArcMF.TNLexecute("RASTER2POLYGONS_POLIGONI |" & Settings.LayerExtra & "|")
                 MainForm.ShArcMF.DoCommandID(33669)
                 MainForm.ShArcMF.TNLexecute("RASTER2POLYGONS_POLIGONI")
 
@@ -1038,7 +1038,7 @@ Partial Module MainInterface
                     MainForm.SharcMultiViewerMain.Refresh()
                     SetActiveTheme(ThemeActivationType.ByCombo)
 
-                ElseIf GeneralThemes.CountThemes(False, False, False, True) > 0 Then
+                ElseIf Settings.GeneralThemes.CountThemes(False, False, False, True) > 0 Then
 
                     genSelectTheme.LoadRefLayerSelection()
                     If genSelectTheme.ShowDialog(MainForm) = Windows.Forms.DialogResult.OK Then
@@ -1086,7 +1086,7 @@ Partial Module MainInterface
                         LoadLegendSHO(CStr(madReferenceManager.Tag), FeatureType.Polygons)
                     End If
                     SetActiveTheme(ThemeActivationType.ByCombo)
-                ElseIf GeneralThemes.CountThemes(False, False, False, True) > 0 Then
+                ElseIf Settings.GeneralThemes.CountThemes(False, False, False, True) > 0 Then
 
                     genSelectTheme.LoadRefLayerSelection()
                     If genSelectTheme.ShowDialog(MainForm) = Windows.Forms.DialogResult.OK Then
@@ -1124,7 +1124,7 @@ Partial Module MainInterface
                     SetActiveTheme(ThemeActivationType.ByCombo)
 
 
-                ElseIf GeneralThemes.CountThemes(False, False, False, True) > 0 Then
+                ElseIf Settings.GeneralThemes.CountThemes(False, False, False, True) > 0 Then
 
                     genSelectTheme.LoadRefLayerSelection()
                     If genSelectTheme.ShowDialog(MainForm) = Windows.Forms.DialogResult.OK Then
@@ -1145,10 +1145,10 @@ Partial Module MainInterface
 
             Case "MCMLresetCur" ' RESET CUR
 
-                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & LayerMain & "| POLYGON") ' deseleziona objects nella theme attiva
+                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Settings.LayerMain & "| POLYGON") ' deseleziona objects nella theme attiva
                 ' An empty CURcurrent is what marks the cursor as undefined for the show command.
                 ' The navigation tools are disabled with it.
-                CURcurrent = ""
+                Settings.CURcurrent = ""
                 CurEnableTools(False)
 
             Case "MCMLbackupCur" ' BACKUP CUR
@@ -1170,14 +1170,14 @@ Partial Module MainInterface
                         ExecuteFunction_MadCat = sReturn
                         Exit Function
                     End If
-                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_ALL |" & LayerMain & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_ALL |" & Settings.LayerMain & "| POLYGON")
                     iIntWidth = Theme.ThemeNumPolygons(ThemeType.MainLayer, , True)
                 End If
 
                 MainForm.SaveFileDialog1.Filter = My.Resources.Resources.FilterCursor
                 MainForm.SaveFileDialog1.OverwritePrompt = True
-                If Not ProjectFolder = "" Then
-                    MainForm.SaveFileDialog1.FileName = ProjectFolder & "\" & LayerMain & ".cur"
+                If Not Settings.ProjectFolder = "" Then
+                    MainForm.SaveFileDialog1.FileName = Settings.ProjectFolder & "\" & Settings.LayerMain & ".cur"
                 Else
                     MainForm.SaveFileDialog1.FileName = "Cursor.cur"
                 End If
@@ -1185,7 +1185,7 @@ Partial Module MainInterface
                 If MainForm.SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.SaveFileDialog1.FileName))
 
-                    sCommand = MainForm.ShArcMF.TNLrequest("THEME_SELECTED_FEATUREID |" & LayerMain & "| POLYGON")
+                    sCommand = MainForm.ShArcMF.TNLrequest("THEME_SELECTED_FEATUREID |" & Settings.LayerMain & "| POLYGON")
 
                     If My.Computer.FileSystem.FileExists(MainForm.SaveFileDialog1.FileName) Then
                         My.Computer.FileSystem.DeleteFile(MainForm.SaveFileDialog1.FileName)
@@ -1196,7 +1196,7 @@ Partial Module MainInterface
                     ' line might read "SELECTED FEATURES;12,15,40".
                     swCurArea = New StreamWriter(MainForm.SaveFileDialog1.FileName)
                     swCurArea.WriteLine("SELECTED FEATURES" & ";" & sCommand)
-                    swCurArea.WriteLine("THEME" & ";" & LayerMain)
+                    swCurArea.WriteLine("THEME" & ";" & Settings.LayerMain)
                     swCurArea.WriteLine("NUMBER OF SELECTED FEATURES" & ";" & iIntWidth)
                     swCurArea.WriteLine("NUMBER OF ALL FEATURES" & ";" & iIntHeight)
                     ' Now.ToString follows the current culture, so the DATE line is formatted
@@ -1204,15 +1204,15 @@ Partial Module MainInterface
                     swCurArea.WriteLine("DATE" & ";" & Now.ToString)
                     swCurArea.Close()
 
-                    CURcurrent = MainForm.SaveFileDialog1.FileName
+                    Settings.CURcurrent = MainForm.SaveFileDialog1.FileName
 
                     ' The engine's comma-separated IDs become CURlist items, keyed by their
                     ' 0-based position as text. The keys are unique because i is. Navigation and
                     ' display read this list, not the file.
                     sIn = Split(sCommand, ",")
-                    CURlist.Clear()
+                    Settings.CURlist.Clear()
                     For i = 0 To sIn.Length - 1
-                        CURlist.Add(sIn(i), CStr(i))
+                        Settings.CURlist.Add(sIn(i), CStr(i))
                     Next
 
                     ' After saving, navigation starts at the first stored ID.
@@ -1240,15 +1240,15 @@ Partial Module MainInterface
 
                     ' Failure clears the cursor file, its ID list and the position together, so
                     ' navigation cannot run on stale data.
-                    If LoadCurrentCUR(LayerMain, MainForm.OpenFileDialog1.FileName) Then
-                        CURcurrent = MainForm.OpenFileDialog1.FileName
+                    If LoadCurrentCUR(Settings.LayerMain, MainForm.OpenFileDialog1.FileName) Then
+                        Settings.CURcurrent = MainForm.OpenFileDialog1.FileName
                         CurEnableTools(True)
 
                     Else
                         MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & MainForm.OpenFileDialog1.FileName)
-                        CURcurrent = ""
-                        CURlist.Clear()
-                        CURid = 0
+                        Settings.CURcurrent = ""
+                        Settings.CURlist.Clear()
+                        Settings.CURid = 0
                         sReturn = True
                         ExecuteFunction_MadCat = sReturn
                         Exit Function
@@ -1277,23 +1277,23 @@ Partial Module MainInterface
 
             Case "MCMLshowCur"
 
-                If Not Trim(CURcurrent) = "" Then
+                If Not Trim(Settings.CURcurrent) = "" Then
 
                     ' Redraw stays off while the IDs are selected one by one, so the map redraws
                     ' once at the end and not per feature.
                     MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW OFF")
-                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & LayerMain & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Settings.LayerMain & "| POLYGON")
 
                     ' CURlist is a VB Collection, so it is indexed from 1 to Count. Each ID is
                     ' added to the selection, which was cleared just before.
-                    For i = 1 To CURlist.Count
-                        MainForm.ShArcMF.TNLexecute("THEME_SELECTION_BYVALUE |" & LayerMain & "| POLYGON TNSHARCUNIQUEID = " & CURlist(i) & " ADD")
+                    For i = 1 To Settings.CURlist.Count
+                        MainForm.ShArcMF.TNLexecute("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON TNSHARCUNIQUEID = " & Settings.CURlist(i) & " ADD")
                     Next
 
-                    ComponentSetVisibility(ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
+                    ComponentSetVisibility(ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
 
                     MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW ON")
-                    MainForm.ShArcMF.TNLexecute("ZOOM_THEME_SELECTED |" & LayerMain & "|")
+                    MainForm.ShArcMF.TNLexecute("ZOOM_THEME_SELECTED |" & Settings.LayerMain & "|")
 
                 Else
                     MsgBox(My.Resources.Resources.InfoCURundefined)
@@ -1302,9 +1302,9 @@ Partial Module MainInterface
 
             Case "MCMLresetSel"  ' RESET SELEZIONE
 
-                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & LayerMain & "| POLYGON") ' deseleziona objects nella theme attiva
+                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Settings.LayerMain & "| POLYGON") ' deseleziona objects nella theme attiva
                 ' Clearing ROIcurrent switches the menu back, so only restore is available.
-                ROIcurrent = ""
+                Settings.ROIcurrent = ""
                 ToolMenuEnable("MCMLresetSel", False)
                 ToolMenuEnable("MCMLrestoreSel", True)
                 ToolMenuEnable("MCMLshowSel", False)
@@ -1324,14 +1324,14 @@ Partial Module MainInterface
                         ExecuteFunction_MadCat = sReturn
                         Exit Function
                     End If
-                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_ALL |" & LayerMain & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_ALL |" & Settings.LayerMain & "| POLYGON")
                     iIntWidth = Theme.ThemeNumPolygons(ThemeType.MainLayer, , True)
                 End If
 
                 MainForm.SaveFileDialog1.Filter = My.Resources.Resources.FilterShapeSelection
                 MainForm.SaveFileDialog1.OverwritePrompt = True
-                If Not ProjectFolder = "" Then
-                    MainForm.SaveFileDialog1.FileName = ProjectFolder & "\" & LayerMain & ".roi"
+                If Not Settings.ProjectFolder = "" Then
+                    MainForm.SaveFileDialog1.FileName = Settings.ProjectFolder & "\" & Settings.LayerMain & ".roi"
                 Else
                     MainForm.SaveFileDialog1.FileName = "Selection.roi"
                 End If
@@ -1339,11 +1339,11 @@ Partial Module MainInterface
                 If MainForm.SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.SaveFileDialog1.FileName))
 
-                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_BACKUP |" & LayerMain & "| |" & MainForm.SaveFileDialog1.FileName & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_BACKUP |" & Settings.LayerMain & "| |" & MainForm.SaveFileDialog1.FileName & "| POLYGON")
 
                     ' GENERA PRO2D20
                     sResult = Path.ChangeExtension(MainForm.SaveFileDialog1.FileName, "shp")
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerMain & "| |" & sResult & "| POLYGON NO_DGC_CODICE ONLYSELECTED")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerMain & "| |" & sResult & "| POLYGON NO_DGC_CODICE ONLYSELECTED")
                     ' The info file name is the chosen name with "nfo" appended, so
                     ' "Selection.roi" becomes "Selection.roinfo". An existing one is removed
                     ' first.
@@ -1351,7 +1351,7 @@ Partial Module MainInterface
                         My.Computer.FileSystem.DeleteFile(MainForm.SaveFileDialog1.FileName & "nfo")
                     End If
                     swCurAreaInfo = New StreamWriter(MainForm.SaveFileDialog1.FileName & "nfo")
-                    swCurAreaInfo.WriteLine("THEME" & ";" & LayerMain)
+                    swCurAreaInfo.WriteLine("THEME" & ";" & Settings.LayerMain)
                     swCurAreaInfo.WriteLine("NUMBER OF SELECTED FEATURES" & ";" & iIntWidth)
                     swCurAreaInfo.WriteLine("NUMBER OF ALL FEATURES" & ";" & iIntHeight)
                     swCurAreaInfo.WriteLine("DATE" & ";" & Now.ToString)
@@ -1359,7 +1359,7 @@ Partial Module MainInterface
 
                     ' ROIcurrent is what segmentation and the polygon classifiers reload. Setting
                     ' it switches reset and show on and restore off.
-                    ROIcurrent = MainForm.SaveFileDialog1.FileName
+                    Settings.ROIcurrent = MainForm.SaveFileDialog1.FileName
                     MsgBox(My.Resources.Resources.InfoDataSaved)
                     ToolMenuEnable("MCMLresetSel", True)
                     ToolMenuEnable("MCMLrestoreSel", False)
@@ -1384,14 +1384,14 @@ Partial Module MainInterface
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.OpenFileDialog1.FileName))
 
                     'ROI LOADING
-                    If LoadCurrentROI(LayerMain, MainForm.OpenFileDialog1.FileName) > 0 Then
-                        ROIcurrent = MainForm.OpenFileDialog1.FileName
+                    If LoadCurrentROI(Settings.LayerMain, MainForm.OpenFileDialog1.FileName) > 0 Then
+                        Settings.ROIcurrent = MainForm.OpenFileDialog1.FileName
                         ToolMenuEnable("MCMLresetSel", True)
                         ToolMenuEnable("MCMLrestoreSel", False)
                         ToolMenuEnable("MCMLshowSel", True)
                     Else
                         MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & MainForm.OpenFileDialog1.FileName)
-                        ROIcurrent = ""
+                        Settings.ROIcurrent = ""
                         sReturn = True
                         ExecuteFunction_MadCat = sReturn
                         Exit Function
@@ -1401,14 +1401,14 @@ Partial Module MainInterface
 
             Case "MCMLshowSel"
 
-                If Not Trim(ROIcurrent) = "" Then
+                If Not Trim(Settings.ROIcurrent) = "" Then
                     ' Show reloads the ROI from its file every time, so the saved selection
                     ' replaces whatever is selected now.
-                    If LoadCurrentROI(LayerMain, ROIcurrent) > 0 Then
-                        ComponentSetVisibility(ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
-                        MainForm.ShArcMF.TNLexecute("ZOOM_THEME_SELECTED |" & LayerMain & "|")
+                    If LoadCurrentROI(Settings.LayerMain, Settings.ROIcurrent) > 0 Then
+                        ComponentSetVisibility(ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
+                        MainForm.ShArcMF.TNLexecute("ZOOM_THEME_SELECTED |" & Settings.LayerMain & "|")
                     Else
-                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & ROIcurrent)
+                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & Settings.ROIcurrent)
                     End If
                 Else
                     MsgBox(My.Resources.Resources.InfoROIundefined)
@@ -1424,13 +1424,13 @@ Partial Module MainInterface
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.OpenFileDialog1.FileName))
 
                     If File.Exists(MainForm.OpenFileDialog1.FileName) Then
-                        MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & LayerSamples & "| |" & MainForm.OpenFileDialog1.FileName & "| POLYGON")
+                        MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & Settings.LayerSamples & "| |" & MainForm.OpenFileDialog1.FileName & "| POLYGON")
                         If File.Exists(Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att")) Then
-                            MainForm.ShArcMF.TNLexecute("THEME_LOADATTRIBUTES |" & LayerSamples & "| |" & Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
+                            MainForm.ShArcMF.TNLexecute("THEME_LOADATTRIBUTES |" & Settings.LayerSamples & "| |" & Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
                         End If
-                        GeneralThemes.Item(LayerSamples).Path = MainForm.OpenFileDialog1.FileName
-                        HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & LayerSamples & ")")
-                        MainForm.ShArcMF.TNLexecute("ZOOM_THEME |" & LayerSamples & "|")
+                        Settings.GeneralThemes.Item(Settings.LayerSamples).Path = MainForm.OpenFileDialog1.FileName
+                        HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & Settings.LayerSamples & ")")
+                        MainForm.ShArcMF.TNLexecute("ZOOM_THEME |" & Settings.LayerSamples & "|")
                     Else
                         MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & MainForm.OpenFileDialog1.FileName)
 
@@ -1478,7 +1478,7 @@ Partial Module MainInterface
                         Case "MCSLsymbology" ' EDITOR SIMBOLOGIA
                             FlagSymbologyEdited = False
                             MainForm.ShArcMF.DoCommandID(33015)
-                            LoadLegendSHO(LayerSamples, FeatureType.Polygons)
+                            LoadLegendSHO(Settings.LayerSamples, FeatureType.Polygons)
 
                         Case "MCSLsymbStrokedDefault" ' SIMBOLOGIA STANDARD
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons, VELMELINLegendType.StandardSingle, DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultSamples.sho")
@@ -1493,7 +1493,7 @@ Partial Module MainInterface
                                 Exit Function
                             End If
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
-                            MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & LayerSamples & "| POLYGON " & sCodiceTheme & " 9999 1 1 0 0 0 255 255 255")
+                            MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & Settings.LayerSamples & "| POLYGON " & sCodiceTheme & " 9999 1 1 0 0 0 255 255 255")
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons)
 
                         Case "MCSLsymbFilledRamp" ' SIMBOLOGIA PIENA RAMPA
@@ -1519,14 +1519,14 @@ Partial Module MainInterface
                             End If
 
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
-                            MainForm.ShArcMF.TNLexecute("THEME_RAMPCOLOR_LEGEND |" & LayerSamples & "| POLYGON " & sCodiceTheme & " " & genCreateRampLegend.txtNumberClasses.Text & " " & genCreateRampLegend.txtBorderWidth.Text & " 0 " & genCreateRampLegend.lblColorFrom.Tag & " " & genCreateRampLegend.lblColorTo.Tag)
+                            MainForm.ShArcMF.TNLexecute("THEME_RAMPCOLOR_LEGEND |" & Settings.LayerSamples & "| POLYGON " & sCodiceTheme & " " & genCreateRampLegend.txtNumberClasses.Text & " " & genCreateRampLegend.txtBorderWidth.Text & " 0 " & genCreateRampLegend.lblColorFrom.Tag & " " & genCreateRampLegend.lblColorTo.Tag)
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons)
 
                     End Select
                 Else
                     FlagSymbologyEdited = False
                     MainForm.ShArcMF.DoCommandID(33015)
-                    LoadLegendSHO(LayerSamples, FeatureType.Polygons)
+                    LoadLegendSHO(Settings.LayerSamples, FeatureType.Polygons)
                 End If
 
                 MainForm.SharcMultiViewerMain.Refresh()
@@ -1549,10 +1549,10 @@ Partial Module MainInterface
 
                 MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW OFF")
 
-                If Not ROIcurrent = String.Empty Then
+                If Not Settings.ROIcurrent = String.Empty Then
                     ' carica roi
-                    If LoadCurrentROI(LayerMain, ROIcurrent) <= 0 Then
-                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & ROIcurrent)
+                    If LoadCurrentROI(Settings.LayerMain, Settings.ROIcurrent) <= 0 Then
+                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & Settings.ROIcurrent)
                         sReturn = True
                         ExecuteFunction_MadCat = sReturn
                         Exit Function
@@ -1560,8 +1560,8 @@ Partial Module MainInterface
                 End If
 
 
-                MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME |" & LayerSamples & "|")
-                MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_POLIGONI |" & LayerMain & "|")
+                MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME |" & Settings.LayerSamples & "|")
+                MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_POLIGONI |" & Settings.LayerMain & "|")
 
                 MainForm.ShArcMF.DoCommandID(33671)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME")
@@ -1572,14 +1572,14 @@ Partial Module MainInterface
                     ' Rasters are hidden first, so the recoloured polygons are seen on their own.
                     ComponentSetVisibility(Servizio.ActiveViewIndex(), "", VisibilityCompTypeSet.RasterNone, False)
 
-                    LoadLegendSHO(LayerMain, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
+                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
                     ' Polygon classes are coloured by the CLASS1 attribute.
-                    MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & LayerMain & "| POLYGON CLASS1 9999 1 1 0 0 0 255 255 255")
-                    LoadLegendSHO(LayerMain, FeatureType.Polygons)
+                    MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & Settings.LayerMain & "| POLYGON CLASS1 9999 1 1 0 0 0 255 255 255")
+                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons)
 
-                    ComponentSetVisibility(Servizio.ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
+                    ComponentSetVisibility(Servizio.ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
 
-                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & LayerMain & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Settings.LayerMain & "| POLYGON")
 
                     MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW ON")
                     MainForm.ShArcMF.TNLexecute("APPLICATION_REDRAW")
@@ -1604,18 +1604,18 @@ Partial Module MainInterface
 
                 MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW OFF")
 
-                If Not ROIcurrent = String.Empty Then
+                If Not Settings.ROIcurrent = String.Empty Then
                     ' carica roi
-                    If LoadCurrentROI(LayerMain, ROIcurrent) <= 0 Then
-                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & ROIcurrent)
+                    If LoadCurrentROI(Settings.LayerMain, Settings.ROIcurrent) <= 0 Then
+                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & Settings.ROIcurrent)
                         sReturn = True
                         ExecuteFunction_MadCat = sReturn
                         Exit Function
                     End If
                 End If
 
-                MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME |" & LayerSamples & "|")
-                MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_POLIGONI |" & LayerMain & "|")
+                MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME |" & Settings.LayerSamples & "|")
+                MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_POLIGONI |" & Settings.LayerMain & "|")
 
                 MainForm.ShArcMF.DoCommandID(33670)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME")
@@ -1625,16 +1625,16 @@ Partial Module MainInterface
 
                     ComponentSetVisibility(Servizio.ActiveViewIndex(), "", VisibilityCompTypeSet.RasterNone, False)
 
-                    LoadLegendSHO(LayerMain, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
+                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
                     ' The attribute used for the colours is read back from the dialog result, not
                     ' fixed.
-                    MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & LayerMain & "| POLYGON " & MainForm.ShArcMF.TNLrequest("IMAGEPROCESSING_DIALOG_RESULT SignatureAttribute") & " 9999 1 1 0 0 0 255 255 255")
-                    LoadLegendSHO(LayerMain, FeatureType.Polygons)
+                    MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & Settings.LayerMain & "| POLYGON " & MainForm.ShArcMF.TNLrequest("IMAGEPROCESSING_DIALOG_RESULT SignatureAttribute") & " 9999 1 1 0 0 0 255 255 255")
+                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons)
 
-                    ComponentSetVisibility(Servizio.ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
+                    ComponentSetVisibility(Servizio.ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
                 End If
 
-                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & LayerMain & "| POLYGON")
+                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Settings.LayerMain & "| POLYGON")
                 MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW ON")
                 MainForm.ShArcMF.TNLexecute("APPLICATION_REDRAW")
                 MainForm.SharcMultiViewerMain.Refresh()
@@ -1650,17 +1650,17 @@ Partial Module MainInterface
 
                 MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW OFF")
 
-                If Not ROIcurrent = String.Empty Then
+                If Not Settings.ROIcurrent = String.Empty Then
                     ' carica roi
-                    If LoadCurrentROI(LayerMain, ROIcurrent) <= 0 Then
-                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & ROIcurrent)
+                    If LoadCurrentROI(Settings.LayerMain, Settings.ROIcurrent) <= 0 Then
+                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & Settings.ROIcurrent)
                         sReturn = True
                         ExecuteFunction_MadCat = sReturn
                         Exit Function
                     End If
                 End If
 
-                MainForm.ShArcMF.TNLexecute("POLYGONS_CLUSTER_POLIGONI |" & LayerMain & "|")
+                MainForm.ShArcMF.TNLexecute("POLYGONS_CLUSTER_POLIGONI |" & Settings.LayerMain & "|")
 
                 MainForm.ShArcMF.DoCommandID(33668)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLUSTER_POLIGONI")
@@ -1669,16 +1669,16 @@ Partial Module MainInterface
 
                     ComponentSetVisibility(Servizio.ActiveViewIndex(), "", VisibilityCompTypeSet.RasterNone, False)
 
-                    LoadLegendSHO(LayerMain, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
+                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
                     ' Cluster results are coloured by the CLASS attribute.
-                    MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & LayerMain & "| POLYGON CLASS 9999 1 1 0 0 0 255 255 255")
-                    LoadLegendSHO(LayerMain, FeatureType.Polygons)
+                    MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & Settings.LayerMain & "| POLYGON CLASS 9999 1 1 0 0 0 255 255 255")
+                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons)
 
-                    ComponentSetVisibility(Servizio.ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
+                    ComponentSetVisibility(Servizio.ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
 
                 End If
 
-                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & LayerMain & "| POLYGON")
+                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Settings.LayerMain & "| POLYGON")
 
                 MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW ON")
                 MainForm.ShArcMF.TNLexecute("APPLICATION_REDRAW")
@@ -1706,17 +1706,17 @@ Partial Module MainInterface
 
                 MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW OFF")
 
-                If Not ROIcurrent = String.Empty Then
+                If Not Settings.ROIcurrent = String.Empty Then
                     ' carica roi
-                    If LoadCurrentROI(LayerMain, ROIcurrent) <= 0 Then
-                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & ROIcurrent)
+                    If LoadCurrentROI(Settings.LayerMain, Settings.ROIcurrent) <= 0 Then
+                        MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & Settings.ROIcurrent)
                         sReturn = True
                         ExecuteFunction_MadCat = sReturn
                         Exit Function
                     End If
                 End If
 
-                MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_POLIGONI |" & LayerMain & "|")
+                MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_POLIGONI |" & Settings.LayerMain & "|")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_RASTER |" & sLayer & "|")
                 MainForm.ShArcMF.DoCommandID(33673)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_POLIGONI")
@@ -1728,13 +1728,13 @@ Partial Module MainInterface
 
                     ' Confirmed change detection uses a dedicated legend file, not a random-colour
                     ' legend.
-                    LoadLegendSHO(LayerMain, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultCD5classes.sho")
+                    LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultCD5classes.sho")
 
-                    ComponentSetVisibility(Servizio.ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
+                    ComponentSetVisibility(Servizio.ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
 
                 End If
 
-                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & LayerMain & "| POLYGON")
+                MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Settings.LayerMain & "| POLYGON")
 
                 ThemeDelete(sLayer)
 
@@ -1754,7 +1754,7 @@ Partial Module MainInterface
                     Exit Function
                 End If
 
-                MainForm.ShArcMF.TNLexecute("POLYGONS_TEXTURAL_FEATURES_POLIGONI |" & LayerMain & "|")
+                MainForm.ShArcMF.TNLexecute("POLYGONS_TEXTURAL_FEATURES_POLIGONI |" & Settings.LayerMain & "|")
                 MainForm.ShArcMF.DoCommandID(33678)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_TEXTURAL_FEATURES_POLIGONI")
                 SetActiveTheme(ThemeActivationType.ByCombo)
@@ -1780,7 +1780,7 @@ Partial Module MainInterface
                     Exit Function
                 End If
 
-                MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_CROSS_POLIGONI |" & LayerMain & "|")
+                MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_CROSS_POLIGONI |" & Settings.LayerMain & "|")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_CROSS_RASTER |" & sLayer & "|")
                 MainForm.ShArcMF.DoCommandID(33679)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_CROSS_POLIGONI")
@@ -1792,15 +1792,15 @@ Partial Module MainInterface
                     ComponentSetVisibility(Servizio.ActiveViewIndex(), sLayer, VisibilityCompTypeSet.Raster, True)
 
                     ' seleziona e conteggiao numero di tracciati cambiati
-                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_BYVALUE |" & LayerMain & "| POLYGON CHANGEPERC > 50 NEW")
-                    sResult = MainForm.ShArcMF.TNLrequest("THEME_SELECTED_NUMBER |" & LayerMain & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON CHANGEPERC > 50 NEW")
+                    sResult = MainForm.ShArcMF.TNLrequest("THEME_SELECTED_NUMBER |" & Settings.LayerMain & "| POLYGON")
                     If Val(sResult) > 0 Then
                         ' "%N%" in the message is replaced by the count the engine returned.
                         MsgBox(Replace(My.Resources.Resources.MadCatCrossCorrelationSelectedChangedPolygons, "%N%", sResult))
                     Else
                         MsgBox(My.Resources.Resources.MadCatCrossCorrelationNoChangedPolygons)
                     End If
-                    ComponentSetVisibility(Servizio.ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.Polygons, True)
+                    ComponentSetVisibility(Servizio.ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.Polygons, True)
                     SetActiveTheme(ThemeActivationType.ByCombo)
                 Else
                     ' On cancel, rasters are hidden and the CrossCorrelation theme is removed.
@@ -1860,7 +1860,7 @@ Partial Module MainInterface
                 SetActiveTheme(ThemeActivationType.Direct, My.Resources.Resources.ThemeMadCatExtraLayer, , True)
 
 
-                MainForm.ShArcMF.TNLexecute("DOTGRID_IMPORT_FROM_POLYGONS |" & LayerMain & "|")                   ' Alloca automaticamente a partire dai poligoni del tema principale
+                MainForm.ShArcMF.TNLexecute("DOTGRID_IMPORT_FROM_POLYGONS |" & Settings.LayerMain & "|")                   ' Alloca automaticamente a partire dai poligoni del tema principale
                 MainForm.ShArcMF.DoCommandID(33676)                                             ' Strumento griglia regolare
 
             Case "RTLSdotDelAll" ' CANCELLA GRIGLIA
@@ -1878,10 +1878,10 @@ Partial Module MainInterface
 
                 ' A "1" reply means the grid points are visible, so the command hides them. Any
                 ' other reply shows them.
-                If MainForm.ShArcMF.TNLrequest("THEME_POINTSVISIBLE |" & LayerExtra & "|") = "1" Then
-                    ComponentSetVisibility(ActiveViewIndex(), LayerExtra, VisibilityCompTypeSet.Points, False)
+                If MainForm.ShArcMF.TNLrequest("THEME_POINTSVISIBLE |" & Settings.LayerExtra & "|") = "1" Then
+                    ComponentSetVisibility(ActiveViewIndex(), Settings.LayerExtra, VisibilityCompTypeSet.Points, False)
                 Else
-                    ComponentSetVisibility(ActiveViewIndex(), LayerExtra, VisibilityCompTypeSet.Points, True)
+                    ComponentSetVisibility(ActiveViewIndex(), Settings.LayerExtra, VisibilityCompTypeSet.Points, True)
                 End If
                 MainForm.SharcMultiViewerMain.Refresh()
                 If MadThemesManager.Visible Then
@@ -1921,15 +1921,15 @@ Partial Module MainInterface
                 SaveSetting("Interface", "Dot2SegMixed", Dot2SegMixed)
 
                 ' trasforma
-                MainForm.ShArcMF.TNLexecute("DOTGRID_EXPORT_TO_POLYGONS |" & LayerMain & "| " & Dot2SegSingle & " " & Dot2SegMixed)
+                MainForm.ShArcMF.TNLexecute("DOTGRID_EXPORT_TO_POLYGONS |" & Settings.LayerMain & "| " & Dot2SegSingle & " " & Dot2SegMixed)
 
                 ' After conversion the VELMELIN symbology is reapplied through ExecuteFunction
                 ' whenever an VELMELIN legend is loaded, and the main layer is made visible if it was
                 ' hidden.
                 If DichiarazioniGeoVIS.Pro.VELMELIN.IsLoaded Then
                     ExecuteFunction("MCMLsymbVELMELIN", "")
-                    If Not ComponentGetVisibility(ActiveViewIndex(), LayerMain, VisibilityCompTypeGet.All) Then
-                        ComponentSetVisibility(ActiveViewIndex(), LayerMain, VisibilityCompTypeSet.All, True)
+                    If Not ComponentGetVisibility(ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeGet.All) Then
+                        ComponentSetVisibility(ActiveViewIndex(), Settings.LayerMain, VisibilityCompTypeSet.All, True)
                         If MadThemesManager.Visible Then
                             MadThemesManager.ResetInterfaccia(ActiveViewIndex(), False)
                         End If
@@ -1947,13 +1947,13 @@ Partial Module MainInterface
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.OpenFileDialog1.FileName))
 
                     If File.Exists(MainForm.OpenFileDialog1.FileName) Then
-                        MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & LayerExtra & "| |" & MainForm.OpenFileDialog1.FileName & "| POLYGON")
+                        MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & Settings.LayerExtra & "| |" & MainForm.OpenFileDialog1.FileName & "| POLYGON")
                         If File.Exists(Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att")) Then
-                            MainForm.ShArcMF.TNLexecute("THEME_LOADATTRIBUTES |" & LayerExtra & "| |" & Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
+                            MainForm.ShArcMF.TNLexecute("THEME_LOADATTRIBUTES |" & Settings.LayerExtra & "| |" & Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
                         End If
-                        GeneralThemes.Item(LayerExtra).Path = MainForm.OpenFileDialog1.FileName
-                        HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & LayerExtra & ")")
-                        MainForm.ShArcMF.TNLexecute("ZOOM_THEME |" & LayerExtra & "|")
+                        Settings.GeneralThemes.Item(Settings.LayerExtra).Path = MainForm.OpenFileDialog1.FileName
+                        HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & Settings.LayerExtra & ")")
+                        MainForm.ShArcMF.TNLexecute("ZOOM_THEME |" & Settings.LayerExtra & "|")
                     Else
                         MsgBox(My.Resources.Resources.ErrorFileNotFound & ": " & MainForm.OpenFileDialog1.FileName)
                     End If
@@ -2000,7 +2000,7 @@ Partial Module MainInterface
                         Case "MCELsymbology" ' EDITOR SIMBOLOGIA
                             FlagSymbologyEdited = False
                             MainForm.ShArcMF.DoCommandID(33015)
-                            LoadLegendSHO(LayerExtra, FeatureType.Polygons)
+                            LoadLegendSHO(Settings.LayerExtra, FeatureType.Polygons)
 
                         Case "MCELsymbStrokedDefault" ' SIMBOLOGIA STANDARD
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons, VELMELINLegendType.StandardSingle, DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultExtra.sho")
@@ -2014,7 +2014,7 @@ Partial Module MainInterface
                                 Exit Function
                             End If
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons, VELMELINLegendType.StandardSingle, DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
-                            MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & LayerExtra & "| POLYGON " & sCodiceTheme & " 9999 1 1 0 0 0 255 255 255")
+                            MainForm.ShArcMF.TNLexecute("THEME_RANDOMCOLOR_LEGEND |" & Settings.LayerExtra & "| POLYGON " & sCodiceTheme & " 9999 1 1 0 0 0 255 255 255")
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons)
 
                         Case "MCELsymbFilledRamp" ' SIMBOLOGIA PIENA RAMPA
@@ -2041,14 +2041,14 @@ Partial Module MainInterface
                             End If
 
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons, , DichiarazioniGeoVIS.Settings.DirSupport & "\DefaultBase.sho")
-                            MainForm.ShArcMF.TNLexecute("THEME_RAMPCOLOR_LEGEND |" & LayerExtra & "| POLYGON " & sCodiceTheme & " " & genCreateRampLegend.txtNumberClasses.Text & " " & genCreateRampLegend.txtBorderWidth.Text & " 0 " & genCreateRampLegend.lblColorFrom.Tag & " " & genCreateRampLegend.lblColorTo.Tag)
+                            MainForm.ShArcMF.TNLexecute("THEME_RAMPCOLOR_LEGEND |" & Settings.LayerExtra & "| POLYGON " & sCodiceTheme & " " & genCreateRampLegend.txtNumberClasses.Text & " " & genCreateRampLegend.txtBorderWidth.Text & " 0 " & genCreateRampLegend.lblColorFrom.Tag & " " & genCreateRampLegend.lblColorTo.Tag)
                             LoadLegendSHO(Theme.CurTheme, FeatureType.Polygons)
 
                     End Select
                 Else
                     FlagSymbologyEdited = False
                     MainForm.ShArcMF.DoCommandID(33015)
-                    LoadLegendSHO(LayerExtra, FeatureType.Polygons)
+                    LoadLegendSHO(Settings.LayerExtra, FeatureType.Polygons)
                 End If
 
                 MainForm.SharcMultiViewerMain.Refresh()
@@ -2066,11 +2066,11 @@ Partial Module MainInterface
                 If MainForm.SaveFileDialog1.ShowDialog = DialogResult.OK Then
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.SaveFileDialog1.FileName))
 
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerMain & "| |" & MainForm.SaveFileDialog1.FileName & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerMain & "| |" & MainForm.SaveFileDialog1.FileName & "| POLYGON")
                     ' Attributes are saved beside the shapefile with the same name and the .att
                     ' extension.
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVEATTRIBUTES |" & LayerMain & "| |" & Replace(MainForm.SaveFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
-                    HistoryMemo("Saved shapefile " & MainForm.SaveFileDialog1.FileName & " (" & LayerMain & ")")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVEATTRIBUTES |" & Settings.LayerMain & "| |" & Replace(MainForm.SaveFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
+                    HistoryMemo("Saved shapefile " & MainForm.SaveFileDialog1.FileName & " (" & Settings.LayerMain & ")")
                     MsgBox(My.Resources.Resources.InfoDataSaved)
                 End If
 
@@ -2087,9 +2087,9 @@ Partial Module MainInterface
                 If MainForm.SaveFileDialog1.ShowDialog = DialogResult.OK Then
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.SaveFileDialog1.FileName))
 
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerSamples & "| |" & MainForm.SaveFileDialog1.FileName & "| POLYGON")
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVEATTRIBUTES |" & LayerSamples & "| |" & Replace(MainForm.SaveFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
-                    HistoryMemo("Saved shapefile " & MainForm.SaveFileDialog1.FileName & " (" & LayerSamples & ")")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerSamples & "| |" & MainForm.SaveFileDialog1.FileName & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVEATTRIBUTES |" & Settings.LayerSamples & "| |" & Replace(MainForm.SaveFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
+                    HistoryMemo("Saved shapefile " & MainForm.SaveFileDialog1.FileName & " (" & Settings.LayerSamples & ")")
                     MsgBox(My.Resources.Resources.InfoDataSaved)
                 End If
 
@@ -2106,9 +2106,9 @@ Partial Module MainInterface
                 If MainForm.SaveFileDialog1.ShowDialog = DialogResult.OK Then
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.SaveFileDialog1.FileName))
 
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerExtra & "| |" & MainForm.SaveFileDialog1.FileName & "| POLYGON")
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVEATTRIBUTES |" & LayerExtra & "| |" & Replace(MainForm.SaveFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
-                    HistoryMemo("Saved shapefile " & MainForm.SaveFileDialog1.FileName & " (" & LayerExtra & ")")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerExtra & "| |" & MainForm.SaveFileDialog1.FileName & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVEATTRIBUTES |" & Settings.LayerExtra & "| |" & Replace(MainForm.SaveFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
+                    HistoryMemo("Saved shapefile " & MainForm.SaveFileDialog1.FileName & " (" & Settings.LayerExtra & ")")
                     MsgBox(My.Resources.Resources.InfoDataSaved)
                 End If
 
@@ -2126,9 +2126,9 @@ Partial Module MainInterface
                     SaveSetting("Interface", "LastOpenedFolder", Path.GetDirectoryName(MainForm.SaveFileDialog1.FileName))
 
                     ' This saves the points of the extra layer, not its polygons.
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & LayerExtra & "| |" & MainForm.SaveFileDialog1.FileName & "| POINT")
-                    MainForm.ShArcMF.TNLexecute("THEME_SAVEATTRIBUTES |" & LayerExtra & "| |" & Replace(MainForm.SaveFileDialog1.FileName, ".shp", ".att") & "| POINT")
-                    HistoryMemo("Saved shapefile " & MainForm.SaveFileDialog1.FileName & " (" & LayerExtra & ")")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVESHAPE |" & Settings.LayerExtra & "| |" & MainForm.SaveFileDialog1.FileName & "| POINT")
+                    MainForm.ShArcMF.TNLexecute("THEME_SAVEATTRIBUTES |" & Settings.LayerExtra & "| |" & Replace(MainForm.SaveFileDialog1.FileName, ".shp", ".att") & "| POINT")
+                    HistoryMemo("Saved shapefile " & MainForm.SaveFileDialog1.FileName & " (" & Settings.LayerExtra & ")")
                     MsgBox(My.Resources.Resources.InfoDataSaved)
                 End If
 

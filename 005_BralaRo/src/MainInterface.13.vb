@@ -98,7 +98,7 @@ Partial Module MainInterface
                     Return
                 Else
                     If DichiarazioniGeoVIS.Settings.CURid >= 1 And DichiarazioniGeoVIS.Settings.CURid <= DichiarazioniGeoVIS.Settings.CURlist.Count Then
-                        DichiarazioniGeoVIS.Settings.CURlist.Remove(DichiarazioniGeoVIS.Settings.CURid)
+                        DichiarazioniGeoVIS.Settings.CURlist.Remove(CInt(DichiarazioniGeoVIS.Settings.CURid))
                         ' Remove takes the 1-based position, not the stored ID. After removing the
                         ' last entry, CURid drops to the new Count: 5 entries at position 5 leave
                         ' 4 entries at position 4. Deleting position 3 keeps CURid at 3, which is
@@ -152,7 +152,7 @@ Partial Module MainInterface
         If MainForm.ShArcMF.TNLrequest("THEME_SELECTED_NUMBER |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POLYGON") < 1 Then
 
             'Cancella il valore dell'UNIQUEID da CURlist
-            DichiarazioniGeoVIS.Settings.CURlist.Remove(DichiarazioniGeoVIS.Settings.CURid)
+            DichiarazioniGeoVIS.Settings.CURlist.Remove(CInt(DichiarazioniGeoVIS.Settings.CURid))
 
             'Chiama nuovamente la routine di aggiornamento
             MsgBox(My.Resources.InfoCurPolygonNotFound, MsgBoxStyle.Exclamation)

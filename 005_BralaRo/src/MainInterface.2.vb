@@ -4,7 +4,7 @@ Imports BralaRo.GeoVIS.DichiarazioniGeoVIS
 
 Partial Module MainInterface
 
-    Private Sub AddFunction(ByVal newCmd As String, ByVal newTitolo As String, ByVal newTooltip As String, ByVal newShortcut As Long, ByVal newGruppoExcl As String)
+    Private Sub AddFunction(ByVal newCmd As String, Optional ByVal newTitolo As String = "", Optional ByVal newTooltip As String = "", Optional ByVal newShortcut As Long = 0, Optional ByVal newGruppoExcl As String = "")
         ' Keys are stored upper-cased, which is why lookups use UCase(newCmd). Registering the
         ' same command name twice fails on the duplicate key.
         FuncsAll.Add(New FuncClass(newCmd, newTitolo, newTooltip, newShortcut, newGruppoExcl), UCase(newCmd))

@@ -225,7 +225,7 @@ Module MainInterface
 
 	End Sub
 
-	Public Sub ToolbarAdd(ByRef wToolControl As Object, ByVal ToolbarName As String, ByVal ResetToolControl As Boolean)
+	Public Sub ToolbarAdd(ByRef wToolControl As Object, ByVal ToolbarName As String, Optional ByVal ResetToolControl As Boolean = True)
 
 		Dim InsertLastSeparator As Boolean
 		Dim GroupName As String

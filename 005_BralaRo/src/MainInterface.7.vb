@@ -226,7 +226,7 @@ Partial Module MainInterface
 
     End Sub
 
-    Public Sub ActionTreeReset(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub ActionTreeReset(ByVal sender As Object, Optional ByVal e As System.EventArgs = Nothing)
 
         Dim myActionTitle As String
 

@@ -91,7 +91,7 @@ Partial Module MainInterface
     ''' <param name="ROIpath">Percorso completo in cui trovare il file ROI da caricare</param>
     ''' <param name="FlagVerbosely">inidica se fornire informazioni sulle operazione effettuate o meno</param>
     ''' <returns>Ritorna -1 nel caso di errore oppure il numero di poligoni selezionati</returns>
-    Public Function LoadCurrentROI(ByVal ThemeName As String, ByVal ROIpath As String, ByVal FlagVerbosely As Boolean) As Integer
+    Public Function LoadCurrentROI(ByVal ThemeName As String, ByVal ROIpath As String, Optional ByVal FlagVerbosely As Boolean = True) As Integer
         ' The result is -1 for a blank path, 0 for a missing file and 1 after a restore. It is
         ' never the polygon count.
         Dim Ritorno As Integer = -1
@@ -149,7 +149,7 @@ Partial Module MainInterface
     ''' le operazioni vanno a buon fine</param>
     ''' <returns>ritorna true se le operazioni sono andare a buon fine e false se invece si sono verificati errori</returns>
     ''' <remarks>Questa funzione non segnala che un poligono è selezionato</remarks>
-    Public Function LoadCurrentCUR(ByVal ThemeName As String, ByVal CURpath As String, ByVal FlagVerbosely As Boolean) As Boolean
+    Public Function LoadCurrentCUR(ByVal ThemeName As String, ByVal CURpath As String, Optional ByVal FlagVerbosely As Boolean = True) As Boolean
         ' Keeps the result False for the missing-file exit. A blank path still reaches Return
         ' True.
         LoadCurrentCUR = False

@@ -84,7 +84,7 @@ Partial Class ShArcMultiViewer
         Me.axShArc.Enabled = True
         Me.axShArc.Location = New System.Drawing.Point(0, 0)
         Me.axShArc.Name = "axShArc"
-        Me.axShArc.OcxState = CType(resources.GetObject("axShArc.OcxState"), System.Windows.Forms.AxHost.State)
+        Me.axShArc.OcxState = resources.GetObject("axShArc.OcxState")
         Me.axShArc.Size = New System.Drawing.Size(256, 191)
         Me.axShArc.TabIndex = 0
         '

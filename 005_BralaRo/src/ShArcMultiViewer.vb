@@ -523,6 +523,12 @@ Public Class ShArcMultiViewer
         End Get
     End Property
 
+    Public ReadOnly Property Item(ByVal Index As Integer) As Viewer
+        Get
+            Return Views(Index)
+        End Get
+    End Property
+
     Public Event ViewerPropertyChanged(ByVal Index As Integer, ByVal View As Viewer, ByVal PropertyValue As ViewProperties)
     Public Event MeasuredLine(ByVal Distance As Double, ByVal Xcen As Double, ByVal Ycen As Double)
     Public Event MeasuredRect(ByVal Area As Double, ByVal Perimeter As Double, ByVal Xcen As Double, ByVal Ycen As Double)
@@ -584,7 +590,7 @@ Public Class ShArcMultiViewer
 
     End Sub
 
-    Private Sub m_view0_PropertyChanged(ByVal view As Viewer, ByVal propertyValue As ViewProperties, ByVal objectType As ViewObjectsVisibilityType, ByVal theme As Theme) Handles m_view0.PropertyChanged, m_view1.PropertyChanged, m_view2.PropertyChanged, m_view3.PropertyChanged
+    Private Sub m_view0_PropertyChanged(ByVal view As Viewer, ByVal propertyValue As ViewProperties, ByVal objectType As ViewObjectsVisibilityType, ByVal theme As ViewerTheme) Handles m_view0.PropertyChanged, m_view1.PropertyChanged, m_view2.PropertyChanged, m_view3.PropertyChanged
         If view Is Nothing Then Exit Sub
         Dim dc As DeviceContext = Nothing
         Select Case propertyValue
@@ -657,12 +663,12 @@ Public Class ShArcMultiViewer
                             ' are reapplied. The reset afterwards draws once with the final state.
                             Utility.ShArcRedrawSetValue(axShArc, False)
                             ' Settaggio degli oggetti visibili
-                            For Each kvp As KeyValuePair(Of String, Theme) In view
+                            For Each kvp As KeyValuePair(Of String, ViewerTheme) In view
                                 ' Every theme of the new view pushes its own visibility flags to
                                 ' the editor, because the editor always shows the settings of the
                                 ' viewer it sits in. A legend is loaded only when its path is
                                 ' non-empty.
-                                Dim th As Theme = kvp.Value
+                                Dim th As ViewerTheme = kvp.Value
                                 th.ShArcArcsVisible = th.InternalObjects.ArcsVisible
                                 th.ShArcPointsVisible = th.InternalObjects.PointsVisible
                                 th.ShArcPolygonsVisible = th.InternalObjects.PolygonsVisible
@@ -935,7 +941,7 @@ Public Class ShArcMultiViewer
         Dim strMessage As String
         Dim i As Integer
         Dim ThmName As String
-        Dim ThmObj As Theme
+        Dim ThmObj As ViewerTheme
         'Verifica in quale viewer si trova
         Dim objView As Viewer
         ' Any index other than 0, 1 or 2 falls back to viewer 3.
@@ -975,31 +981,31 @@ Public Class ShArcMultiViewer
     End Function
 
     Public Function ThemeNew(ByVal NewThmName As String) As Boolean
-        Dim ThmObj0, ThmObj1, ThmObj2, ThmObj3 As Theme
+        Dim ThmObj0, ThmObj1, ThmObj2, ThmObj3 As ViewerTheme
         Dim AddFund As Boolean = False
         ' Each viewer gets its own Theme instance, so visibility can differ per viewer. The
         ' function always returns True.
-        ThmObj0 = New Theme(ShArc, NewThmName)
+        ThmObj0 = New ViewerTheme(ShArc, NewThmName)
         Views(0).Themes.Add(ThmObj0.Name, ThmObj0)
-        ThmObj1 = New Theme(ShArc, NewThmName)
+        ThmObj1 = New ViewerTheme(ShArc, NewThmName)
         Views(1).Themes.Add(ThmObj1.Name, ThmObj1)
-        ThmObj2 = New Theme(ShArc, NewThmName)
+        ThmObj2 = New ViewerTheme(ShArc, NewThmName)
         Views(2).Themes.Add(ThmObj2.Name, ThmObj2)
-        ThmObj3 = New Theme(ShArc, NewThmName)
+        ThmObj3 = New ViewerTheme(ShArc, NewThmName)
         Views(3).Themes.Add(ThmObj3.Name, ThmObj3)
         AddFund = True
         ThemeNew = AddFund
     End Function
 
     Public Function ThemeRename(ByVal OldThmName As String, ByVal NewThmName As String) As Boolean
-        Dim ThmObj0, ThmObj1, ThmObj2, ThmObj3 As Theme
+        Dim ThmObj0, ThmObj1, ThmObj2, ThmObj3 As ViewerTheme
         Dim RenameFund As Boolean = False
 
         ' The new theme is added before the old one is removed. Only the four visibility flags
         ' carry over.
-        Dim ThmObjX As Theme = Views(0)(OldThmName)
+        Dim ThmObjX As ViewerTheme = Views(0)(OldThmName)
         If Not ThmObjX Is Nothing Then
-            ThmObj0 = New Theme(ShArc, NewThmName)
+            ThmObj0 = New ViewerTheme(ShArc, NewThmName)
             With ThmObj0.InternalObjects
                 .ArcsVisible = ThmObjX.InternalObjects.ArcsVisible
                 .PointsVisible = ThmObjX.InternalObjects.PointsVisible
@@ -1016,7 +1022,7 @@ Public Class ShArcMultiViewer
 
         ThmObjX = Views(1)(OldThmName)
         If Not ThmObjX Is Nothing Then
-            ThmObj1 = New Theme(ShArc, NewThmName)
+            ThmObj1 = New ViewerTheme(ShArc, NewThmName)
             With ThmObj1.InternalObjects
                 .ArcsVisible = ThmObjX.InternalObjects.ArcsVisible
                 .PointsVisible = ThmObjX.InternalObjects.PointsVisible
@@ -1032,7 +1038,7 @@ Public Class ShArcMultiViewer
 
         ThmObjX = Views(2)(OldThmName)
         If Not ThmObjX Is Nothing Then
-            ThmObj2 = New Theme(ShArc, NewThmName)
+            ThmObj2 = New ViewerTheme(ShArc, NewThmName)
             With ThmObj2.InternalObjects
                 .ArcsVisible = ThmObjX.InternalObjects.ArcsVisible
                 .PointsVisible = ThmObjX.InternalObjects.PointsVisible
@@ -1048,7 +1054,7 @@ Public Class ShArcMultiViewer
 
         ThmObjX = Views(3)(OldThmName)
         If Not ThmObjX Is Nothing Then
-            ThmObj3 = New Theme(ShArc, NewThmName)
+            ThmObj3 = New ViewerTheme(ShArc, NewThmName)
             With ThmObj3.InternalObjects
                 .ArcsVisible = ThmObjX.InternalObjects.ArcsVisible
                 .PointsVisible = ThmObjX.InternalObjects.PointsVisible
@@ -1067,20 +1073,20 @@ Public Class ShArcMultiViewer
 
     Public Function ThemeDelete(ByVal ThmName As String) As Boolean
 
-        Dim ThmObj0, ThmObj1, ThmObj2, ThmObj3 As Theme
+        Dim ThmObj0, ThmObj1, ThmObj2, ThmObj3 As ViewerTheme
         Dim DeletedFund As Boolean = False
 
         ' The name is removed from all four viewers. The function always returns True.
-        ThmObj0 = New Theme(ShArc, ThmName)
+        ThmObj0 = New ViewerTheme(ShArc, ThmName)
         If Not ThmObj0 Is Nothing Then Views(0).Themes.Remove(ThmName)
 
-        ThmObj1 = New Theme(ShArc, ThmName)
+        ThmObj1 = New ViewerTheme(ShArc, ThmName)
         If Not ThmObj1 Is Nothing Then Views(1).Themes.Remove(ThmName)
 
-        ThmObj2 = New Theme(ShArc, ThmName)
+        ThmObj2 = New ViewerTheme(ShArc, ThmName)
         If Not ThmObj2 Is Nothing Then Views(2).Themes.Remove(ThmName)
 
-        ThmObj3 = New Theme(ShArc, ThmName)
+        ThmObj3 = New ViewerTheme(ShArc, ThmName)
         If Not ThmObj3 Is Nothing Then Views(3).Themes.Remove(ThmName)
         DeletedFund = True
         ThemeDelete = DeletedFund

@@ -34,7 +34,7 @@ Module UserManual
 
     ' --- BANNER
     '
-    FileHelp = DirHelp & "Banner.htm"
+    FileHelp = Settings.DirHelp & "Banner.htm"
 
     ' CANCELLA
     If File.Exists(FileHelp) Then File.Delete(FileHelp)
@@ -45,7 +45,7 @@ Module UserManual
 
     ' --- MAIN FILE
     '
-    FileHelp = DirHelp & "HelpGeoVIS.htm"
+    FileHelp = Settings.DirHelp & "HelpGeoVIS.htm"
 
     ' CANCELLA
     If File.Exists(FileHelp) Then File.Delete(FileHelp)
@@ -183,7 +183,7 @@ Module UserManual
                         If Mid(FuncsAll(Funz).titolo, 1, 19) <> "LOPRpreviousProject" Then
                           ' For third-level items the path shows the submenu text. For
                           ' second-level items the path shows the top-level menu text instead.
-                          Call HelpMakeFromTxtWrite(FileHelp, DirSupport & Funz & ".txt", "Menu" & Funz, Scorcia, "Menu item: " & UCase(descrSotto) & " - " & Scorcia, BaseFontSizeTitolo, BaseFontSizeTesto)
+                          Call HelpMakeFromTxtWrite(FileHelp, Settings.DirSupport & Funz & ".txt", "Menu" & Funz, Scorcia, "Menu item: " & UCase(descrSotto) & " - " & Scorcia, BaseFontSizeTitolo, BaseFontSizeTesto)
                         End If
                       End If
                     End If
@@ -208,7 +208,7 @@ Module UserManual
                     ' --- CHECK CHE SIA PREVISTO IL COMANDO PER QUEL MENU'
                     '     altrimenti da fastidio
                     If Mid(FuncsAll(Funz).titolo, 1, 19) <> "LOPRpreviousProject" Then
-                      Call HelpMakeFromTxtWrite(FileHelp, DirSupport & Funz & ".txt", "Menu" & Funz, Scorcia, "Menu item: " & UCase(descrOpzione) & " - " & Scorcia, BaseFontSizeTitolo, BaseFontSizeTesto)
+                      Call HelpMakeFromTxtWrite(FileHelp, Settings.DirSupport & Funz & ".txt", "Menu" & Funz, Scorcia, "Menu item: " & UCase(descrOpzione) & " - " & Scorcia, BaseFontSizeTitolo, BaseFontSizeTesto)
                     End If
                   End If
                 End If
@@ -225,7 +225,7 @@ Module UserManual
 
     ' --- INDEX
     '
-    FileHelp = DirHelp & "Index.htm"
+    FileHelp = Settings.DirHelp & "Index.htm"
 
     ' CANCELLA
     If File.Exists(FileHelp) Then File.Delete(FileHelp)
@@ -249,8 +249,8 @@ Module UserManual
 
     ' Help.htm is not written by this module. The viewer opens only if that page is already in the
     ' help folder.
-    If File.Exists(DirHelp & "Help.htm") Then
-      genShowHtml.WebBrowserHtml.Tag = DirHelp & "%%HELP%%Help.htm"
+    If File.Exists(Settings.DirHelp & "Help.htm") Then
+      genShowHtml.WebBrowserHtml.Tag = Settings.DirHelp & "%%HELP%%Help.htm"
       genShowHtml.ShowDialog(MainForm)
     End If
 
@@ -290,7 +290,7 @@ Module UserManual
         ' The ImageKey does three jobs: it names the text file, the icon and the anchor.
         File = ListItem.ImageKey
         Titolo = ListItem.Text
-        Call HelpMakeFromTxtWrite(HelpFile, DirSupport & File & ".txt", File, Titolo, "Actions tree: " & UCase(NomePadre) & " - " & Titolo, BaseFontSizeTitolo, BaseFontSizeTesto)
+        Call HelpMakeFromTxtWrite(HelpFile, Settings.DirSupport & File & ".txt", File, Titolo, "Actions tree: " & UCase(NomePadre) & " - " & Titolo, BaseFontSizeTitolo, BaseFontSizeTesto)
       Next
     End If
 
@@ -339,14 +339,14 @@ Module UserManual
     ' The icon is taken first from a bitmap named after the anchor, then from one named after the
     ' anchor minus its first four characters. For menu anchors that strips the "Menu" prefix, so
     ' "MenuZoomIn" also finds "ZoomIn.bmp".
-    If File.Exists(DirSupport & Ancora & ".bmp") Then
+    If File.Exists(Settings.DirSupport & Ancora & ".bmp") Then
       sw.WriteLine("    <TD WIDTH=""40"" VALIGN=""middle"">")
       ' The image path is relative to the generated page: it climbs two folders up from the page's
       ' folder and then enters Support, so this layout must hold wherever the help files are
       ' copied.
       sw.WriteLine("      <img src=""..\..\Support\" & Ancora & ".bmp"">")
       sw.WriteLine("    </TD>")
-    ElseIf File.Exists(DirSupport & Mid(Ancora, 5) & ".bmp") Then
+    ElseIf File.Exists(Settings.DirSupport & Mid(Ancora, 5) & ".bmp") Then
       sw.WriteLine("    <TD WIDTH=""40"" VALIGN=""middle"">")
       sw.WriteLine("      <img src=""..\..\Support\" & Mid(Ancora, 5) & ".bmp"">")
       sw.WriteLine("    </TD>")
@@ -508,7 +508,7 @@ Module UserManual
     sw.WriteLine("      <a name=""IntroducingGeoVIS"">")
     ' Section headers use one size above the title size, so 3 with the defaults.
     sw.WriteLine("        <font face=""Verdana"" color=""#333333"" size = """ & BaseFontSizeTitolo + 1 & """>")
-    sw.WriteLine("          <b>INTRODUCING " & AppName & "</b><br>")
+    sw.WriteLine("          <b>INTRODUCING " & Settings.AppName & "</b><br>")
     sw.WriteLine("        </font>")
     sw.WriteLine("")
 
@@ -517,7 +517,7 @@ Module UserManual
     ' reads A.B.D.
     sw.WriteLine("          <i>(current version " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Revision & ")</i><br>")
     sw.WriteLine("          &nbsp;<br>")
-    sw.WriteLine("          " & AppDescription & "<br>")
+    sw.WriteLine("          " & Settings.AppDescription & "<br>")
     sw.WriteLine("          &nbsp;<br>")
     sw.WriteLine("        </font>")
 
@@ -532,7 +532,7 @@ Module UserManual
     sw.WriteLine("<center>")
     ' The picture is looked up next to the page, under the application name followed by
     ' "shadow.gif".
-    sw.WriteLine("<img src=""" & AppName & "shadow.gif" & """><br>")
+    sw.WriteLine("<img src=""" & Settings.AppName & "shadow.gif" & """><br>")
     sw.WriteLine("</center>")
 
     sw.Close()
@@ -571,7 +571,7 @@ Module UserManual
     sw.WriteLine("        </font>")
     sw.WriteLine("        <font face=""Verdana"" color=""#000000"" size = """ & BaseFontSizeTesto & """>")
     sw.WriteLine("          &nbsp;<br>")
-    sw.WriteLine("          This section groups all tools of " & AppName & " appliction embedded in Actions Tree.")
+    sw.WriteLine("          This section groups all tools of " & Settings.AppName & " appliction embedded in Actions Tree.")
     sw.WriteLine("        </font>")
     sw.WriteLine("      </a>")
     sw.WriteLine("    </TD>")
@@ -932,7 +932,7 @@ Module UserManual
     sw.WriteLine("")
     sw.WriteLine("<a href=""HelpGeoVIS.htm#IntroducingGeoVIS"" target=""textdoc"">")
     sw.WriteLine("<font face=""Verdana"" size = ""1"" color=""#003366"">")
-    sw.WriteLine("<b>" & AppName & "</b><br>")
+    sw.WriteLine("<b>" & Settings.AppName & "</b><br>")
     sw.WriteLine("</font>")
     sw.WriteLine("</a>")
     sw.WriteLine("")
@@ -1248,7 +1248,7 @@ Module UserManual
     ' default text has the form "year, day month".
     Dim ci As New Globalization.CultureInfo("en-US")
 
-    Dim Oggi As String = Year(Now) & ", " & Day(Now) & " " & ci.DateTimeFormat.GetMonthName(Month(Now))
+    Dim Oggi As String = Year(Now) & ", " & DateAndTime.Day(Now) & " " & ci.DateTimeFormat.GetMonthName(Month(Now))
 
     ' If the input box is cancelled it returns an empty string, and the date part of the heading
     ' is left empty.

@@ -10,18 +10,18 @@ Imports System.Windows.Forms
 ''' Viewer
 ''' </summary>
 Public Class Viewer
-    Implements IEnumerable(Of KeyValuePair(Of String, Theme))
+    Implements IEnumerable(Of KeyValuePair(Of String, ViewerTheme))
 
 #Region "Viewer properties"
 
     'events
-    Protected Friend Event PropertyChanged(ByVal view As Viewer, ByVal propertyValue As ViewProperties, ByVal objectType As ViewObjectsVisibilityType, ByVal theme As Theme)
-    Protected Friend Event ThemeRenamed(ByVal theme As Theme, ByVal oldName As String, ByVal newName As String)
-    Protected Friend Event ThemeNew(ByVal theme As Theme)
-    Protected Friend Event ThemeDelete(ByVal theme As Theme)
+    Protected Friend Event PropertyChanged(ByVal view As Viewer, ByVal propertyValue As ViewProperties, ByVal objectType As ViewObjectsVisibilityType, ByVal theme As ViewerTheme)
+    Protected Friend Event ThemeRenamed(ByVal theme As ViewerTheme, ByVal oldName As String, ByVal newName As String)
+    Protected Friend Event ThemeNew(ByVal theme As ViewerTheme)
+    Protected Friend Event ThemeDelete(ByVal theme As ViewerTheme)
     Protected Friend Event ThemesListChanged(ByVal themes As Themes)
-    Protected Friend Event FeatureAdded(ByVal objectType As ViewObjectsVisibilityType, ByVal theme As Theme, ByVal index As Integer, ByVal featuresCount As Integer, ByVal featureID As Integer)
-    Protected Friend Event FeatureDeleted(ByVal objectType As ViewObjectsVisibilityType, ByVal theme As Theme, ByVal deletionMode As ViewObjectsDeletionMode, ByVal featuresCount As Integer, ByVal featureID As Integer)
+    Protected Friend Event FeatureAdded(ByVal objectType As ViewObjectsVisibilityType, ByVal theme As ViewerTheme, ByVal index As Integer, ByVal featuresCount As Integer, ByVal featureID As Integer)
+    Protected Friend Event FeatureDeleted(ByVal objectType As ViewObjectsVisibilityType, ByVal theme As ViewerTheme, ByVal deletionMode As ViewObjectsDeletionMode, ByVal featuresCount As Integer, ByVal featureID As Integer)
 
 
     Public Property ImageCombineRgbThemesParams() As String
@@ -52,7 +52,7 @@ Public Class Viewer
     Private Sub ResetObjectsCount()
 
         ' Zeroes all eight feature counters of each theme. Visibility flags are left as they are.
-        For Each theme As KeyValuePair(Of String, Theme) In m_themes
+        For Each theme As KeyValuePair(Of String, ViewerTheme) In m_themes
             theme.Value.InternalObjects.ArcsCount = 0
             theme.Value.InternalObjects.PointsCount = 0
             theme.Value.InternalObjects.PolygonsCount = 0
@@ -241,8 +241,8 @@ Public Class Viewer
             'sharc
             Utility.ShArcRedrawSetValue(m_sharc, False)
 
-            For Each th As KeyValuePair(Of String, Theme) In Me.Themes
-                Dim tls As Theme = th.Value
+            For Each th As KeyValuePair(Of String, ViewerTheme) In Me.Themes
+                Dim tls As ViewerTheme = th.Value
                 If tls IsNot Nothing Then
                     tls.ShArcArcsVisible = tls.InternalObjects.ArcsVisible
                     tls.ShArcPointsVisible = tls.InternalObjects.PointsVisible
@@ -590,8 +590,8 @@ Public Class Viewer
         m_themes.FromShArc(m_sharc)
 
         'copy all themes objects count to internal count
-        For Each item As KeyValuePair(Of String, Theme) In m_themes
-            Dim theme As Theme = item.Value
+        For Each item As KeyValuePair(Of String, ViewerTheme) In m_themes
+            Dim theme As ViewerTheme = item.Value
 
             ' The name is filled only while empty, so the first current theme wins.
             If (m_activeThemeName.Length = 0) And (theme.IsCurrent) Then m_activeThemeName = theme.Name
@@ -603,7 +603,7 @@ Public Class Viewer
     End Sub
 
 
-    Private Sub theme_ObjectVisibilityChanged(ByVal theme As Theme, ByVal objectType As ViewObjectsVisibilityType)
+    Private Sub theme_ObjectVisibilityChanged(ByVal theme As ViewerTheme, ByVal objectType As ViewObjectsVisibilityType)
         RaiseEvent PropertyChanged(Me, ViewProperties.ObjectsVisibility, objectType, theme)
     End Sub
 
@@ -625,9 +625,9 @@ Public Class Viewer
     End Property
 
 
-    Default Public ReadOnly Property Item(ByVal themeName As String) As Theme
+    Default Public ReadOnly Property Item(ByVal themeName As String) As ViewerTheme
         Get
-            Dim t As Theme = Nothing
+            Dim t As ViewerTheme = Nothing
             ' Any failure of the lookup gives Nothing instead of an exception.
             Try
                 t = m_themes.Item(themeName)
@@ -649,7 +649,7 @@ Public Class Viewer
     End Function
 
 
-    Public ReadOnly Property Themes() As IDictionary(Of String, Theme)
+    Public ReadOnly Property Themes() As IDictionary(Of String, ViewerTheme)
         Get
             Return m_themes
         End Get
@@ -660,7 +660,7 @@ Public Class Viewer
     '
     ' Returns generic IEnumerator(Of line) type
     '
-    Public Function GetGenericEnumerator() As IEnumerator(Of KeyValuePair(Of String, Theme)) Implements IEnumerable(Of KeyValuePair(Of String, Theme)).GetEnumerator
+    Public Function GetGenericEnumerator() As IEnumerator(Of KeyValuePair(Of String, ViewerTheme)) Implements IEnumerable(Of KeyValuePair(Of String, ViewerTheme)).GetEnumerator
         Return m_themes.GetEnumerator()
     End Function
 
@@ -683,7 +683,7 @@ Public Class Viewer
         If msg.IsValid AndAlso msg.Name.Equals("activex_connector_fire_event", StringComparison.InvariantCultureIgnoreCase) Then
             Dim evnt As New EventParser(msg.ArgumentsPart)
             If evnt.IsValid Then
-                Dim theme As Theme
+                Dim theme As ViewerTheme
                 Dim themeName, newThemeName, oldThemeName As String
                 Dim ObjectsCount, indexCursor, indexCaret As Integer
                 Dim ObjType As ViewObjectsVisibilityType
@@ -702,7 +702,7 @@ Public Class Viewer
                         refreshThemes()
 
                     Case EventsID.ThemeNew
-                        theme = New Theme(m_sharc, evnt.Arguments(0))
+                        theme = New ViewerTheme(m_sharc, evnt.Arguments(0))
                         AddHandler theme.InternalObjects.ObjectVisibilityChanged, AddressOf theme_ObjectVisibilityChanged
                         m_themes.Add(theme.Name, theme)
                         RaiseEvent ThemeNew(theme)
@@ -726,7 +726,7 @@ Public Class Viewer
                             m_themes.Remove(theme.Name)
                             ' A rename replaces the Theme object. Only the four visibility flags
                             ' move over, and listeners get the new object.
-                            Dim newTheme As New Theme(m_sharc, newThemeName)
+                            Dim newTheme As New ViewerTheme(m_sharc, newThemeName)
 
                             With newTheme.InternalObjects
                                 .ArcsVisible = theme.InternalObjects.ArcsVisible

@@ -13,7 +13,7 @@ Public Class appAbout
 
     Private Sub appAbout_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Undoes the GOOGLE_SET_OWNER sent in Load, using the same window handle.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
@@ -24,7 +24,7 @@ Public Class appAbout
     End Sub
 
     Private Sub appAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
         Me.Icon = Settings.AppIcon
 
         Versione.Text = "Version " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Revision

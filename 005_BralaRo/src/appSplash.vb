@@ -6,13 +6,13 @@ Public Class appSplash
     Private Sub appSplash_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Pairs with GOOGLE_SET_OWNER in Load, sent with the same window handle, so the viewer
         ' stops treating this form as its owner.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
     Private Sub appSplash_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim PathTnxedit As String
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
         lblMessage.Text = String.Empty
         Versione.Text = "Version " & CStr(My.Application.Info.Version.Major) & "." & _
             CStr(My.Application.Info.Version.Minor) & "." & _

@@ -50,7 +50,7 @@ Public Class fraLoadRaster
                 If Me.lbInfo.Tag <> String.Empty Then
                     Me.lbInfo.Text = Me.lbInfo.Text & vbCr & "--------------------------------------------------------------------"
                     ' lbInfo.Tag holds the key of the loaded theme in GeneralThemes.
-                    Dim currentTheme As Theme = DichiarazioniGeoVIS.Settings.GeneralThemes.Item(Me.lbInfo.Tag)
+                    Dim currentTheme As ThemesPRO.Theme = DichiarazioniGeoVIS.Settings.GeneralThemes.Item(Me.lbInfo.Tag)
                     If currentTheme.Portion <> String.Empty Then
                         Dim portionStrings() As String = Split(currentTheme.Portion, " ")
                         Me.lbInfo.Text = Me.lbInfo.Text & vbCr & My.Resources.Resources.InfoPortionLoadedInfo & " : " & vbCr

@@ -2,12 +2,12 @@ Public Class fraSettings
 
     Private Sub fraSettings_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' Undoes the GOOGLE_SET_OWNER sent in Load, using the same window handle.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         Call MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
     Private Sub fraSettings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
         Icon = BralaRo.GeoVIS.DichiarazioniGeoVIS.Settings.AppIcon
         Tag = String.Empty
         ' OK is re-checked only when a date selection changes.

@@ -5,13 +5,13 @@ Partial Public Class genCodePolByPol
 	Public FieldsCollection As Collection
 
 	Private Sub genCodePolByPol_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-		MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Handle)
+		MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Handle.ToString)
 		MainForm.ShArcMultiViewerMain.Refresh()
 	End Sub
 
 	Private Sub genCodePolByPol_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		' The owner set here for this window handle is reset in FormClosed.
-		MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+		MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
 
 		Me.Icon = Settings.AppIcon
 

@@ -39,7 +39,7 @@ Public Class genEditTxt
 
     Private Sub genEditTxt_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Undoes the owner set in Load, using the same window handle.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
@@ -62,7 +62,7 @@ Public Class genEditTxt
     End Sub
 
     Private Sub genEditTxt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
         Me.Icon = Settings.AppIcon
         Save.Text = My.Resources.ToolEditTxtSave
         Reset.Text = My.Resources.ToolEditTxtReload

@@ -3,12 +3,12 @@ Imports System.Windows.Forms
 Public Class genFixTopology
 
     Private Sub genFixTopology_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
     Private Sub genFixTopology_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
         Me.Text = My.Resources.ToolTopologyFix
         butOpen.Text = My.Resources.ButtonOK
         butCancel.Text = My.Resources.ButtonCancel

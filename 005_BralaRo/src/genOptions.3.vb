@@ -422,13 +422,13 @@ Partial Public Class genOptions
                 MainForm.ShArcMultiViewerMain(3).IsLinked = True
                 ' "Center" links the viewers on the same centre only. Any other value links them
                 ' with the same cell size.
-                MainForm.ShArcMultiViewerMain.ViewersRefreshBehavior = ObteRia.ViewsRefreshBehavior.SameCenter
+                MainForm.ShArcMultiViewerMain.ViewersRefreshBehavior = GeoVIS.ViewsRefreshBehavior.SameCenter
             Else
                 MainForm.ShArcMultiViewerMain(0).IsLinked = True
                 MainForm.ShArcMultiViewerMain(1).IsLinked = True
                 MainForm.ShArcMultiViewerMain(2).IsLinked = True
                 MainForm.ShArcMultiViewerMain(3).IsLinked = True
-                MainForm.ShArcMultiViewerMain.ViewersRefreshBehavior = ObteRia.ViewsRefreshBehavior.SameCellsize
+                MainForm.ShArcMultiViewerMain.ViewersRefreshBehavior = GeoVIS.ViewsRefreshBehavior.SameCellsize
             End If
 
 

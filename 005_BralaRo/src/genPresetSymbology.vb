@@ -4,7 +4,6 @@ Imports QUARELIO.AudioUtilities
 Imports BralaRo.GeoVIS
 Imports BralaRo.GeoVIS.DichiarazioniGeoVIS
 Imports BralaRo.VELMELIN
-Imports Settings = BralaRo.GeoVIS.DichiarazioniGeoVIS.Settings
 
 ''' <summary>
 ''' Dialog for the active layer's base and overlay symbology presets. The presets are .sho files in

@@ -7,7 +7,7 @@ Public Class genSelectAttribute
     Friend CanClose As Boolean
     '================================================================================================
     Private Sub genSelectAttribute_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
@@ -16,7 +16,7 @@ Public Class genSelectAttribute
     End Sub
 
     Private Sub genSelectTheme_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
 
         Me.Icon = BralaRo.GeoVIS.DichiarazioniGeoVIS.Settings.AppIcon
 

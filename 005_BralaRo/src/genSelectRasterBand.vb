@@ -1,7 +1,7 @@
 Public Class genSelectRasterBand
 
     Private Sub genSelectRasterBand_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
@@ -15,7 +15,7 @@ Public Class genSelectRasterBand
 
     Private Sub genSelectRasterBand_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The handle registered here is reset again in FormClosed.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
 
         'icona comune a tutte le finestre di GeoVis
         Me.Icon = BralaRo.GeoVIS.DichiarazioniGeoVIS.Settings.AppIcon

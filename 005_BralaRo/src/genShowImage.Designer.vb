@@ -157,7 +157,7 @@ Partial Class genShowImage
         Me.AxImageViewer1.Enabled = True
         Me.AxImageViewer1.Location = New System.Drawing.Point(0, 28)
         Me.AxImageViewer1.Name = "AxImageViewer1"
-        Me.AxImageViewer1.OcxState = CType(resources.GetObject("AxImageViewer1.OcxState"), System.Windows.Forms.AxHost.State)
+        Me.AxImageViewer1.OcxState = resources.GetObject("AxImageViewer1.OcxState")
         Me.AxImageViewer1.Size = New System.Drawing.Size(650, 467)
         Me.AxImageViewer1.TabIndex = 1
         '

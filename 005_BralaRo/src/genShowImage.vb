@@ -17,7 +17,7 @@ Public Class genShowImage
         ' redraws without the selection.
         MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Theme.CurTheme & "| POLYGON")
         'start---my part
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         'end---my part
         MainForm.ShArcMultiViewerMain.Refresh()
 
@@ -29,7 +29,7 @@ Public Class genShowImage
         Handles MyBase.Load
 
         ' The owner is registered by window handle, so FormClosed must send the same handle back.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
 
         Me.Text = String.Empty
         Me.btSave.ToolTipText = My.Resources.ButtonSaveAs

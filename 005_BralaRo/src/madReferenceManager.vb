@@ -6,14 +6,14 @@ Public Class madReferenceManager
     Private Sub madReferenceManager_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' Sends the matching GOOGLE_RESET_OWNER for the handle registered on load, then redraws
         ' the viewer.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
     Private Sub genSelectTheme_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Registers this form's handle as owner; FormClosed sends the matching reset with the same
         ' handle.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
 
         Me.Icon = Settings.AppIcon
         Me.Text = My.Resources.ToolMadCatReferenceManager

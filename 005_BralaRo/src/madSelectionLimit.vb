@@ -6,7 +6,7 @@ Public Class madSelectionLimit
 
     Private Sub madSelectionLimit_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Pairs with GOOGLE_SET_OWNER in Load for this same handle.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
@@ -19,7 +19,7 @@ Public Class madSelectionLimit
     End Sub
 
     Private Sub madSelectionLimit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
         Icon = DichiarazioniGeoVIS.Settings.AppIcon
         Text = My.Resources.Resources.InfoBoundSelection
         lblSelectionString.Text = My.Resources.Resources.ToolBoundSelectionString

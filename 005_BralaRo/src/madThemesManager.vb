@@ -41,7 +41,7 @@ Public Class madThemesManager
     ''' True it also relabels the form and the view buttons for the current split mode and checks
     ''' the button for CurViewIndex.
     ''' </summary>
-    Public Sub ResetInterfaccia(ByVal CurViewIndex As Integer, ByVal ResetButtonAndText As Boolean)
+    Public Sub ResetInterfaccia(ByVal CurViewIndex As Integer, Optional ByVal ResetButtonAndText As Boolean = True)
         Dim i, nt As Integer  'Contatore di temi
         Dim num_items As Integer  'Numero di elementi presenti in Temi e RGB
         Dim Nome, Dettagli, infoPath As String  'Nome/Descrizione dettagliata/Percorso

@@ -27,7 +27,7 @@ Public Class velmelinChangeSettings
     ''' This pairs with GOOGLE_SET_OWNER in Load and uses the same window handle.
     ''' </summary>
     Private Sub velmelinChangeSettings_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Me.Handle.ToString)
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
@@ -57,7 +57,7 @@ Public Class velmelinChangeSettings
     End Sub
 
     Private Sub velmelinChangeSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
 
         Me.Text = My.Resources.ToolVelmelinChangePolygonsSettings
         chk1.Text = My.Resources.ButtonActivate
@@ -108,29 +108,29 @@ Public Class velmelinChangeSettings
         lblVelmelinMultiple.Text = My.Resources.InfoLegendVelmelinMultiple
 
         'Caricamento date di classe
-        If IsDate(VELMELIN.LCCSdate(0)) And VELMELIN.LCCSdate(0) >= dtp1.MinDate And VELMELIN.LCCSdate(0) <= dtp1.MaxDate Then
+        If IsDate(Pro.VELMELIN.LCCSdate(0)) And Pro.VELMELIN.LCCSdate(0) >= dtp1.MinDate And Pro.VELMELIN.LCCSdate(0) <= dtp1.MaxDate Then
             ' The MinDate/MaxDate check is needed because assigning Value outside that range
             ' throws ArgumentOutOfRangeException. A date cleared to Nothing by btApply_Click fails
             ' this test and reloads as unset.
-            dtp1.Value = VELMELIN.LCCSdate(0)
+            dtp1.Value = Pro.VELMELIN.LCCSdate(0)
             chkDate1.Checked = True
         Else
             dtp1.Visible = False
         End If
-        If IsDate(VELMELIN.LCCSdate(1)) And VELMELIN.LCCSdate(1) >= dtp2.MinDate And VELMELIN.LCCSdate(1) <= dtp2.MaxDate Then
-            dtp2.Value = VELMELIN.LCCSdate(1)
+        If IsDate(Pro.VELMELIN.LCCSdate(1)) And Pro.VELMELIN.LCCSdate(1) >= dtp2.MinDate And Pro.VELMELIN.LCCSdate(1) <= dtp2.MaxDate Then
+            dtp2.Value = Pro.VELMELIN.LCCSdate(1)
             chkDate2.Checked = True
         Else
             dtp2.Visible = False
         End If
-        If IsDate(VELMELIN.LCCSdate(2)) And VELMELIN.LCCSdate(2) >= dtp3.MinDate And VELMELIN.LCCSdate(2) <= dtp3.MaxDate Then
-            dtp3.Value = VELMELIN.LCCSdate(2)
+        If IsDate(Pro.VELMELIN.LCCSdate(2)) And Pro.VELMELIN.LCCSdate(2) >= dtp3.MinDate And Pro.VELMELIN.LCCSdate(2) <= dtp3.MaxDate Then
+            dtp3.Value = Pro.VELMELIN.LCCSdate(2)
             chkDate3.Checked = True
         Else
             dtp3.Visible = False
         End If
-        If IsDate(VELMELIN.LCCSdate(3)) And VELMELIN.LCCSdate(3) >= dtp4.MinDate And VELMELIN.LCCSdate(3) <= dtp4.MaxDate Then
-            dtp4.Value = VELMELIN.LCCSdate(3)
+        If IsDate(Pro.VELMELIN.LCCSdate(3)) And Pro.VELMELIN.LCCSdate(3) >= dtp4.MinDate And Pro.VELMELIN.LCCSdate(3) <= dtp4.MaxDate Then
+            dtp4.Value = Pro.VELMELIN.LCCSdate(3)
             chkDate4.Checked = True
         Else
             dtp4.Visible = False
@@ -197,44 +197,44 @@ Public Class velmelinChangeSettings
 
         ' The first checked box wins. The check handlers keep at most one checked.
         If chk1.Checked Then
-            VELMELIN.SetIndexActive(0)
+            Pro.VELMELIN.SetIndexActive(0)
             IsSetActiveState = True
         ElseIf chk2.Checked Then
-            VELMELIN.SetIndexActive(1)
+            Pro.VELMELIN.SetIndexActive(1)
             IsSetActiveState = True
         ElseIf chk3.Checked Then
-            VELMELIN.SetIndexActive(2)
+            Pro.VELMELIN.SetIndexActive(2)
             IsSetActiveState = True
         ElseIf chk4.Checked Then
-            VELMELIN.SetIndexActive(3)
+            Pro.VELMELIN.SetIndexActive(3)
             IsSetActiveState = True
         Else
-            VELMELIN.SetIndexActive(-1)
+            Pro.VELMELIN.SetIndexActive(-1)
         End If
-        ' No activate box is checked, so the loop makes each set that VELMELIN.IsSet reports active in
+        ' No activate box is checked, so the loop makes each set that Pro.VELMELIN.IsSet reports active in
         ' turn. It does not stop early, so the highest-numbered such set wins. For example, if
         ' sets 1 and 3 are set, set 3 becomes active.
         If IsSetActiveState = False Then
             For i = 0 To 3
-                If VELMELIN.IsSet(i) Then VELMELIN.SetIndexActive(i) : IsSetActiveState = True
+                If Pro.VELMELIN.IsSet(i) Then Pro.VELMELIN.SetIndexActive(i) : IsSetActiveState = True
             Next
         End If
         ' With no set at all, set 0 gets "<default>" and becomes active.
         If IsSetActiveState = False Then
-            VELMELIN.EditSettings(0, "<default>")
-            VELMELIN.SetIndexActive(0)
+            Pro.VELMELIN.EditSettings(0, "<default>")
+            Pro.VELMELIN.SetIndexActive(0)
         End If
 
         If ref1.Checked Then
-            VELMELIN.SetIndexReference(0)
+            Pro.VELMELIN.SetIndexReference(0)
         ElseIf ref2.Checked Then
-            VELMELIN.SetIndexReference(1)
+            Pro.VELMELIN.SetIndexReference(1)
         ElseIf ref3.Checked Then
-            VELMELIN.SetIndexReference(2)
+            Pro.VELMELIN.SetIndexReference(2)
         ElseIf ref4.Checked Then
-            VELMELIN.SetIndexReference(3)
+            Pro.VELMELIN.SetIndexReference(3)
         Else
-            VELMELIN.SetIndexReference(-1)
+            Pro.VELMELIN.SetIndexReference(-1)
         End If
 
         ' Each setting is four combo texts joined by single spaces in the order code, user, perc,
@@ -244,33 +244,33 @@ Public Class velmelinChangeSettings
         NewSettings(1) = cmbCode2.Text & " " & cmbUser2.Text & " " & cmbPerc2.Text & " " & cmbDiam2.Text
         NewSettings(2) = cmbCode3.Text & " " & cmbUser3.Text & " " & cmbPerc3.Text & " " & cmbDiam3.Text
         NewSettings(3) = cmbCode4.Text & " " & cmbUser4.Text & " " & cmbPerc4.Text & " " & cmbDiam4.Text
-        VELMELIN.EditSettings(NewSettings, -1, -1)
+        Pro.VELMELIN.EditSettings(NewSettings, -1, -1)
 
         ' A date is stored only when its box is checked and enabled, and it is enabled only for a
         ' complete set. Otherwise the date for that set is cleared to Nothing.
         If chkDate1.Checked And chkDate1.Enabled = True Then
-            VELMELIN.LCCSdate(0) = dtp1.Value
+            Pro.VELMELIN.LCCSdate(0) = dtp1.Value
         Else
-            VELMELIN.LCCSdate(0) = Nothing
+            Pro.VELMELIN.LCCSdate(0) = Nothing
         End If
         If chkDate2.Checked And chkDate2.Enabled = True Then
-            VELMELIN.LCCSdate(1) = dtp2.Value
+            Pro.VELMELIN.LCCSdate(1) = dtp2.Value
         Else
-            VELMELIN.LCCSdate(1) = Nothing
+            Pro.VELMELIN.LCCSdate(1) = Nothing
         End If
         If chkDate3.Checked And chkDate3.Enabled = True Then
-            VELMELIN.LCCSdate(2) = dtp3.Value
+            Pro.VELMELIN.LCCSdate(2) = dtp3.Value
         Else
-            VELMELIN.LCCSdate(2) = Nothing
+            Pro.VELMELIN.LCCSdate(2) = Nothing
         End If
         If chkDate4.Checked And chkDate4.Enabled = True Then
-            VELMELIN.LCCSdate(3) = dtp4.Value
+            Pro.VELMELIN.LCCSdate(3) = dtp4.Value
         Else
-            VELMELIN.LCCSdate(3) = Nothing
+            Pro.VELMELIN.LCCSdate(3) = Nothing
         End If
 
         With MainForm
-            VELMELIN.ApplySettings(.ShArcMF, Theme.CurTheme, "", "")
+            Pro.VELMELIN.ApplySettings(.ShArcMF, Theme.CurTheme, "", "")
         End With
 
         If chkStandardSingle.Checked Then
@@ -282,7 +282,7 @@ Public Class velmelinChangeSettings
         End If
 
         ' These enable states stay only until ResetInterfacciaLCCSsettings runs again, because it
-        ' sets them from VELMELIN.IsLoaded.
+        ' sets them from Pro.VELMELIN.IsLoaded.
         If IsMultipleEnable() Then
             chkVelmelinMultiple.Enabled = True
             lblVelmelinMultiple.Enabled = True
@@ -300,7 +300,7 @@ Public Class velmelinChangeSettings
 
         ' In split views, set n drives viewer pane n-1. Horizontal split uses panes 0 and 1 and
         ' vertical split uses panes 0 and 2, as the messages say. SingleView changes nothing.
-        Dim ind As Integer = VELMELIN.GetIndexActive()
+        Dim ind As Integer = Pro.VELMELIN.GetIndexActive()
         Select Case MainForm.ShArcMultiViewerMain.ViewMode
             Case MultiViewerMode.SingleView
             Case MultiViewerMode.SplitHorizontal
@@ -365,14 +365,14 @@ Public Class velmelinChangeSettings
     Public Sub ReloadCurrentLCCSsettings()
         StatusChecking = True
         chk1.Checked = False : chk2.Checked = False : chk3.Checked = False : chk4.Checked = False
-        Select Case VELMELIN.GetIndexActive()
+        Select Case Pro.VELMELIN.GetIndexActive()
             Case 0 : chk1.Checked = True
             Case 1 : chk2.Checked = True
             Case 2 : chk3.Checked = True
             Case 3 : chk4.Checked = True
         End Select
         ref1.Checked = False : ref2.Checked = False : ref3.Checked = False : ref4.Checked = False
-        Select Case VELMELIN.GetIndexReference()
+        Select Case Pro.VELMELIN.GetIndexReference()
             Case 0 : ref1.Checked = True
             Case 1 : ref2.Checked = True
             Case 2 : ref3.Checked = True
@@ -496,22 +496,22 @@ Public Class velmelinChangeSettings
                 ' theme's own spelling. Assigning Text that matches an item selects it, which
                 ' raises ManageInterfaccia. A code name hidden by the mask still becomes the Text,
                 ' but SelectedIndex stays -1, so that set counts as incomplete.
-                If LCase(.ToString) = LCase(VELMELIN.GetCode(0)) Then cmbCode1.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetUser(0)) Then cmbUser1.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetPerc(0)) Then cmbPerc1.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetDiam(0)) Then cmbDiam1.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetCode(1)) Then cmbCode2.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetUser(1)) Then cmbUser2.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetPerc(1)) Then cmbPerc2.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetDiam(1)) Then cmbDiam2.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetCode(2)) Then cmbCode3.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetUser(2)) Then cmbUser3.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetPerc(2)) Then cmbPerc3.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetDiam(2)) Then cmbDiam3.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetCode(3)) Then cmbCode4.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetUser(3)) Then cmbUser4.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetPerc(3)) Then cmbPerc4.Text = .ToString
-                If LCase(.ToString) = LCase(VELMELIN.GetDiam(3)) Then cmbDiam4.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetCode(0)) Then cmbCode1.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetUser(0)) Then cmbUser1.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetPerc(0)) Then cmbPerc1.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetDiam(0)) Then cmbDiam1.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetCode(1)) Then cmbCode2.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetUser(1)) Then cmbUser2.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetPerc(1)) Then cmbPerc2.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetDiam(1)) Then cmbDiam2.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetCode(2)) Then cmbCode3.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetUser(2)) Then cmbUser3.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetPerc(2)) Then cmbPerc3.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetDiam(2)) Then cmbDiam3.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetCode(3)) Then cmbCode4.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetUser(3)) Then cmbUser4.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetPerc(3)) Then cmbPerc4.Text = .ToString
+                If LCase(.ToString) = LCase(Pro.VELMELIN.GetDiam(3)) Then cmbDiam4.Text = .ToString
             End With
         Next
 
@@ -547,7 +547,7 @@ Public Class velmelinChangeSettings
         grRef3.Visible = True
         grRef4.Visible = True
 
-        If VELMELIN.IsLoaded(False) = False Then
+        If Pro.VELMELIN.IsLoaded(False) = False Then
             chkVelmelinSingle.Enabled = False
             lblVelmelinSingle.Enabled = False
             chkVelmelinMultiple.Enabled = False
@@ -601,9 +601,9 @@ Public Class velmelinChangeSettings
                     Else
                         ' Sibling combos are overwritten only when a match is found, so manual
                         ' choices stay when nothing matches.
-                        TXTtemp = VELMELIN.FindUserlabelAttribute(cmbCode1.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbUser1.Text = TXTtemp
-                        TXTtemp = VELMELIN.FindPercAttribute(cmbCode1.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbPerc1.Text = TXTtemp
-                        TXTtemp = VELMELIN.FindDiamAttribute(cmbCode1.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbDiam1.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindUserlabelAttribute(cmbCode1.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbUser1.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindPercAttribute(cmbCode1.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbPerc1.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindDiamAttribute(cmbCode1.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbDiam1.Text = TXTtemp
                     End If
                 Case "cmbCode2"
                     If cmbCode2.Text = My.Resources.InfoNone Then
@@ -614,9 +614,9 @@ Public Class velmelinChangeSettings
                         chk2.Checked = False : ref2.Checked = False
                         StatusChecking = False
                     Else
-                        TXTtemp = VELMELIN.FindUserlabelAttribute(cmbCode2.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbUser2.Text = TXTtemp
-                        TXTtemp = VELMELIN.FindPercAttribute(cmbCode2.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbPerc2.Text = TXTtemp
-                        TXTtemp = VELMELIN.FindDiamAttribute(cmbCode2.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbDiam2.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindUserlabelAttribute(cmbCode2.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbUser2.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindPercAttribute(cmbCode2.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbPerc2.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindDiamAttribute(cmbCode2.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbDiam2.Text = TXTtemp
                     End If
                 Case "cmbCode3"
                     If cmbCode3.Text = My.Resources.InfoNone Then
@@ -627,9 +627,9 @@ Public Class velmelinChangeSettings
                         chk3.Checked = False : ref3.Checked = False
                         StatusChecking = False
                     Else
-                        TXTtemp = VELMELIN.FindUserlabelAttribute(cmbCode3.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbUser3.Text = TXTtemp
-                        TXTtemp = VELMELIN.FindPercAttribute(cmbCode3.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbPerc3.Text = TXTtemp
-                        TXTtemp = VELMELIN.FindDiamAttribute(cmbCode3.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbDiam3.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindUserlabelAttribute(cmbCode3.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbUser3.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindPercAttribute(cmbCode3.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbPerc3.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindDiamAttribute(cmbCode3.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbDiam3.Text = TXTtemp
                     End If
                 Case "cmbCode4"
                     If cmbCode4.Text = My.Resources.InfoNone Then
@@ -640,9 +640,9 @@ Public Class velmelinChangeSettings
                         chk4.Checked = False : ref4.Checked = False
                         StatusChecking = False
                     Else
-                        TXTtemp = VELMELIN.FindUserlabelAttribute(cmbCode4.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbUser4.Text = TXTtemp
-                        TXTtemp = VELMELIN.FindPercAttribute(cmbCode4.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbPerc4.Text = TXTtemp
-                        TXTtemp = VELMELIN.FindDiamAttribute(cmbCode4.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbDiam4.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindUserlabelAttribute(cmbCode4.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbUser4.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindPercAttribute(cmbCode4.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbPerc4.Text = TXTtemp
+                        TXTtemp = Pro.VELMELIN.FindDiamAttribute(cmbCode4.Text, AttributeNames) : If TXTtemp <> String.Empty Then cmbDiam4.Text = TXTtemp
                     End If
             End Select
         End If

@@ -10,13 +10,28 @@ Public Class LCCSsettings
 
     Public Enum LCCSversionType
         Undefined = -1
+        VELMELIN1 = 0
         VELMELIN2 = 1
         VELMELIN2userdefined = 2
         VELMELIN3 = 3
+        NotLoaded = Undefined
+        NotSet = Undefined
+        Version2Code = VELMELIN2
+        Version2Classifiers = VELMELIN2userdefined
+        VELMELIN2minus = VELMELIN2userdefined
+        Version3 = VELMELIN3
+        TNLCCSV30 = VELMELIN3
     End Enum
     Public Enum LCCSsettingType
         LCCSactive = 1
         LCCSreference = 2
+        Code = LCCSactive
+        Use = LCCSactive
+        Modifiers = LCCSactive
+        RealDominant = LCCSactive
+        ShowCodeLabels = LCCSactive
+        LCCSsettingPerc = LCCSactive
+        IsLcamCollection = LCCSactive
     End Enum
 
     ''' <summary>

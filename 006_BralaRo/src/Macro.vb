@@ -74,7 +74,7 @@ Public Class Macro
         Dim gbEditor As New genEditMacro
 
         'Set the Owner of the window
-        tShArc.TNLexecute("GOOGLE_SET_OWNER " & gbEditor.Handle)
+        tShArc.TNLexecute("GOOGLE_SET_OWNER " & gbEditor.Handle.ToString)
 
         ' Set the Tag of the form with the support directory path
         gbEditor.Tag = SupportDir
@@ -121,7 +121,7 @@ Public Class Macro
         gbEditor.ShowDialog(OwnerForm)
 
         'Remove the Owner of the window
-        tShArc.TNLexecute("GOOGLE_RESET_OWNER " & gbEditor.Handle)
+        tShArc.TNLexecute("GOOGLE_RESET_OWNER " & gbEditor.Handle.ToString)
 
         'Sblocca comandi    
         tShArc.DoCommandID(32854)

@@ -90,7 +90,8 @@ Partial Public Class ThemesPRO
             ''' last. Returns Nothing only when the list is empty or no theme holds that Index. With
             ''' duplicate indices the last match wins.
             ''' </summary>
-            Public Function Item(ByVal Index As Integer) As Theme
+            Default Public ReadOnly Property Item(ByVal Index As Integer) As Theme
+                  Get
                   Item = Nothing
                   If Index < 1 Then Index = 1
                   If Index > tListThemes.Count Then Index = tListThemes.Count
@@ -99,19 +100,22 @@ Partial Public Class ThemesPRO
                               Item = tmpKeyPair.Value
                         End If
                   Next
-            End Function
+                  End Get
+            End Property
 
             ''' <summary>
             ''' The match ignores case and keeps the last hit. Returns Nothing when there is none.
             ''' </summary>
-            Public Function Item(ByVal Name As String) As Theme
+            Default Public ReadOnly Property Item(ByVal Name As String) As Theme
+                  Get
                   Item = Nothing
                   For Each tmpKeyPair As KeyValuePair(Of String, Theme) In tListThemes
                         If tmpKeyPair.Value.InternalName = Name Then
                               Item = tmpKeyPair.Value
                         End If
                   Next
-            End Function
+                  End Get
+            End Property
 
             ''' <summary>
             ''' Same clamping as Item(Index). Returns an empty string when nothing matches.

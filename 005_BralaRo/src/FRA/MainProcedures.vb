@@ -31,23 +31,23 @@ Module MainProcedures
                 ' classification fields are added.
                 If ResetAll Then
                     GeoVIS.Pro.VELMELIN.ResetSettings()
-                    MainForm.ShArcMF.TNLexecute("DROPITEM_ALL |" & LayerMain & "| POLYGON")
-                    MainForm.ShArcMF.TNLexecute("DROPITEM_ALL |" & LayerMain & "| POINT")
-                    MainForm.ShArcMF.TNLexecute("DROPITEM_ALL |" & LayerSamples & "| POLYGON")
-                    MainForm.ShArcMF.TNLexecute("DROPITEM_ALL |" & LayerExtra & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("DROPITEM_ALL |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("DROPITEM_ALL |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POINT")
+                    MainForm.ShArcMF.TNLexecute("DROPITEM_ALL |" & DichiarazioniGeoVIS.Settings.LayerSamples & "| POLYGON")
+                    MainForm.ShArcMF.TNLexecute("DROPITEM_ALL |" & DichiarazioniGeoVIS.Settings.LayerExtra & "| POLYGON")
                 End If
                 ' Fields are added only when CountThemes returns zero or less.
-                If GeneralThemes.CountThemes(False, True, True, False) <= 0 Then
+                If DichiarazioniGeoVIS.Settings.GeneralThemes.CountThemes(False, True, True, False) <= 0 Then
                     If Settings = FRAconfig.LandCover Then
                         ' The code field is text 100 and the others are text 255, the same sizes
                         ' FRAnormalizeAttr enforces.
-                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON FRAC_code C 100 0")
-                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON FRAC_perc C 255 0")
-                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON FRAC_user C 255 0")
+                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POLYGON FRAC_code C 100 0")
+                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POLYGON FRAC_perc C 255 0")
+                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POLYGON FRAC_user C 255 0")
                     Else
-                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON FRAU_code C 100 0")
-                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON FRAU_perc C 255 0")
-                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON FRAU_user C 255 0")
+                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POLYGON FRAU_code C 100 0")
+                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POLYGON FRAU_perc C 255 0")
+                        MainForm.ShArcMF.TNLexecute("ADDITEM |" & DichiarazioniGeoVIS.Settings.LayerMain & "| POLYGON FRAU_user C 255 0")
                     End If
                 End If
 
@@ -71,7 +71,7 @@ Module MainProcedures
         ' position is reused as the attribute index in the THEME_ATTRIBUTE request below.
         If Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower) > 0 Then
 
-            attrInfo = UCase(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE |" & LayerMain & "| POLYGON " & Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower).ToString))
+            attrInfo = UCase(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON " & Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower).ToString))
             attrDef = Split(attrInfo, ",")(1)
             attrSize = Split(attrInfo, ",")(2)
             ' The reply is uppercased and split on commas; field 1 must be "0" and field 2 is the
@@ -79,40 +79,40 @@ Module MainProcedures
             If IsLandCoverOrLandUseCode And (attrDef <> "0" Or attrSize < 100) Then 'LandCover or Landuse Code
                 ' Leftover temporaries from an earlier run are dropped first so that ADDITEM
                 ' creates them fresh.
-                MainForm.ShArcMF.TNLexecute("DROPITEM |" & LayerMain & "| POLYGON £tmpNORM1£")
+                MainForm.ShArcMF.TNLexecute("DROPITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM1£")
                 ' The value goes through a numeric field 4 wide before it becomes text 100, so
                 ' stored codes are rewritten through a number first.
-                MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON £tmpNORM1£ N 4 0")
-                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & LayerMain & "| POLYGON " & Attr & " £tmpNORM1£")
-                MainForm.ShArcMF.TNLexecute("DROPITEM |" & LayerMain & "| POLYGON £tmpNORM2£")
-                MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON £tmpNORM2£ C 100 0")
-                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & LayerMain & "| POLYGON £tmpNORM1£ £tmpNORM2£")
+                MainForm.ShArcMF.TNLexecute("ADDITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM1£ N 4 0")
+                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & Settings.LayerMain & "| POLYGON " & Attr & " £tmpNORM1£")
+                MainForm.ShArcMF.TNLexecute("DROPITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM2£")
+                MainForm.ShArcMF.TNLexecute("ADDITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM2£ C 100 0")
+                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & Settings.LayerMain & "| POLYGON £tmpNORM1£ £tmpNORM2£")
 
                 ' Both temporaries must hold the data before the original is dropped, because
                 ' DROPITEM removes the field together with its values.
-                MainForm.ShArcMF.TNLexecute("DROPITEM |" & LayerMain & "| POLYGON " & Attr)
-                MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON " & UCase(Attr) & " C 100 0")
-                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & LayerMain & "| POLYGON £tmpNORM2£ " & Attr)
-                MainForm.ShArcMF.TNLexecute("DROPITEM |" & LayerMain & "| POLYGON £tmpNORM1£")
-                MainForm.ShArcMF.TNLexecute("DROPITEM |" & LayerMain & "| POLYGON £tmpNORM2£")
+                MainForm.ShArcMF.TNLexecute("DROPITEM |" & Settings.LayerMain & "| POLYGON " & Attr)
+                MainForm.ShArcMF.TNLexecute("ADDITEM |" & Settings.LayerMain & "| POLYGON " & UCase(Attr) & " C 100 0")
+                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & Settings.LayerMain & "| POLYGON £tmpNORM2£ " & Attr)
+                MainForm.ShArcMF.TNLexecute("DROPITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM1£")
+                MainForm.ShArcMF.TNLexecute("DROPITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM2£")
 
             ElseIf Not IsLandCoverOrLandUseCode And (attrDef <> "0" Or attrSize < 255) Then
-                MainForm.ShArcMF.TNLexecute("DROPITEM |" & LayerMain & "| POLYGON £tmpNORM£")
-                MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON £tmpNORM£ C 255 0")
-                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & LayerMain & "| POLYGON " & Attr & " £tmpNORM£")
+                MainForm.ShArcMF.TNLexecute("DROPITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM£")
+                MainForm.ShArcMF.TNLexecute("ADDITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM£ C 255 0")
+                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & Settings.LayerMain & "| POLYGON " & Attr & " £tmpNORM£")
 
-                MainForm.ShArcMF.TNLexecute("DROPITEM |" & LayerMain & "| POLYGON " & Attr)
-                MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON " & Attr & " C 255 0")
-                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & LayerMain & "| POLYGON £tmpNORM£ " & Attr)
-                MainForm.ShArcMF.TNLexecute("DROPITEM |" & LayerMain & "| POLYGON £tmpNORM£")
+                MainForm.ShArcMF.TNLexecute("DROPITEM |" & Settings.LayerMain & "| POLYGON " & Attr)
+                MainForm.ShArcMF.TNLexecute("ADDITEM |" & Settings.LayerMain & "| POLYGON " & Attr & " C 255 0")
+                MainForm.ShArcMF.TNLexecute("THEME_ATTRIBCOPY |" & Settings.LayerMain & "| POLYGON £tmpNORM£ " & Attr)
+                MainForm.ShArcMF.TNLexecute("DROPITEM |" & Settings.LayerMain & "| POLYGON £tmpNORM£")
 
             End If
         Else
             ' A field not found in the list is added empty with the target type and size.
             If IsLandCoverOrLandUseCode Then 'LandCover or Landuse Code
-                MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON " & Attr & " C 100 0")
+                MainForm.ShArcMF.TNLexecute("ADDITEM |" & Settings.LayerMain & "| POLYGON " & Attr & " C 100 0")
             Else
-                MainForm.ShArcMF.TNLexecute("ADDITEM |" & LayerMain & "| POLYGON " & Attr & " C 255 0")
+                MainForm.ShArcMF.TNLexecute("ADDITEM |" & Settings.LayerMain & "| POLYGON " & Attr & " C 255 0")
             End If
         End If
         Return True
@@ -185,7 +185,7 @@ Module MainProcedures
 
         ElseIf UCase(aType) = "EXISTING" Then
             ' This branch reads the attribute names of LayerMain, not aTheme.
-            attrList = Trim(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE_NAMES |" & LayerMain & "| POLYGON"))
+            attrList = Trim(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE_NAMES |" & Settings.LayerMain & "| POLYGON"))
             Dim attributes As String() = Split(Trim(attrList), ",", , CompareMethod.Text)
             For Each attribute In attributes
                 MainForm.StatusMessage.Text = My.Resources.InfoNormalizingAttribute & attribute

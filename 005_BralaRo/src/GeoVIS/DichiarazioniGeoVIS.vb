@@ -58,6 +58,8 @@ Module DichiarazioniGeoVIS
     ExtraLayer = 3
     ReferenceLayer = 4
     Other = 9
+    TAU_Poly = MainLayer
+    TAU_raster = SamplesLayer
   End Enum
 
   Public Enum FeatureType

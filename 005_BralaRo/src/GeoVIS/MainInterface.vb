@@ -9,14 +9,7 @@ Imports BralaRo.GeoVIS.DichiarazioniGeoVIS
 Imports BralaRo.VELMELIN
 Imports BralaRo.VELMELIN.SHOmanagement
 
-Namespace GeoVIS
 Partial Module MainInterface
-
-    ''' <summary>
-    ''' Each entry ties a command name to one menu item or list item. Several entries can share the
-    ''' same command, so one call can update a menu item and a list row together.
-    ''' </summary>
-    Private ToolMenuCheckedColl As Collection
 
     ''' <summary>
     ''' Shows which tool is active. The Tag of the first item matching Cmd selects the mode:
@@ -409,4 +402,3 @@ Partial Module MainInterface
     End Function
 
 End Module
-End Namespace

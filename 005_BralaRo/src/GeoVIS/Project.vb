@@ -239,7 +239,7 @@ Module Project
     ''' <param name="ProjectPath">path del progetto da salvare</param>
     ''' <param name="FlagAskUser">True richiede per l'utente in caso di creazione di un nuovo progetto la path del progetto.</param>
     ''' <returns>True se il salvataggio è avvenuto</returns>
-    Public Function SaveGeoVisProject(ByVal ProjectPath As String, ByVal FlagAskUser As Boolean) As Boolean
+    Public Function SaveGeoVisProject(Optional ByVal ProjectPath As String = "", Optional ByVal FlagAskUser As Boolean = True) As Boolean
         Dim VelmelinPath As String, SourceFile As String
         ' An empty path saves to the current project path.
         If ProjectPath = "" Then ProjectPath = Settings.ProjectPath

@@ -745,7 +745,7 @@ Module Servizio
     'Inputs: parametri delle funzioni.
     'Outputs: Data di riferimento nel tema, in stringa, nel formato italiano D/M/Y 
     '----------------------------------------------------------------
-    Public Function GetRasterDataReference(ByVal RasterThmName As String, ByVal AskUser As Boolean) As String
+    Public Function GetRasterDataReference(ByVal RasterThmName As String, Optional ByVal AskUser As Boolean = False) As String
         Dim dta As String
         dta = RasterThmName
         If dta.Length >= 8 Then

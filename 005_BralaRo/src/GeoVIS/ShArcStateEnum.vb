@@ -46,6 +46,7 @@ Public Enum ShArcStateEnum
     tnZoomWin = 14
     tnZoomPan = 13
     tnZoomRectOut = 192
+    tnZoomRectIn = 194
     tnZoomDynamicPanning = 190
     tnZoomStandard = 12
 

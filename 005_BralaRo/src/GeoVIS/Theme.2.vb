@@ -5,7 +5,7 @@ Namespace GeoVIS
     ''' Wraps one named theme of the editor control. Reads go through TNLrequest and writes through
     ''' TNLexecute, with the theme's name as the first command argument.
     ''' </summary>
-    Public Class Theme
+    Public Class ViewerTheme
         Private m_sharc As AxTNXEDITORLib.AxTNxeditor
         Private m_objects As ObjectsVisibility
         Private m_name As String
@@ -501,9 +501,9 @@ Namespace GeoVIS
     ''' ObjectVisibilityChanged. Nothing is sent to the control.
     ''' </summary>
     Public Class ObjectsVisibility
-        Public Event ObjectVisibilityChanged(ByVal theme As Theme, ByVal objectType As ViewObjectsVisibilityType)
+        Public Event ObjectVisibilityChanged(ByVal theme As ViewerTheme, ByVal objectType As ViewObjectsVisibilityType)
 
-        Private m_theme As Theme
+        Private m_theme As ViewerTheme
         Private m_arcsVisible As Boolean = True
         Private m_pointsVisible As Boolean = True
         Private m_polygonsVisible As Boolean = True
@@ -514,7 +514,7 @@ Namespace GeoVIS
         ''' here. No handler can be attached before the constructor returns, so nothing observes it.
         ''' This costs four requests to the control per theme.
         ''' </summary>
-        Friend Sub New(ByVal theme As Theme)
+        Friend Sub New(ByVal theme As ViewerTheme)
             m_theme = theme
             With m_theme
                 Me.ArcsVisible = .ShArcArcsVisible

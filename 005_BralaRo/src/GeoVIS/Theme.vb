@@ -37,7 +37,7 @@ Module Theme
             ThemeDelete = MainForm.ShArcMultiViewerMain.ThemeDelete(ThmName)
         End If
     End Function
-    Function ThemeMove(ByVal ThmName As String, ByVal MoveUp As Boolean) As Boolean
+    Function ThemeMove(ByVal ThmName As String, Optional ByVal MoveUp As Boolean = True) As Boolean
         ' Only the settings order changes here. Captions and the viewer are not touched.
         ThemeMove = Settings.GeneralThemes.MoveTheme(ThmName, MoveUp)
     End Function
@@ -165,7 +165,7 @@ Module Theme
         HistoryMemo("Loaded shapefile " + FilePath + " (" + ThemeShortName + ")", False)
         ThemeNewReferenceFromFile = ThemeShortName
     End Function
-    Function ThemeNewRaster(ByVal SilentMode As Boolean, Optional ByVal RasterPath As String = "", Optional ByVal RasterShortName As String = "", Optional ByVal DateReference As String = "", Optional ByVal Bands As String = "") As Boolean
+    Function ThemeNewRaster(Optional ByVal SilentMode As Boolean = False, Optional ByVal RasterPath As String = "", Optional ByVal RasterShortName As String = "", Optional ByVal DateReference As String = "", Optional ByVal Bands As String = "") As Boolean
         ThemeNewRaster = False
         Dim SplitString() As String
         Dim ViewPortion, ThemeRasterUnique, NewTheme As String

@@ -4,7 +4,7 @@ Imports BralaRo.GeoVIS.Utility
 
 Namespace GeoVIS
     Public Class Themes
-        Inherits Dictionary(Of String, BralaRo.GeoVIS.Theme)
+        Inherits Dictionary(Of String, BralaRo.GeoVIS.ViewerTheme)
 
         ''' <summary>
         ''' Rebuilds the dictionary from the control's theme list. If the count reply is not an
@@ -23,7 +23,7 @@ Namespace GeoVIS
                 For m As Integer = 1 To number
                     themeName = sharc.TNLrequest(Utility.TNLFormat("THEME_NAME {0}", m))
                     If themeName.Length > 0 Then
-                        Dim value As New Theme(sharc, themeName)
+                        Dim value As New ViewerTheme(sharc, themeName)
                         ' Keys use the default case-sensitive comparer. A name reported twice
                         ' makes Add throw ArgumentException after the earlier themes were added.
                         Me.Add(value.Name, value)

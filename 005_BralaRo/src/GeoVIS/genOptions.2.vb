@@ -1,24 +1,5 @@
-Namespace GeoVIS
 Partial Public Class genOptions
     Inherits System.Windows.Forms.Form
-
-    ''' <summary>
-    ''' Kept as strings because SaveSetting stores every value as text.
-    ''' </summary>
-    Public Const Dot2SegSingleDefault As String = "80"
-    Public Const Dot2SegMixedDefault As String = "15"
-
-    Friend WithEvents TabMainToolbar As System.Windows.Forms.TabPage
-    Friend WithEvents TabGeneral As System.Windows.Forms.TabPage
-    Friend WithEvents TabSpecific As System.Windows.Forms.TabPage
-    Friend WithEvents TabActionsTree As System.Windows.Forms.TabPage
-    Friend WithEvents TabLegends As System.Windows.Forms.TabPage
-    Friend WithEvents radioView3 As System.Windows.Forms.RadioButton
-    Friend WithEvents radioView2 As System.Windows.Forms.RadioButton
-    Friend WithEvents radioView1 As System.Windows.Forms.RadioButton
-    Friend WithEvents radioView0 As System.Windows.Forms.RadioButton
-    Friend WithEvents chkStandardSingle As System.Windows.Forms.CheckBox
-    Friend WithEvents chkVelmelinSingle As System.Windows.Forms.CheckBox
 
     ''' <summary>
     ''' Resets one tab, or every tab when aTab is Nothing. Param is read only for the legends tab.
@@ -191,4 +172,3 @@ Partial Public Class genOptions
     End Function
 
 End Class
-End Namespace

@@ -1,32 +1,6 @@
 Imports System.IO
-Namespace GeoVIS
 Partial Public Class genOptions
     Inherits System.Windows.Forms.Form
-
-    Friend WithEvents chkShowTooltipsRaster As System.Windows.Forms.CheckBox
-    Friend WithEvents lblShowTooltipsRaster As System.Windows.Forms.Label
-    Friend WithEvents chkShowTooltips As System.Windows.Forms.CheckBox
-    Friend WithEvents lblShowTooltips As System.Windows.Forms.Label
-    Friend WithEvents picBackColor As System.Windows.Forms.PictureBox
-    Friend WithEvents lblBackColor As System.Windows.Forms.Label
-    Friend WithEvents sldOutlineSelSize As System.Windows.Forms.TrackBar
-    Friend WithEvents lblSelSize As System.Windows.Forms.Label
-    Friend WithEvents chkListGeneral As System.Windows.Forms.CheckedListBox
-    Friend WithEvents chkShowBoundWindow As System.Windows.Forms.CheckBox
-    Friend WithEvents lblShowBoundWindow As System.Windows.Forms.Label
-    Friend WithEvents grpAdvancedTools As System.Windows.Forms.GroupBox
-    Friend WithEvents chkVelmelinAllowSymbEditing As System.Windows.Forms.CheckBox
-    Friend WithEvents lblVelmelinAllowSymbEditing As System.Windows.Forms.Label
-    Friend WithEvents chkVelmelinShowWinTools As System.Windows.Forms.CheckBox
-    Friend WithEvents lblVelmelinShowWinTools As System.Windows.Forms.Label
-    Friend WithEvents grpWindowSyncro As System.Windows.Forms.GroupBox
-    Friend WithEvents radioSyncroNo As System.Windows.Forms.RadioButton
-    Friend WithEvents radioSyncroFull As System.Windows.Forms.RadioButton
-    Friend WithEvents radioSyncroCenter As System.Windows.Forms.RadioButton
-    Friend WithEvents chkAllowNormalSymbEditWhenVelmelinIsSet As System.Windows.Forms.CheckBox
-    Friend WithEvents lblAllowNormalSymbEditWhenVelmelinIsSet As System.Windows.Forms.Label
-    Friend WithEvents sldWinAlpha As System.Windows.Forms.TrackBar
-    Friend WithEvents lblWinAlpha As System.Windows.Forms.Label
 
     Public Function CreateActionsTree(Optional ByVal ForceOverwrite As Boolean = False) As Boolean
 
@@ -70,7 +44,7 @@ Partial Public Class genOptions
 
         ' The owner is set to this dialog's Handle here and reset with the same Handle in
         ' FormClosed.
-        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Handle.ToString)
         Icon = Settings.AppIcon
 
         '-----------------------------------------------------
@@ -217,7 +191,7 @@ Partial Public Class genOptions
 
     Private Sub genOptions_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
 
-        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Handle)
+        MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Handle.ToString)
         ExecuteFunction_Base("IACTdigitstop")
     End Sub
 
@@ -356,4 +330,3 @@ Partial Public Class genOptions
     End Sub
 
 End Class
-End Namespace

@@ -122,7 +122,7 @@ Public Class genReclassTableValue
                 cmbOutAttribute.Items.Add(attrValue.Name)
 
                 ' Tag is set before Text so that cmbAttribute_TextChanged accepts the new text.
-                If VELMELIN.IsLoaded(False) = True And LCase(attrValue.Name) = LCase(VELMELIN.GetCodeActive) Then
+                If Pro.VELMELIN.IsLoaded(False) = True And LCase(attrValue.Name) = LCase(Pro.VELMELIN.GetCodeActive) Then
                     cmbAttribute.Tag = attrValue.Name
                     cmbAttribute.Text = attrValue.Name
                 End If

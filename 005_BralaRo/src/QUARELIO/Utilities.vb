@@ -156,7 +156,7 @@ Friend Module Utilities
         End If
     End Function
 
-    Public Function StringTrim(ByVal aString As String, ByVal OnlyStartEndBlank As Boolean) As String
+    Public Function StringTrim(ByVal aString As String, Optional ByVal OnlyStartEndBlank As Boolean = False) As String
         ' Only space characters are trimmed and collapsed; tabs stay.
         Dim strString As String = Trim(aString)
         If OnlyStartEndBlank = True Then Return strString

@@ -71,7 +71,7 @@ Namespace VELMELIN
             End If
 
             Select Case BralaRo.GeoVIS.DichiarazioniGeoVIS.Pro.VELMELIN.GetVersion()
-                Case BralaRo.GeoVIS.velmelinVersion.constVELMELIN3
+                Case LCCSsettings.LCCSversionType.VELMELIN3
                     If Not ClassCollectionReloadFromVELMELIN3(aLCCSpath) Then
                         QUARELIO.AudioUtilities.Beep()
                         Exit Function
@@ -112,7 +112,7 @@ Namespace VELMELIN
                         fs.Dispose()
                     End If
 
-                Case BralaRo.GeoVIS.velmelinVersion.constVELMELIN2, BralaRo.GeoVIS.velmelinVersion.velmelin2Mixed
+                Case LCCSsettings.LCCSversionType.VELMELIN2, LCCSsettings.LCCSversionType.VELMELIN2userdefined
 
                     If Not ClassCollectionReloadFromVELMELIN2(aLCCSpath, aLCCSlegendName) Then
                         QUARELIO.AudioUtilities.Beep()
@@ -120,7 +120,7 @@ Namespace VELMELIN
                     End If
 
 
-                Case BralaRo.GeoVIS.velmelinVersion.notDefined
+                Case LCCSsettings.LCCSversionType.Undefined
                     MsgBox(My.Resources.ErrorVelmelinNotNoLegendDefined, MsgBoxStyle.Critical)
                     Exit Function
             End Select

@@ -64,7 +64,7 @@ Module General
         End Get
     End Property
 
-    Public Enum LCCSversionType As Integer
+    Private Enum LCCSversionType As Integer
         none = 0
         VELMELIN2 = 2
         VELMELIN3 = 3
@@ -1054,7 +1054,7 @@ Module General
 
             ' The XML goes through a temporary file because FillByXml loads from a path. The file
             ' is deleted after parsing.
-            tFilePath = GeoVIS.Settings("tmpGV", ".xml")
+            tFilePath = GeoVIS.Settings.FileTemp("tmpGV", ".xml")
             tWriter = New IO.StreamWriter(tFilePath)
             tWriter.WriteLine(XMLstring)
             tWriter.Close()

@@ -186,7 +186,7 @@ padella:
             myForm = New velmelinOpenLegend
             ' The dialog's handle is handed to the editor before the modal dialog opens. The
             ' matching RESET runs after it closes, whatever the result.
-            ShArc.TNLexecute("GOOGLE_SET_OWNER " & myForm.Handle)
+            ShArc.TNLexecute("GOOGLE_SET_OWNER " & myForm.Handle.ToString)
 
             myForm.txtFile.Text = aLCCSfile
             locResetLegends(myForm, ListaLegends, LegendsClasses)
@@ -219,7 +219,7 @@ padella:
                 End If
                 CurrentLegend = myForm.lstLegends.SelectedItems(0).Text
             End If
-            ShArc.TNLexecute("GOOGLE_RESET_OWNER " & myForm.Handle)
+            ShArc.TNLexecute("GOOGLE_RESET_OWNER " & myForm.Handle.ToString)
         Else
             Return DialogResult.Abort
         End If

@@ -7,7 +7,7 @@ Module VELMELIN2procedures
     '------------------------------------------------------------------------------------
     ' Funzione di shrink
     '------------------------------------------------------------------------------------
-    Public Function CopyLegend(ByVal LegendIn As String, ByVal FolderOut As String, ByVal AskToShrinkDB As Boolean, ByVal DeletePwd As Boolean) As Boolean
+    Public Function CopyLegend(ByVal LegendIn As String, ByVal FolderOut As String, ByVal AskToShrinkDB As Boolean, Optional ByVal DeletePwd As Boolean = False) As Boolean
         CopyLegend = False
         If System.IO.File.Exists(LegendIn) = False Then Exit Function
         Dim JetPathOrig, JetPathTMP As String
