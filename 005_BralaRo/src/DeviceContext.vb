@@ -301,6 +301,15 @@ L0:
         Protected Friend tooltipText As String = String.Empty
     End Class
 
+    ''' <summary>
+    ''' Actions of the toolbar buttons that are not a DeviceContextStates value (those are 0 and 1).
+    ''' </summary>
+    Private Enum ToolbarActions
+        ZoomAll = 100
+        LinkView = 101
+        ActivateView = 102
+    End Enum
+
 
     ''' <summary>
     ''' Buttons are only ever added, never removed. DrawHeader refreshes their rectangles, text and

@@ -21,6 +21,26 @@ Partial Module MainInterface
     ' *****************************************************************************************************************************************************
     ' *****************************************************************************************************************************************************
 
+    ''' <summary>
+    ''' Runs a command of a menu, a toolbar, the actions tree or a form: the FRA, MadCat and base
+    ''' handlers are asked in turn until one knows it. Source tells where the command comes from;
+    ''' a recent-project item (LOPRpreviousProjectN) gives there the path of the project to open.
+    ''' </summary>
+    Public Sub ExecuteFunction(ByVal Cmd As String, ByVal Source As String)
+        If Mid(Cmd, 1, 19) = "LOPRpreviousProject" Then
+            Cursor.Current = Cursors.WaitCursor
+            If LoadGeoVisProject(Source, False, True) Then
+                SetActiveTheme(ThemeActivationType.Direct, Settings.LayerMain, True, True, True, True, False)
+                SetProjectModified(False)
+            End If
+            Cursor.Current = Cursors.Default
+        ElseIf ExecuteFunction_FRA(Cmd) Then
+        ElseIf ExecuteFunction_MadCat(Cmd) Then
+        ElseIf Not ExecuteFunction_Base(Cmd) Then
+            MsgBox(My.Resources.ErrorFunctionNotDefined & ": " & Cmd & " (" & Source & ")")
+        End If
+    End Sub
+
     Public Function ExecuteFunction_Base(ByVal Cmd As String) As Boolean
         ' The result is True for every command this function recognises, including commands the
         ' user cancels or that fail a check. Only Case Else leaves it False, so False means Cmd is

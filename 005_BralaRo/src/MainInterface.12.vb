@@ -199,7 +199,7 @@ NextStep:
                             ExecuteFunction_FRA("FRAWopenLandCoverLegend")
                         ElseIf madProjectByFolder.radLandUse.Checked = True Then
                             MainForm.StatusMessage.Text = My.Resources.InfoSettingLegend ' "Setting legend..."
-                            ExecuteFunction_FRA("FRAWopenLandUseLegend")
+                            ExecuteFunction_FRA("FRAWopenLandUseSimpleLegend")
                         End If
 
                         'Load rasters

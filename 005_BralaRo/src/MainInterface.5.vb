@@ -150,6 +150,37 @@ Partial Module MainInterface
         ToolbarAll.Add(LclTool, UCase(LclToolbarName))
     End Sub
 
+    Sub DefineToolbar_MadCatReferenceLayerManagement()
+        Dim LclTool As Object
+        Dim LclToolbarName As Object = "MadCatReferenceLayerManagement"
+        LclTool = New BralaRo.GeoVIS.DichiarazioniGeoVIS.ToolbarClass(LclToolbarName, My.Resources.ActionMadCatReferenceLayer)
+        LclTool.AddTool("MCRLreferenceManager")
+        LclTool.AddSeparator()
+        LclTool.AddTool("MCRLaddLayer")
+        LclTool.AddTool("MCRLmoveUp")
+        LclTool.AddTool("MCRLmoveDown")
+        LclTool.AddTool("MCRLsymbology")
+        LclTool.AddTool("MCRLdelLayer")
+        ToolbarAll.Add(LclTool, UCase(LclToolbarName))
+    End Sub
+
+    Sub DefineToolbar_MadCatExportingData()
+        Dim LclTool As Object
+        Dim LclToolbarName As Object = "MadCatExportingData"
+        LclTool = New BralaRo.GeoVIS.DichiarazioniGeoVIS.ToolbarClass(LclToolbarName, My.Resources.ActionMadCatExportingData)
+        LclTool.AddTool("MCMLsave")
+        LclTool.AddTool("MCSLsave")
+        LclTool.AddTool("MCELsave")
+        LclTool.AddTool("MCELsavePTS")
+        LclTool.AddSeparator()
+        LclTool.AddTool("GENEsaveXLS")
+        LclTool.AddTool("GENEsaveCSV")
+        LclTool.AddTool("LCCSshowReportFRA")
+        LclTool.AddTool("LCCSshowReportShort")
+        LclTool.AddTool("LCCSshowReportLong")
+        ToolbarAll.Add(LclTool, UCase(LclToolbarName))
+    End Sub
+
 #End Region
 
 End Module

@@ -447,7 +447,7 @@ Partial Class velmelinLegend
             velmelinClasse.Symbol.BitmapOutlines = SHOmakeSymbolImage(255, 255, 255, _
                 velmelinClasse.Symbol.FillR, velmelinClasse.Symbol.FillG, velmelinClasse.Symbol.FillB, 8, 8)
 
-            MainInterface.ExecuteFunction_Base("MCMLfillSolidNormOutline")
+            MainInterface.ExecuteFunction_MadCat("MCMLfillSolidNormOutline")
             MainInterface.ToolMenuCheck("MCMLfillSolidNormOutline", True)
 
             ' Order matters here. The symbols file is saved with the current border width and
