@@ -369,24 +369,24 @@ Partial Module MainInterface
                                 MainForm.ShArcMF.TNLexecute("THEME_NEW TempCopyUnder")
                                 MainForm.ShArcMF.TNLexecute("THEME_ACTIVATE TempCopyUnder")
                                 MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE TempCopyUnder |" & MainForm.OpenFileDialog1.FileName & "| POLYGON NODELETE")
-                                HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & LayerMain & ")")
+                                HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & Settings.LayerMain & ")")
                                 MainForm.ShArcMF.TNLexecute("THEME_SELECTION_ALL TempCopyUnder POLYGON")
                                 MainForm.ShArcMF.TNLexecute("CLIPBOARD_COPY POLYGON")
-                                MainForm.ShArcMF.TNLexecute("THEME_ACTIVATE |" & LayerMain & "|")
+                                MainForm.ShArcMF.TNLexecute("THEME_ACTIVATE |" & Settings.LayerMain & "|")
                                 MainForm.ShArcMF.TNLexecute("CLIPBOARD_PASTE POLYGON POLYUNDER")
                                 MainForm.ShArcMF.TNLexecute("THEME_DELETE TempCopyUnder")
 
                             Case MsgBoxResult.No
                                 ' Only the replace paths record the file as the main layer's Path.
                                 ' A merge keeps the old path.
-                                MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & LayerMain & "| |" & MainForm.OpenFileDialog1.FileName & "| POLYGON")
+                                MainForm.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & Settings.LayerMain & "| |" & MainForm.OpenFileDialog1.FileName & "| POLYGON")
                                 ' Attributes are read from a file with the same name and the .att
                                 ' extension, and only if it exists.
                                 If File.Exists(Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att")) Then
-                                    MainForm.ShArcMF.TNLexecute("THEME_LOADATTRIBUTES |" & LayerMain & "| |" & Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
+                                    MainForm.ShArcMF.TNLexecute("THEME_LOADATTRIBUTES |" & Settings.LayerMain & "| |" & Replace(MainForm.OpenFileDialog1.FileName, ".shp", ".att") & "| POLYGON")
                                 End If
-                                GeneralThemes.Item(LayerMain).Path = MainForm.OpenFileDialog1.FileName
-                                HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & LayerMain & ")")
+                                Settings.GeneralThemes.Item(Settings.LayerMain).Path = MainForm.OpenFileDialog1.FileName
+                                HistoryMemo("Loaded shapefile " & MainForm.OpenFileDialog1.FileName & " (" & Settings.LayerMain & ")")
 
                             Case MsgBoxResult.Cancel
                                 sReturn = True

@@ -580,7 +580,7 @@ Partial Module MainInterface
                             'Save copy
                             MainForm.SaveFileDialog1.Filter = My.Resources.FilterTXT
                             MainForm.SaveFileDialog1.OverwritePrompt = True
-                            MainForm.SaveFileDialog1.FileName = "History_" & Year(Now) & "_" & Month(Now) & "_" & Day(Now) & ".txt"
+                            MainForm.SaveFileDialog1.FileName = "History_" & Year(Now) & "_" & Month(Now) & "_" & DateAndTime.Day(Now) & ".txt"
 
                             If MainForm.SaveFileDialog1.ShowDialog <> Windows.Forms.DialogResult.OK Then
                                 Exit Select
