@@ -850,6 +850,172 @@ Public Class Projects
         Return Ok
     End Function
 
+    ''' <summary>
+    ''' Opens a project file written by SaveGeoVisProject, line by line the other way round. With
+    ''' FlagAskWhatToLoad the user picks the file, and ProjectToLoadPath comes back with it. The open
+    ''' project is closed through NewProject (offered for saving first when FlagAskToSaveOld), then
+    ''' themes, legends, rasters and VELMELIN settings are loaded, and the views get their mode,
+    ''' visibility, legends and rasters. A theme file that moved is asked for by GetPathToUse.
+    ''' LegendType, UseAdditionalLegend and FillType come back with the LEGENDTYPE,
+    ''' POLYGONLEGENDOVER and FILLTYPE lines. Returns False when no file is chosen or found, or the
+    ''' user cancels the closing of the open project.
+    ''' </summary>
+    Public Function LoadGeoVisProject(ByRef ProjectToLoadPath As String, ByVal CurrentProjectPath As String, ByVal FlagAskWhatToLoad As Boolean, _
+                                      ByVal FlagAskToSaveOld As Boolean, ByRef ShArcMultiViewer As Object, ByVal BatchFile As String, _
+                                      ByRef LegendType As Object, ByRef UseAdditionalLegend As Boolean, ByRef FillType As Object, _
+                                      ByVal LccusFile As String) As Boolean
+        Dim ProjectLines As New List(Of String())
+        Dim LoadedThemes As New Collection
+        Dim tLine() As String
+        Dim tPath As String
+        Dim tName As String
+        Dim ThemeIndex As Integer
+
+        '1. Asks the user which project to open
+        If FlagAskWhatToLoad Then
+            OpenFileDialog.Filter = My.Resources.FilterGeoVisProject
+            OpenFileDialog.FileName = ProjectToLoadPath
+            OpenFileDialog.CheckFileExists = True
+            If OpenFileDialog.ShowDialog <> Windows.Forms.DialogResult.OK Then Return False
+            ProjectToLoadPath = OpenFileDialog.FileName
+        End If
+        If Not File.Exists(ProjectToLoadPath) Then Return False
+
+        '2. Closes the open project and starts from an empty one with the three working layers
+        If NewProject(CurrentProjectPath, ShArcMultiViewer, BatchFile, LegendType, LccusFile, FlagAskToSaveOld) = String.Empty Then Return False
+        If Trim(BatchFile) <> String.Empty Then tShArc.TNLexecute("BATCH_STOP")
+        UseAdditionalLegend = False
+
+        ' Fields past the end of a line read as empty. MainLayer, SamplesLayer and ExtraLayer stand
+        ' for the three working layers.
+        For Each tText As String In File.ReadAllLines(ProjectToLoadPath)
+            tLine = Split(tText & ";;;;;;", ";")
+            Select Case tLine(1)
+                Case "MainLayer" : tLine(1) = tMainLayer
+                Case "SamplesLayer" : tLine(1) = tSamplesLayer
+                Case "ExtraLayer" : tLine(1) = tExtraLayer
+            End Select
+            ProjectLines.Add(tLine)
+        Next
+
+        '3. Themes, legends, rasters and VELMELIN settings
+        For Each tLine In ProjectLines
+            Select Case tLine(0)
+                Case "POLYGON", "POINT", "ARC"
+                    tPath = GetPathToUse(tLine(2), ProjectToLoadPath)
+                    ' Step 8 of the save writes the working layers again under their own names, so
+                    ' each theme and feature is loaded once.
+                    If tPath <> String.Empty And Not LoadedThemes.Contains(tLine(1) & ";" & tLine(0)) Then
+                        LoadedThemes.Add(tLine(1), tLine(1) & ";" & tLine(0))
+                        If Not tGeneralThemes.ListThemes.ContainsKey(tLine(1)) Then tGeneralThemes.NewTheme(tLine(1), False, ThemeType.Reference)
+                        tShArc.TNLexecute("THEME_LOADSHAPE |" & tLine(1) & "| |" & tPath & "| " & tLine(0))
+                        If File.Exists(Path.ChangeExtension(tPath, ".att")) Then tShArc.TNLexecute("THEME_LOADATTRIBUTES |" & tLine(1) & "| |" & Path.ChangeExtension(tPath, ".att") & "| " & tLine(0))
+                        tGeneralThemes.Item(tLine(1)).Path = tPath
+                    End If
+
+                Case "POLYGONLEGEND", "POINTLEGEND", "ARCLEGEND", "POLYGONLEGENDOVER"
+                    tPath = GetPathToUse(tLine(2), ProjectToLoadPath)
+                    ' POLYGONLEGENDOVER goes to the POLYGONOVER legend.
+                    If tPath <> String.Empty And tGeneralThemes.ListThemes.ContainsKey(tLine(1)) Then tShArc.TNLexecute("THEME_LOADLEGEND |" & tLine(1) & "| |" & tPath & "| " & Replace(tLine(0), "LEGEND", ""))
+                    If tLine(0) = "POLYGONLEGENDOVER" Then UseAdditionalLegend = True
+
+                Case "RASTER", "RDE"
+                    ' Raster line: type;name;path;portion;shortname;date;bands. The path of an RDE
+                    ' theme is the RaDEx connect command, which is sent again.
+                    tPath = tLine(2)
+                    If tLine(0) = "RASTER" Then tPath = GetPathToUse(tLine(2), ProjectToLoadPath)
+                    If tPath <> String.Empty Then
+                        tName = tGeneralThemes.NewTheme(tLine(1), False, IIf(tLine(0) = "RDE", ThemeType.RDE, ThemeType.Raster))
+                        If tLine(0) = "RDE" Then
+                            tShArc.TNLexecute(tPath)
+                        Else
+                            tGeneralThemes.Item(tName).LoadRaster(tShArc, tPath, False, IIf(tLine(3) <> "", "-PORTION " & tLine(3), ""), IIf(tLine(6) <> "", "-TRANSLATE " & tLine(6), ""))
+                        End If
+                        tGeneralThemes.Item(tName).Path = tPath
+                        tGeneralThemes.Item(tName).Portion = tLine(3)
+                        tGeneralThemes.Item(tName).ShortName = tLine(4)
+                        tGeneralThemes.Item(tName).DateReference = tLine(5)
+                        tGeneralThemes.Item(tName).IsFromProject = True
+                    End If
+
+                Case "VELMELIN1", "VELMELIN2", "VELMELIN3", "VELMELIN4"
+                    tVELMELIN.EditSettings(CInt(Right(tLine(0), 1)) - 1, tLine(1) & " " & tLine(2) & " " & tLine(3) & " " & tLine(4))
+
+                Case "VELMELIN"
+                    ' The last field holds the active and the reference index, for example "2 0".
+                    tVELMELIN.SetIndexActive(CInt(Split(tLine(3), " ")(0)))
+                    tVELMELIN.SetIndexReference(CInt(Split(tLine(3), " ")(1)))
+                    tVELMELIN.ApplySettings(tShArc, tMainLayer, GetPathToUse(tLine(1), ProjectToLoadPath), tLine(2))
+
+                Case "REALDATE1", "REALDATE2", "REALDATE3", "REALDATE4"
+                    tVELMELIN(CInt(Right(tLine(0), 1)) - 1) = tLine(1)
+
+                Case "LEGENDTYPE"
+                    Select Case tLine(1)
+                        Case "StandardSingle" : LegendType = 1
+                        Case "VelmelinSingle" : LegendType = 10
+                        Case "VelmelinMultiple" : LegendType = 11
+                    End Select
+
+                Case "FILLTYPE"
+                    Select Case tLine(1)
+                        Case "FromSymbol" : FillType = 0
+                        Case "FillSolid" : FillType = 1
+                        Case "FillTrasp" : FillType = 2
+                        Case "Outline" : FillType = 11
+                    End Select
+            End Select
+        Next
+
+        '4. Every view lists the themes now loaded, with no raster shown until VIEWRASTER says so
+        For ThemeIndex = 0 To 3
+            ShArcMultiViewer.Views(ThemeIndex).RefreshThemesList()
+            For Each tTheme As ThemesPRO.Theme In tGeneralThemes.ListThemes.Values
+                If tTheme.ThemeType = ThemeType.Raster Or tTheme.ThemeType = ThemeType.RDE Then ShArcMultiViewer.Views(ThemeIndex).Item(tTheme.InternalName).InternalObjects.RasterVisible = False
+            Next
+        Next
+
+        '5. View mode, extent, and visibility, legends and rasters of each view
+        For Each tLine In ProjectLines
+            Select Case tLine(0)
+                Case "VIEWERMODE"
+                    ShArcMultiViewer.ViewMode = [Enum].Parse(GetType(GeoVIS.MultiViewerMode), tLine(3))
+                    ShArcMultiViewer.Views(CInt(tLine(2))).Activate = True
+
+                Case "EXTENTS"
+                    tShArc.TNLexecute("ZOOM_WINDOW " & Replace(tLine(1), "|", " "))
+
+                Case "POLYGON", "POINT", "ARC"
+                    ' One character per view sets PolygonsVisible, PointsVisible or ArcsVisible.
+                    If ShArcMultiViewer.Views(0).Item(tLine(1)) IsNot Nothing Then
+                        For ThemeIndex = 0 To 3
+                            CallByName(ShArcMultiViewer.Views(ThemeIndex).Item(tLine(1)).InternalObjects, StrConv(tLine(0), VbStrConv.ProperCase) & "sVisible", CallType.Set, Mid(tLine(3), ThemeIndex + 1, 1) = "1")
+                        Next
+                    End If
+
+                Case "POLYGONLEGEND0", "POLYGONLEGEND1", "POLYGONLEGEND2", "POLYGONLEGEND3"
+                    ShArcMultiViewer.Views(CInt(Right(tLine(0), 1))).Item(tLine(1)).LegendPolygonPath = GetPathToUse(tLine(2), ProjectToLoadPath)
+
+                Case "POINTLEGEND0", "POINTLEGEND1", "POINTLEGEND2", "POINTLEGEND3"
+                    ShArcMultiViewer.Views(CInt(Right(tLine(0), 1))).Item(tLine(1)).LegendPointPath = GetPathToUse(tLine(2), ProjectToLoadPath)
+
+                Case "VIEWRASTER"
+                    ' Either the RGB combination of the view or the raster it shows.
+                    If tLine(2) <> String.Empty Then
+                        ShArcMultiViewer.Views(CInt(tLine(1))).ImageCombineRgbThemesParams = tLine(2)
+                    ElseIf ShArcMultiViewer.Views(CInt(tLine(1))).Item(tLine(3)) IsNot Nothing Then
+                        ShArcMultiViewer.Views(CInt(tLine(1))).Item(tLine(3)).InternalObjects.RasterVisible = True
+                    End If
+            End Select
+        Next
+        ' The active view shows its own visibility and legends.
+        ShArcMultiViewer.ActiveView.RefreshControl()
+
+        If Trim(BatchFile) <> String.Empty Then tShArc.TNLexecute("BATCH_START |" & BatchFile & "|")
+
+        Return True
+    End Function
+
 
 #End Region
 

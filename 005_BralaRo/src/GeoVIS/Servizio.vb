@@ -1330,6 +1330,55 @@ Ext:
         Return result
     End Function
 
+    ''
+    ''' <summary> Loads a legend file (.sho, .sha, .shu) into a theme and makes it the theme's legend
+    ''' in the views. Without SHOpath: a VELMELIN type chosen while the legend is standard loads the
+    ''' default VELMELIN symbology (SHOdefaultPath), otherwise the theme's current legend in the
+    ''' editor is taken (after the symbology editor or LEGEND_CHANGE_* commands). A VELMELIN legend is
+    ''' keyed on the code attribute of the active setting; VelmelinMultiple gives each view whose
+    ''' setting is defined its own copy keyed on that setting's code. The type becomes the current
+    ''' legend type unless a standard legend goes to a theme other than the main layer.
+    ''' </summary>
+    Public Sub LoadLegendSHO(ByVal ThemeName As String, ByVal FType As DichiarazioniGeoVIS.FeatureType, Optional ByVal LegendType As VELMELIN.General.VELMELINLegendType = VELMELIN.General.VELMELINLegendType.StandardSingle, Optional ByVal SHOpath As String = "")
+        Dim Feature As String = FeatureTypeAsString(FType)
+        Dim LoadPath, ViewPath As String
+        Dim i As Integer
+        If SHOpath = String.Empty Then
+            If LegendType <> VELMELIN.General.VELMELINLegendType.StandardSingle And VELMELIN.General.VELMELINCurLegendType = VELMELIN.General.VELMELINLegendType.StandardSingle Then
+                SHOpath = VELMELIN.SHOmanagement.SHOdefaultPath(True)
+            Else
+                SHOpath = GetTempFileName(Choose(FType + 1, ".shu", ".sha", ".sho"))
+                MainForm.ShArcMF.TNLexecute("THEME_SAVELEGEND |" & ThemeName & "| |" & SHOpath & "| " & Feature)
+            End If
+        End If
+        If Not System.IO.File.Exists(SHOpath) Then Exit Sub
+        If LegendType <> VELMELIN.General.VELMELINLegendType.StandardSingle And Pro.VELMELIN.GetCodeActive <> String.Empty Then
+            LoadPath = GetTempFileName(".sho")
+            LegendChangeAttribute(SHOpath, LoadPath, Pro.VELMELIN.GetCodeActive)
+            SHOpath = LoadPath
+        End If
+        LoadPath = SHOpath
+        With MainForm.ShArcMultiViewerMain
+            Select Case FType
+                Case DichiarazioniGeoVIS.FeatureType.Points : .LegendDefaultPointChange(ThemeName, SHOpath)
+                Case DichiarazioniGeoVIS.FeatureType.Arcs : .LegendDefaultArcChange(ThemeName, SHOpath)
+                Case Else : .LegendDefaultPolygonChange(ThemeName, SHOpath)
+            End Select
+            ' An empty path makes the view use the default set just above.
+            For i = 0 To 3
+                ViewPath = String.Empty
+                If LegendType = VELMELIN.General.VELMELINLegendType.VelmelinMultiple AndAlso Pro.VELMELIN.IsSet(i) Then
+                    ViewPath = GetTempFileName(".sho")
+                    LegendChangeAttribute(SHOpath, ViewPath, Pro.VELMELIN.GetCode(i))
+                    If i = ActiveViewIndex() Then LoadPath = ViewPath
+                End If
+                If .Views(i)(ThemeName) IsNot Nothing Then .Views(i)(ThemeName).LegendPath(CInt(FType)) = ViewPath
+            Next
+        End With
+        MainForm.ShArcMF.TNLexecute("THEME_LOADLEGEND |" & ThemeName & "| |" & LoadPath & "| " & Feature)
+        If LegendType <> VELMELIN.General.VELMELINLegendType.StandardSingle Or ThemeName = Settings.LayerMain Then VELMELIN.General.VELMELINCurLegendType = LegendType
+    End Sub
+
     '------------------------
     ' Manipolazione delle stringhe TNL
     ' Inserisce le pipe per creare una stringa comprensibile alla linea di comando che gestisca anche eventuali spazi

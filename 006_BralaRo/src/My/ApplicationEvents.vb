@@ -2,12 +2,16 @@ Namespace My
 
     Partial Friend Class MyApplication
 
+        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
+            CreateServices()
+        End Sub
+
         ''' <summary>
         ''' Before the main window loads: the settings (which hold the theme list of the map
         ''' editor), Pro with the program's own VELMELIN settings, projects and macros, and the
         ''' lists of functions, toolbars and hidden tools that MainForm_Load fills.
         ''' </summary>
-        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
+        Friend Shared Sub CreateServices()
             GeoVIS.Settings = New GeoVIS.DichiarazioniGeoVIS.SettingsClass
             GeoVIS.Pro = New GeoVISpro(Global.BralaRo.MainForm.ShArcMF, GeoVIS.Settings.DirSupport, My.Resources.ThemeMadCatMainLayer, _
                                        My.Resources.ThemeMadCatSamplesLayer, My.Resources.ThemeMadCatExtraLayer, GeoVIS.Settings.GeneralThemes)
