@@ -369,6 +369,7 @@ Partial Class MainForm
         Me.TableActionsTree.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
         Me.TableActionsTree.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 6.250352!))
         Me.TableActionsTree.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TableActionsTree.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 6.250352!))
         Me.TableActionsTree.Size = New System.Drawing.Size(148, 222)
         Me.TableActionsTree.TabIndex = 6
         '

@@ -168,7 +168,7 @@ Public Class Projects
         ' Both the old folder and the old file are removed so the save starts with no leftover
         ' themes.
         If My.Computer.FileSystem.DirectoryExists(TMPgvFolder) Then My.Computer.FileSystem.DeleteDirectory(TMPgvFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
-        If My.Computer.FileSystem.FileExists(TMPgvFilename) Then My.Computer.FileSystem.DeleteFile(TMPgvFilename, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+        If My.Computer.FileSystem.FileExists(TMPgvFilename) Then My.Computer.FileSystem.DeleteFile(TMPgvFilename)
         tShArc.TNLexecute("PROJECT_SAVEAS |" & TMPgvFilename & "|")
 
         If Trim(BatchFile) <> String.Empty Then tShArc.TNLexecute("BATCH_START |" & BatchFile & "|")

@@ -1,0 +1,26 @@
+Imports BralaRo.GeoVIS
+
+Public Class StartTests
+
+    <Fact>
+    Public Sub MainWindowLoadsWithFunctionsMenusAndANewProject()
+        ProgramHost.Run(Sub()
+                            Dim main = BralaRo.My.MyProject.Forms.MainForm
+                            Assert.True(FuncsAll.Contains("PROJSAVE"))
+                            Dim menus = main.MenuStripMain.Items.Cast(Of ToolStripMenuItem)().Select(Function(m) m.Name).ToList()
+                            Assert.Contains("Menu_File", menus)
+                            Assert.Equal(Settings.AppNameInterface & " - " & Settings.AppTitle, main.Text)
+                            Assert.Equal(Settings.LayerMain, main.ShArcMF.TNLrequest("THEME_ACTIVE"))
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExecuteFunctionRunsTheHandlerThatKnowsTheCommand()
+        Dim before = ProgramHost.Run(Function() Settings.InterfaceType)
+        ProgramHost.Execute("APPLFRAtools")
+        Assert.Equal(DichiarazioniGeoVIS.InterfaceType.FRA, ProgramHost.Run(Function() Settings.InterfaceType))
+        ProgramHost.Execute("APPLMADtools")
+        Assert.Equal(DichiarazioniGeoVIS.InterfaceType.MadCat, ProgramHost.Run(Function() Settings.InterfaceType))
+    End Sub
+
+End Class
