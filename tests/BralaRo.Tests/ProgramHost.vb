@@ -16,12 +16,17 @@ Friend NotInheritable Class ProgramHost
     Private Shared ReadOnly unexpected As New List(Of String)
     Private Shared ReadOnly answered As New HashSet(Of Form)
 
-    ''' <summary>The map editor of the main window.</summary>
-    Public Shared ReadOnly Property Editor As AxTNXEDITORLib.AxTNxeditor
+    ''' <summary>The main window (the program's default instance); use it inside Run.</summary>
+    Public Shared ReadOnly Property Main As BralaRo.MainForm
         Get
-            Return Run(Function() BralaRo.My.MyProject.Forms.MainForm.ShArcMF)
+            Return BralaRo.My.MyProject.Forms.MainForm
         End Get
     End Property
+
+    ''' <summary>Sends a request to the map editor of the main window.</summary>
+    Public Shared Function Request(ByVal text As String) As String
+        Return Run(Function() Main.ShArcMF.TNLrequest(text))
+    End Function
 
     ''' <summary>A folder of its own for a test's files.</summary>
     Public Shared Function NewFolder() As String

@@ -5,7 +5,7 @@ Public Class StartTests
     <Fact>
     Public Sub MainWindowLoadsWithFunctionsMenusAndANewProject()
         ProgramHost.Run(Sub()
-                            Dim main = BralaRo.My.MyProject.Forms.MainForm
+                            Dim main = ProgramHost.Main
                             Assert.True(FuncsAll.Contains("PROJSAVE"))
                             Dim menus = main.MenuStripMain.Items.Cast(Of ToolStripMenuItem)().Select(Function(m) m.Name).ToList()
                             Assert.Contains("Menu_File", menus)
