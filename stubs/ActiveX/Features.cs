@@ -63,6 +63,65 @@ namespace ActiveXStandIns
 			return inside;
 		}
 
+		/// <summary>The rings of a polygon or the lines of an arc, each as x y pairs; none for a point or a null shape.</summary>
+		public List<double[]> Parts()
+		{
+			var list = new List<double[]>();
+			if (Box == null || BitConverter.ToInt32(Shape, 0) % 10 == 1) return list;
+			int parts = BitConverter.ToInt32(Shape, 36), points = BitConverter.ToInt32(Shape, 40), first = 44 + 4 * parts;
+			for (int p = 0; p < parts; p++)
+			{
+				int start = BitConverter.ToInt32(Shape, 44 + 4 * p), end = p + 1 < parts ? BitConverter.ToInt32(Shape, 48 + 4 * p) : points;
+				list.Add(Enumerable.Range(start, end - start).SelectMany(i => new[] { X(first, i), Y(first, i) }).ToArray());
+			}
+			return list;
+		}
+
+		/// <summary>The centre of mass of the first ring (its box centre when it has no area).</summary>
+		public double[] Centre()
+		{
+			double[] r = Parts().FirstOrDefault();
+			double a = r == null ? 0 : Area(r), cx = 0, cy = 0;
+			if (a == 0) return Box == null ? null : new[] { (Box[0] + Box[2]) / 2, (Box[1] + Box[3]) / 2 };
+			for (int i = 0, j = r.Length - 2; i < r.Length; j = i, i += 2)
+			{
+				double f = r[j] * r[i + 1] - r[i] * r[j + 1];
+				cx += (r[j] + r[i]) * f; cy += (r[j + 1] + r[i + 1]) * f;
+			}
+			return new[] { cx / (6 * a), cy / (6 * a) };
+		}
+
+		/// <summary>The signed area of a ring of x y pairs (shoelace).</summary>
+		public static double Area(double[] r)
+		{
+			double a = 0;
+			for (int i = 0, j = r.Length - 2; i < r.Length; j = i, i += 2) a += r[j] * r[i + 1] - r[i] * r[j + 1];
+			return a / 2;
+		}
+
+		/// <summary>The shapefile record of an arc (3) or a polygon (5) made of these parts.</summary>
+		public static byte[] LineShape(int type, IList<double[]> parts)
+		{
+			double[] all = parts.SelectMany(p => p).ToArray();
+			var ms = new MemoryStream();
+			var w = new BinaryWriter(ms);
+			w.Write(type);
+			w.Write(all.Where((v, i) => i % 2 == 0).Min()); w.Write(all.Where((v, i) => i % 2 == 1).Min());
+			w.Write(all.Where((v, i) => i % 2 == 0).Max()); w.Write(all.Where((v, i) => i % 2 == 1).Max());
+			w.Write(parts.Count); w.Write(all.Length / 2);
+			int at = 0;
+			foreach (double[] p in parts) { w.Write(at); at += p.Length / 2; }
+			foreach (double v in all) w.Write(v);
+			return ms.ToArray();
+		}
+
+		public static byte[] PointShape(double x, double y)
+		{
+			var b = new byte[20];
+			BitConverter.GetBytes(1).CopyTo(b, 0); BitConverter.GetBytes(x).CopyTo(b, 4); BitConverter.GetBytes(y).CopyTo(b, 12);
+			return b;
+		}
+
 		private double X(int first, int i) { return BitConverter.ToDouble(Shape, first + 16 * i); }
 		private double Y(int first, int i) { return BitConverter.ToDouble(Shape, first + 16 * i + 8); }
 

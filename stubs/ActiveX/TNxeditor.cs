@@ -41,6 +41,7 @@ namespace ActiveXStandIns
 				{ { "POINT", new FeatureSet(1) }, { "ARC", new FeatureSet(3) }, { "POLYGON", new FeatureSet(5) } };
 			public readonly Dictionary<string, string> Files = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
 			public readonly Dictionary<string, string> Legends = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+			public readonly Dictionary<string, Legend> Styles = new Dictionary<string, Legend>(StringComparer.OrdinalIgnoreCase);
 			public readonly Dictionary<string, List<string>> Tooltips = new Dictionary<string, List<string>>(StringComparer.OrdinalIgnoreCase);
 
 			public double[] Extent { get { return FeatureSet.Union(Sets.Values.SelectMany(s => s.Features).Select(f => f.Box).Concat(new[] { RasterBox })); } }
@@ -60,6 +61,9 @@ namespace ActiveXStandIns
 		private List<string> batch;
 		private bool modified, advanced, googleOpen;
 		private int interactState, historyAt = -1;
+		private string rubberExclude = "";
+		private readonly List<double[]> drawn = new List<double[]>();   // the points of the tool being drawn with the mouse
+		private readonly List<Dictionary<FeatureSet, List<Feature>>> undo = new List<Dictionary<FeatureSet, List<Feature>>>(), redo = new List<Dictionary<FeatureSet, List<Feature>>>();
 		private double[] extent = { 0, 0, 100, 100 };
 
 		public TNxeditorStandIn()
@@ -192,7 +196,8 @@ namespace ActiveXStandIns
 		/// <summary>The commands that change the project's data (and so set PROJECT_MODIFIED); display settings do not.</summary>
 		private static readonly HashSet<string> Changing = new HashSet<string> { "THEME_NEW", "THEME_DELETE", "THEME_RENAME", "THEME_MOVE",
 			"THEME_LOADSHAPE", "THEME_LOADRASTER", "THEME_DELRASTER", "THEME_DELPOINTS", "THEME_DELARCS", "THEME_DELPOLYGONS", "THEME_LOADATTRIBUTES",
-			"THEME_ATTRIBSET", "THEME_ATTRIBCOPY", "ADDITEM", "ADDITEM_FORMULA", "DROPITEM", "DROPITEM_ALL", "CLIPBOARD_PASTE" };
+			"THEME_ATTRIBSET", "THEME_ATTRIBCOPY", "ADDITEM", "ADDITEM_FORMULA", "DROPITEM", "DROPITEM_ALL", "CLIPBOARD_PASTE",
+			"THEME_DISSOLVE_POLYS", "THEME_POLY2ARCS", "THEME_POLY2ARCANDPOINTS", "THEME_CLEAN_ARCS", "THEME_CLEAN", "THEME_IDENTITY" };
 
 		private bool Execute(string key, List<string> t, string command)
 		{
@@ -234,6 +239,10 @@ namespace ActiveXStandIns
 					SetState(state);
 					return true;
 				case "DIGIT_STOP": SetState(0); return true;
+				case "SELECTION_BOX": SetState(110); return true;
+				case "SELECTION_POLYGON": SetState(111); return true;
+				case "SELECTION_RUBBER": SetState(113); return true;
+				case "SELECTION_RUBBER_EXCLUDE": rubberExclude = command.Substring(t[0].Length).Trim(); return true;
 				case "EXECUTE_MENU_COMMAND_ID":
 					int id;
 					return int.TryParse(Arg(t, 1), out id) && MenuCommand(id);
@@ -306,16 +315,27 @@ namespace ActiveXStandIns
 				case "THEME_LOADLEGEND":
 					if (th == null || !File.Exists(Arg(t, 2))) return false;
 					th.Legends[Arg(t, 3)] = t[2];
+					Legend read = Legend.Read(t[2]);
+					if (read != null) th.Styles[Arg(t, 3)] = read; else th.Styles.Remove(Arg(t, 3));
 					return true;
 				case "THEME_SAVELEGEND":
 					string legend;
+					Legend style;
 					if (th == null || Arg(t, 2) == "") return false;
-					if (th.Legends.TryGetValue(Arg(t, 3), out legend) && File.Exists(legend)) { if (Path.GetFullPath(legend) != Path.GetFullPath(t[2])) File.Copy(legend, t[2], true); }
+					if (th.Styles.TryGetValue(Arg(t, 3), out style)) style.Write(t[2]);
+					else if (th.Legends.TryGetValue(Arg(t, 3), out legend) && File.Exists(legend)) { if (Path.GetFullPath(legend) != Path.GetFullPath(t[2])) File.Copy(legend, t[2], true); }
+					else if (Kind(Arg(t, 3)) != null) new Legend(Kind(t[3])).Write(t[2]);   // no legend: an empty one
 					else File.WriteAllText(t[2], "");
 					return true;
 				case "LEGEND_RESET":
 					if (th == null) return false;
 					th.Legends.Remove(Arg(t, 2));
+					th.Styles.Remove(Arg(t, 2));
+					return true;
+				case "THEME_RANDOMCOLOR_LEGEND": case "THEME_RAMPCOLOR_LEGEND":
+					double[] lp = Numbers(t, 4, 9);
+					if (set == null || set.Find(Arg(t, 3)) == null || lp == null) return false;
+					th.Styles[t[2]] = Legend.Classify(key == "THEME_RAMPCOLOR_LEGEND", t[2], t[3], set.Features.Select(f => f.Get(t[3])), lp.Select(v => (int)v).ToArray());
 					return true;
 				case "THEME_DELPOINTS": case "THEME_DELARCS": case "THEME_DELPOLYGONS":
 					if (th == null) return false;
@@ -343,6 +363,10 @@ namespace ActiveXStandIns
 				case "THEME_SELECTION_BYVALUE":
 					if (set == null || t.Count < 6) return false;
 					Select(th, set, set.Features.Where(f => Compare(f.Get(t[3]), t[4], t[5])).ToList(), Arg(t, 6));
+					return true;
+				case "DENSITY_SLICING_SELECTION":
+					if (set == null || t.Count < 6) return false;
+					Select(th, set, set.Features.Where(f => Compare(f.Get(t[3]), ">=", t[4]) && Compare(f.Get(t[3]), "<=", t[5])).ToList(), "NEW");
 					return true;
 				case "THEME_SELECTPOINTS": case "THEME_SELECTARCS": case "THEME_SELECTPOLYGONS":
 					if (th == null || t.Count < 5) return false;
@@ -381,6 +405,44 @@ namespace ActiveXStandIns
 					set.Cursor = set.NextInWalk(key == "THEME_MOVEFIRST" ? -1 : set.Cursor);
 					return true;
 
+				case "THEME_DISSOLVE_POLYS":
+					if (th == null) return false;
+					List<Feature> merged = (onlySelected ? th.Sets["POLYGON"].Selected : th.Sets["POLYGON"].Features).Where(f => f.Box != null).ToList();
+					if (merged.Count < 2) return true;
+					Remember();
+					Feature into = th.Sets["POLYGON"].Add(Feature.LineShape(5, merged.SelectMany(f => f.Parts()).ToList()));
+					foreach (var v in merged[0].Values) into.Values[v.Key] = v.Value;
+					th.Sets["POLYGON"].Features.RemoveAll(merged.Contains);
+					return true;
+				case "THEME_POLY2ARCS": case "THEME_POLY2ARCANDPOINTS":
+					if (th == null) return false;
+					foreach (Feature f in th.Sets["POLYGON"].Features.ToList())
+					{
+						foreach (double[] ring in f.Parts()) th.Sets["ARC"].Add(Feature.LineShape(3, new[] { ring }));
+						if (key == "THEME_POLY2ARCANDPOINTS" && f.Box != null) CopyValues(th.Sets["POINT"], th.Sets["POINT"].Add(Feature.PointShape(f.Centre()[0], f.Centre()[1])), f);
+					}
+					return true;
+				case "THEME_CLEAN_ARCS":
+					if (th == null) return false;
+					List<Feature> arcs = th.Sets["ARC"].Features;
+					arcs.RemoveAll(a => arcs.Take(arcs.IndexOf(a)).Any(b => SameLine(a, b)));
+					return true;
+				case "THEME_CLEAN":
+					if (th == null) return false;
+					foreach (double[] line in th.Sets["ARC"].Features.SelectMany(a => a.Parts()).Where(l => l.Length >= 8 && l[0] == l[l.Length - 2] && l[1] == l[l.Length - 1]))
+						th.Sets["POLYGON"].Add(Feature.LineShape(5, new[] { line }));
+					return true;
+				case "THEME_IDENTITY":
+					Theme over = Find(Arg(t, 3)), result = Find(Arg(t, 4));
+					if (set == null || over == null || result == null) return false;
+					foreach (Feature f in set.Features.Where(x => x.Box != null))
+					{
+						Feature copy = result.Sets["POLYGON"].Add(f.Shape);
+						CopyValues(result.Sets["POLYGON"], copy, f, set);
+						Feature under = over.Sets["POLYGON"].Features.FirstOrDefault(o => o.Contains(f.Centre()[0], f.Centre()[1]));
+						if (under != null) CopyValues(result.Sets["POLYGON"], copy, under, over.Sets["POLYGON"]);
+					}
+					return true;
 				case "ADDITEM": case "ADDITEM_FORMULA":
 					if (set == null || Arg(t, 3) == "" || set.Find(t[3]) != null) return false;
 					int len, dec, off = key == "ADDITEM" ? 0 : 1;
@@ -420,7 +482,11 @@ namespace ActiveXStandIns
 				case "ZOOM_THEME": return th != null && Zoom(th.Extent);
 				case "ZOOM_THEME_SELECTED": return th != null && Zoom(FeatureSet.Union(th.Sets.Values.SelectMany(s => s.Selected).Select(f => f.Box)));
 				default:
-					return true;
+					if (!key.StartsWith("LEGEND_")) return true;
+					string slot = Arg(t, 2).ToUpperInvariant() == "POLYGONBORDER" ? "POLYGON" : Arg(t, 2);
+					if (th == null || Kind(slot) == null) return false;
+					if (!th.Styles.ContainsKey(slot)) th.Styles[slot] = new Legend(Kind(slot));
+					return th.Styles[slot].Change(key, Arg(t, 2).ToUpperInvariant(), t.Skip(3).ToList(), Numbers);
 			}
 		}
 
@@ -515,10 +581,17 @@ namespace ActiveXStandIns
 				case 32854: Draw(); return true;                                // redraw
 				case 33032: if (active != null) Delete(active, "POLYGON", true); return active != null;
 				case 32784: if (active != null) Delete(active, "ARC", true); return active != null;
+				case 33033: if (active != null) Delete(active, "POLYGON", false); return active != null;   // delete all polygons
+				case 57643: return Restore(undo, redo);
+				case 57644: return Restore(redo, undo);
 				case 57634: return Copy(null, false);
 				case 57635: return Copy(null, true);
 				case 57637: return Paste(null);
-				default: return true;
+				default:
+					// The engine's tools: measure, identify, the polygon editing tools, the magic wand.
+					int[] ids = { 32858, 32859, 32860, 33374, 33025, 33026, 33027, 33028, 33029, 33612 }, states = { 70, 71, 72, 193, 120, 121, 122, 100, 102, 200 };
+					if (Array.IndexOf(ids, id) >= 0) SetState(states[Array.IndexOf(ids, id)]);
+					return true;
 			}
 		}
 
@@ -542,13 +615,14 @@ namespace ActiveXStandIns
 		private void Delete(Theme th, string kind, bool onlySelected)
 		{
 			FeatureSet set = th.Sets[kind];
+			Remember();
 			set.Features.RemoveAll(f => !onlySelected || f.Selected);
 			set.Cursor = -1;
 			modified = true;
 			Fire(Fired.FeaturesDeleted, th.Name, kind.ToLowerInvariant(), onlySelected ? "selection" : "all");
 		}
 
-		/// <summary>Copies the selected features of the active theme (of one kind, or of all kinds).</summary>
+		/// <summary>Copies the selected features of the active theme, or all when none is selected (of one kind, or of all kinds).</summary>
 		private bool Copy(string kind, bool cut)
 		{
 			if (active == null) return false;
@@ -557,9 +631,10 @@ namespace ActiveXStandIns
 			{
 				FeatureSet from = active.Sets[k], copy = new FeatureSet(from.ShapeType);
 				copy.Fields.AddRange(from.Fields);
-				foreach (Feature f in from.Selected) CopyInto(copy, f);
+				bool some = from.Selected.Any();   // with none selected, all are taken
+				foreach (Feature f in some ? from.Selected : from.Features) CopyInto(copy, f);
 				clipboard[k] = copy;
-				if (cut) Delete(active, k, true);
+				if (cut) Delete(active, k, some);
 			}
 			return true;
 		}
@@ -567,6 +642,7 @@ namespace ActiveXStandIns
 		private bool Paste(string kind)
 		{
 			if (active == null) return false;
+			Remember();
 			foreach (var c in clipboard.Where(x => kind == null || x.Key == kind))
 			{
 				FeatureSet to = active.Sets[c.Key];
@@ -581,6 +657,39 @@ namespace ActiveXStandIns
 		{
 			Feature copy = to.Add(f.Shape);
 			foreach (var v in f.Values) copy.Values[v.Key] = v.Value;
+		}
+
+		/// <summary>Gives a feature the values of another, adding the fields of the other's set that its own set lacks.</summary>
+		private static void CopyValues(FeatureSet to, Feature copy, Feature f, FeatureSet from = null)
+		{
+			foreach (Field fd in (from ?? to).Fields.Where(x => to.Find(x.Name) == null).ToList()) to.Fields.Add(fd);
+			foreach (var v in f.Values) copy.Values[v.Key] = v.Value;
+		}
+
+		/// <summary>Two lines through the same points, in either direction.</summary>
+		private static bool SameLine(Feature a, Feature b)
+		{
+			Func<Feature, string> key = f => string.Join(";", f.Parts().SelectMany(p => Enumerable.Range(0, p.Length / 2).Select(i => p[2 * i] + " " + p[2 * i + 1])).Distinct().OrderBy(x => x));
+			return key(a) == key(b);
+		}
+
+		/// <summary>The features of every theme before a change, for undo (57643); redo (57644) takes back an undo.</summary>
+		private void Remember()
+		{
+			undo.Add(Snapshot());
+			redo.Clear();
+		}
+
+		private Dictionary<FeatureSet, List<Feature>> Snapshot() { return themes.SelectMany(x => x.Sets.Values).ToDictionary(x => x, x => x.Features.ToList()); }
+
+		private bool Restore(List<Dictionary<FeatureSet, List<Feature>>> from, List<Dictionary<FeatureSet, List<Feature>>> to)
+		{
+			if (from.Count == 0) return false;
+			to.Add(Snapshot());
+			foreach (var s in from[from.Count - 1]) { s.Key.Features.Clear(); s.Key.Features.AddRange(s.Value); s.Key.Cursor = -1; }
+			from.RemoveAt(from.Count - 1);
+			modified = true;
+			return true;
 		}
 
 		private bool LoadRaster(Theme th, string file, string command)
@@ -629,6 +738,7 @@ namespace ActiveXStandIns
 		private void SetState(int state)
 		{
 			interactState = state;
+			drawn.Clear();
 			events.Raise(s => s.InteractStateChanged(state));
 			Fire(Fired.InteractStateChanged, state.ToString(Inv));
 		}
@@ -697,10 +807,72 @@ namespace ActiveXStandIns
 		protected override void OnMouseMove(MouseEventArgs e)
 		{
 			base.OnMouseMove(e);
+			if (e.Button == MouseButtons.Left && interactState == 113 && drawn.Count > 0) drawn.Add(World(e.X, e.Y));
 			if (!EnableMouseMove) return;
 			string x = (extent[0] + e.X * Width2() / ClientW()).ToString("R", Inv), y = (extent[3] - e.Y * Height2() / ClientH()).ToString("R", Inv);
 			events.Raise(s => s.CoordinateChange(x, y));
 			Fire(Fired.CoordChange, x, y);
+		}
+
+		/// <summary>The points of a drawn line, one a pixel.</summary>
+		private List<double[]> Stroke(List<double[]> points)
+		{
+			double step = Width2() / ClientW();
+			var path = new List<double[]>(points);
+			for (int i = 1; i < points.Count; i++)
+			{
+				double[] p = points[i - 1], q = points[i];
+				int n = (int)(Math.Sqrt(Math.Pow(q[0] - p[0], 2) + Math.Pow(q[1] - p[1], 2)) / step);
+				for (int k = 1; k < n; k++) path.Add(new[] { p[0] + (q[0] - p[0]) * k / n, p[1] + (q[1] - p[1]) * k / n });
+			}
+			return path;
+		}
+
+		private double[] World(int x, int y) { return new[] { extent[0] + x * Width2() / ClientW(), extent[3] - y * Height2() / ClientH() }; }
+
+		// The engine's mouse tools on the active theme's polygons, in world coordinates: the box
+		// (110) and rubber (113) selections and the line (70) and rectangle (71) measures are dragged;
+		// the polygon selection (111) and measure (72) are clicked point by point and closed by a
+		// double click. Measures are reported by MeasuredLine / MeasuredRect; a polygon's area comes
+		// as MeasuredLine(area, -1, -1, -1), the form the program reads as an area.
+		protected override void OnMouseDown(MouseEventArgs e)
+		{
+			base.OnMouseDown(e);
+			if (e.Button != MouseButtons.Left) return;
+			if (interactState != 111 && interactState != 72) drawn.Clear();
+			drawn.Add(World(e.X, e.Y));
+		}
+
+		protected override void OnMouseUp(MouseEventArgs e)
+		{
+			base.OnMouseUp(e);
+			if (e.Button != MouseButtons.Left || drawn.Count == 0 || interactState == 111 || interactState == 72) return;
+			double[] a = drawn[0], b = World(e.X, e.Y);
+			drawn.Add(b);
+			if (interactState == 110 && active != null)
+				Execute("THEME_SELECTION_BYRECT", new[] { "", active.Name, "POLYGON" }.Concat(a.Concat(b).Select(v => v.ToString("R", Inv))).ToList(), "");
+			else if (interactState == 113 && active != null)
+			{
+				List<string> rule = Tokens(rubberExclude);   // attr op value: those polygons are left out
+				FeatureSet set = active.Sets["POLYGON"];
+				List<double[]> path = Stroke(drawn);
+				Select(active, set, set.Features.Where(f => path.Any(p => f.Contains(p[0], p[1])) && !(rule.Count > 2 && Compare(f.Get(rule[0]), rule[1], rule[2]))).ToList(), "NEW");
+			}
+			else if (interactState == 70) events.Raise(x => x.MeasuredLine(a[0], a[1], b[0], b[1]));
+			else if (interactState == 71) events.Raise(x => x.MeasuredRect(Math.Min(a[0], b[0]), Math.Min(a[1], b[1]), Math.Max(a[0], b[0]), Math.Max(a[1], b[1])));
+			drawn.Clear();
+		}
+
+		protected override void OnMouseDoubleClick(MouseEventArgs e)
+		{
+			base.OnMouseDoubleClick(e);
+			if (drawn.Count < 3 || (interactState != 111 && interactState != 72)) return;
+			var area = new Feature { Shape = Feature.LineShape(5, new[] { drawn.SelectMany(p => p).Concat(drawn[0]).ToArray() }) };
+			area.Box = Feature.BoxOf(area.Shape);
+			double size = Math.Abs(Feature.Area(area.Parts()[0]));
+			if (interactState == 72) events.Raise(x => x.MeasuredLine(size, -1, -1, -1));
+			else if (active != null) Select(active, active.Sets["POLYGON"], active.Sets["POLYGON"].Features.Where(f => f.Box != null && area.Contains(f.Centre()[0], f.Centre()[1])).ToList(), "NEW");
+			drawn.Clear();
 		}
 
 		#endregion
@@ -767,6 +939,7 @@ namespace ActiveXStandIns
 			for (int i = 0; i < s.Length;)
 			{
 				if (char.IsWhiteSpace(s[i])) { i++; continue; }
+				if (string.CompareOrdinal(s, i, "|||", 0, 3) == 0 && (i + 3 == s.Length || char.IsWhiteSpace(s[i + 3]))) { t.Add(""); i += 3; continue; }   // an empty argument
 				int end = s[i] == '|' ? s.IndexOf('|', i + 1) : i;
 				if (s[i] == '|') { if (end < 0) end = s.Length; t.Add(s.Substring(i + 1, end - i - 1)); i = end + 1; continue; }
 				while (end < s.Length && !char.IsWhiteSpace(s[end])) end++;
