@@ -66,8 +66,8 @@ Public Class madDensitySlicing
     End Sub
 
     Friend Sub ResetSelectedFeatures(ByVal FlagDialog As Boolean)
-        Dim NChiave As Long = Theme.ThemeNumPolygons()
-        Dim NChiaveSel As Long = Theme.ThemeNumPolygons(, , True)
+        Dim NChiave As Long = Theme.ThemeNumPolygons(DichiarazioniGeoVIS.ThemeType.Current)
+        Dim NChiaveSel As Long = Theme.ThemeNumPolygons(DichiarazioniGeoVIS.ThemeType.Current, , True)
         If Val(NChiaveSel) = 0 And FlagDialog Then MsgBox(My.Resources.InfoNoSelectedFeatures)
         lblMessage.Text = My.Resources.InfoSelectedFeatures & " " & NChiaveSel & " / " & NChiave
     End Sub

@@ -11,9 +11,9 @@ Public Class madSelectionLimit
     End Sub
 
     Private Sub madSelectionLimit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Only user closes mark "cancel". Apply and the other button hide the form, so Tag stays
-        ' "".
-        If e.CloseReason = CloseReason.UserClosing Then
+        ' Only user closes mark "cancel". Apply and the other button set CanClose and hide the
+        ' form, so Tag stays "" also where hiding a dialog raises this event.
+        If e.CloseReason = CloseReason.UserClosing And Not CanClose Then
             Me.Tag = "cancel"
         End If
     End Sub
