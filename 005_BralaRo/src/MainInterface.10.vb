@@ -1281,7 +1281,7 @@ OKslicing:
                 Else
                     '--------------------------------------------------------------------------
                     MainForm.ShArcMF.TNLexecute("THEME_DELPOLYGONS |SegmentationBackup|")
-                    MainForm.ShArcMF.TNLexecute("THEME_ARCS |SegmentationBackup|") : MainForm.ShArcMF.TNLexecute("THEME_DELPOINTS |SegmentationBackup|")
+                    MainForm.ShArcMF.TNLexecute("THEME_DELARCS |SegmentationBackup|") : MainForm.ShArcMF.TNLexecute("THEME_DELPOINTS |SegmentationBackup|")
                 End If
                 ' Selecting every polygon first makes the temporary shapefile hold the whole
                 ' layer.
