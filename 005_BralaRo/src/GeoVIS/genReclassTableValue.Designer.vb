@@ -57,7 +57,6 @@ Partial Class genReclassTableValue
         'btOK
         '
         Me.btOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btOK.Location = New System.Drawing.Point(344, 445)
         Me.btOK.Name = "btOK"
         Me.btOK.Size = New System.Drawing.Size(153, 25)

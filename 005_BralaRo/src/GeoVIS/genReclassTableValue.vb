@@ -191,12 +191,13 @@ Public Class genReclassTableValue
     End Sub
 
     ''' <summary>
-    ''' Typed text is reverted to the committed attribute, so only list selection can change it,
-    ''' except while Tag is "START".
+    ''' Typed text is reverted to the committed attribute, so only list selection can change it
+    ''' (also where the list raises this event before SelectedIndexChanged), except while Tag is
+    ''' "START".
     ''' </summary>
     Private Sub cmbAttribute_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbAttribute.TextChanged
         If cmbAttribute.Tag = "START" Then Exit Sub
-        If cmbAttribute.Text <> cmbAttribute.Tag Then
+        If cmbAttribute.Text <> cmbAttribute.Tag And Not (cmbAttribute.SelectedIndex >= 0 AndAlso cmbAttribute.SelectedItem.ToString = cmbAttribute.Text) Then
             cmbAttribute.Text = CType(cmbAttribute.Tag, String)
         End If
     End Sub
@@ -371,9 +372,8 @@ Public Class genReclassTableValue
 
         'Rinnovo la situazione...
         cmbAttribute.Tag = String.Empty
-        ' The list is reloaded from the written data, and the dialog stays open. btOK has
-        ' DialogResult OK, so FormClosing would otherwise close it; setting DoNotClose below
-        ' prevents that.
+        ' The list is reloaded from the written data, and the dialog stays open (btOK has no
+        ' DialogResult).
         Call cmbAttribute_SelectedIndexChanged(Me, New System.EventArgs)
         btOK.Enabled = False
         CloseAction = ClosingType.DoNotClose
