@@ -1,11 +1,13 @@
 // STAND-IN: the map editor ActiveX control TNxeditor (CLSID 110CCA65-DD35-11D3-AAFF-00A02451AB7C),
 // which the program drives with text commands (TNLexecute) and queries (TNLrequest). It keeps the
 // state that the program reads back: the project (path, modified flag), the themes in order (name,
-// shapefiles and raster, visibility of points/arcs/polygons/raster, legend files), the active
-// theme, each theme's features with their attributes (Features.cs), the selection and a cursor over
-// it, the extent with its zoom history, the interact state. Every command is kept in order; a
+// shapefiles and raster, visibility of points/arcs/polygons/raster, legend files and their items
+// (Legend.cs)), the active theme, each theme's features with their attributes (Features.cs), the
+// selection and a cursor over it, the extent with its zoom history, the interact state, an undo
+// history of the features. Every command is kept in order; a
 // recording between BATCH_START and BATCH_STOP is written to the file named. Commands that open
-// the engine's own dialogs or draw are recorded and answered, not rebuilt: it draws no map.
+// the engine's own dialogs or draw are recorded and answered, not rebuilt: it draws no map. Its
+// mouse tools (selection by box, polygon or rubber; measures) act on mouse input in world units.
 // Arguments are separated by blanks; |text| is one argument that may hold blanks.
 using System;
 using System.Collections.Generic;
@@ -424,8 +426,8 @@ namespace ActiveXStandIns
 					return true;
 				case "THEME_CLEAN_ARCS":
 					if (th == null) return false;
-					List<Feature> arcs = th.Sets["ARC"].Features;
-					arcs.RemoveAll(a => arcs.Take(arcs.IndexOf(a)).Any(b => SameLine(a, b)));
+					List<Feature> arcs = th.Sets["ARC"].Features, doubles = arcs.Where((a, i) => arcs.Take(i).Any(b => SameLine(a, b))).ToList();
+					arcs.RemoveAll(doubles.Contains);
 					return true;
 				case "THEME_CLEAN":
 					if (th == null) return false;

@@ -41,7 +41,7 @@ Public Class EditingJobsTests
                         End Sub)
     End Sub
 
-    ''' <summary>Drags on the map; a message the editor's answer shows is answered by reading it.</summary>
+    ''' <summary>Drags on the map; with shows, the message box the program then shows is closed and its text returned.</summary>
     Private Shared Function Drag(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, Optional ByVal shows As Boolean = False) As String
         Dim shown As New List(Of String)
         Mouse("Down", x1, y1) : Mouse("Move", x2, y2)
@@ -50,7 +50,7 @@ Public Class EditingJobsTests
         Return shown.FirstOrDefault()
     End Function
 
-    ''' <summary>Clicks the points in turn and double-clicks the last, as a polygon is drawn.</summary>
+    ''' <summary>Clicks the points in turn and double-clicks the last, as a polygon is drawn (shows: as Drag).</summary>
     Private Shared Function ClickPolygon(ByVal shows As Boolean, ByVal ParamArray xy() As Integer) As String
         Dim shown As New List(Of String)
         For i As Integer = 0 To xy.Length - 1 Step 2
