@@ -86,6 +86,8 @@ Public Class genCreateRampLegend
     Private Sub btCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
         ' Cancel button pressed
         Me.CanClose = True
+        ' Where the button's close ran before this handler (Mono), it is asked again now.
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
@@ -97,6 +99,7 @@ Public Class genCreateRampLegend
 
         ' Returns the selected options
         Me.CanClose = True
+        Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
 

@@ -86,6 +86,8 @@ Public Class genPresetSymbology
 
     Private Sub btClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btClose.Click
         Me.CanClose = True
+        ' Where the button's close ran before this handler (Mono), it is asked again now.
+        Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
 

@@ -75,14 +75,6 @@ Public Class EditingJobsTests
         Return CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
     End Function
 
-    ''' <summary>
-    ''' Presses a dialog button. Under Mono a button's DialogResult closes the dialog before its
-    ''' Click handler runs, so a dialog that allows its close in that handler needs a second press.
-    ''' </summary>
-    Private Shared Sub Press(ByVal b As Button)
-        b.PerformClick()
-        If b.FindForm().DialogResult = DialogResult.None AndAlso b.DialogResult <> DialogResult.None Then b.PerformClick()
-    End Sub
 
     Private Shared Function Find(Of T As Control)(ByVal f As Form, ByVal name As String) As T
         Return CType(ProgramHost.AllControls(f).First(Function(c) c.Name = name), T)
@@ -92,7 +84,7 @@ Public Class EditingJobsTests
     Private Shared Sub AnswerAttribute(ByVal name As String)
         ProgramHost.Answer(Sub(f As Form)
                                Find(Of ListBox)(f, "listAttribute").SelectedItem = name
-                               Press(Find(Of Button)(f, "btOK"))
+                               Find(Of Button)(f, "btOK").PerformClick()
                            End Sub)
     End Sub
 
@@ -148,7 +140,6 @@ Public Class EditingJobsTests
         ProgramHost.Answer(Sub(f As Form) f.Close())
         ProgramHost.Execute("POLSselectBYBLINDRUBBER")
         Assert.NotEqual("113", ProgramHost.Request("INTERACT_STATE"))
-        Threading.Thread.Sleep(200)   ' the host sees the dialog closed before the program shows the same one again
         ProgramHost.Answer(Sub(f As Form) Find(Of Button)(f, "btDoNotApply").PerformClick())
         ProgramHost.Execute("POLSselectBYBLINDRUBBER")
         Assert.Equal("113", ProgramHost.Request("INTERACT_STATE"))
@@ -420,7 +411,7 @@ Public Class EditingJobsTests
                                d.BeginInvoke(Sub()
                                                  d.btOK.PerformClick()
                                                  stayed = d.Visible
-                                                 Press(d.btCancel)
+                                                 d.btCancel.PerformClick()
                                              End Sub)
                            End Sub)
         ProgramHost.Execute("GENEreclassTable")
@@ -471,7 +462,7 @@ Public Class EditingJobsTests
                                          Catch ex As Exception
                                              failure = ex
                                          End Try
-                                         If i + 1 < steps.Length And failure Is Nothing Then d.BeginInvoke(run, i + 1) Else Press(d.btClose)
+                                         If i + 1 < steps.Length And failure Is Nothing Then d.BeginInvoke(run, i + 1) Else d.btClose.PerformClick()
                                      End Sub
                                d.BeginInvoke(run, 0)
                            End Sub)
@@ -502,7 +493,7 @@ Public Class EditingJobsTests
                     Sub(d)
                         d.tvSymbology.SelectedNode = Node(d.tvSymbology, "Colour ramp symbology")
                         AnswerAttribute("NUM")
-                        ProgramHost.Answer(Sub(f As Form) Press(Find(Of Button)(f, "btOK")))
+                        ProgramHost.Answer(Sub(f As Form) Find(Of Button)(f, "btOK").PerformClick())
                         d.btApplyPreset.PerformClick()
                     End Sub,
                     Sub(d)

@@ -143,6 +143,8 @@ Friend NotInheritable Class ProgramHost
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse Not f.Visible OrElse answered.Contains(f) Then Continue For
             answered.Add(f)
+            ' a dialog shown again (the program keeps its forms) is a new dialog to answer
+            AddHandler f.VisibleChanged, Sub(o, a) If Not CType(o, Form).Visible Then answered.Remove(CType(o, Form))
             If answers.Count > 0 Then
                 answers.Dequeue()(f)
             Else

@@ -296,6 +296,8 @@ Public Class genReclassTableValue
             Else
                 CloseAction = ClosingType.ForceClosing
             End If
+            ' Where the button's close ran before this handler (Mono), it is asked again now.
+            Me.DialogResult = Windows.Forms.DialogResult.Cancel
         End If
 
     End Sub
