@@ -53,6 +53,7 @@ namespace ActiveXStandIns
 		private readonly List<Theme> themes = new List<Theme>();
 		private readonly List<string> commands = new List<string>();
 		private readonly Dictionary<string, string> kept = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+		private readonly Dictionary<string, string> dialogAnswers = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
 		private readonly List<double[]> history = new List<double[]>();
 		private Dictionary<string, FeatureSet> clipboard = new Dictionary<string, FeatureSet>();
 		private Theme active;
@@ -224,6 +225,7 @@ namespace ActiveXStandIns
 				case "PROJECT_SETADVANCED": advanced = Flag(Arg(t, 1)); return true;
 				case "PROJECT_SAVEAS": SaveProject(Arg(t, 1)); return true;
 				case "GOOGLE_INTERFACE": googleOpen = Flag(Arg(t, 1)); return true;
+				case "IMAGEPROCESSING_DIALOG_RESULT": dialogAnswers[Arg(t, 1)] = Arg(t, 2); return true;
 				case "SET_BACK_COLOR":
 					double[] c = Numbers(t, 1, 3);
 					if (c != null) BackColor = Color.FromArgb((int)c[0], (int)c[1], (int)c[2]);
@@ -481,9 +483,14 @@ namespace ActiveXStandIns
 				case "INTERACT_STATE": return interactState.ToString(Inv);
 				case "GOOGLE_INTERFACE_ISOPEN": return googleOpen ? "1" : "0";
 				case "HDC_DRAW_LAST_CELLSIZE": return lastCellSize;
-				// No engine window is open, no RaDEx source is connected and no engine dialog was confirmed.
-				case "DOTGRID_ISOPEN": case "MAGICWAND_DLG_ISOPEN": case "RADEX_ISCONNECTED": case "IMAGEPROCESSING_DIALOG_RESULT":
+				// No engine window is open and no RaDEx source is connected.
+				case "DOTGRID_ISOPEN": case "MAGICWAND_DLG_ISOPEN": case "RADEX_ISCONNECTED":
 					return "0";
+				// The image-processing dialogs are not shown: dialog NAME answers what was set for it
+				// (IMAGEPROCESSING_DIALOG_RESULT NAME value, 1 = confirmed), else 0 (cancelled).
+				case "IMAGEPROCESSING_DIALOG_RESULT":
+					string answer;
+					return dialogAnswers.TryGetValue(Arg(t, 1), out answer) ? answer : "0";
 				// The dialog is not shown, so the combination stays as asked.
 				case "IMAGE_COMBINE_RGB_THEMES_DIALOG": return Request.Trim().Substring(t[0].Length).Trim();
 				default:
