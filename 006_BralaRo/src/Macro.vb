@@ -113,8 +113,7 @@ Public Class Macro
             gbEditor.SetMacroToLoad(Trim(FileToLoad))
         End If
 
-        ' OwnerForm is read late-bound here, so at run time it must expose a ShArc member.
-        gbEditor.tShArc = OwnerForm.ShArc
+        gbEditor.tShArc = tShArc
 
         ' This blocks until the editor is closed, so the owner reset and command below run only
         ' after that.
