@@ -103,7 +103,7 @@ Public Class GeoVISpro
         Try
             If UpgradeAddress = String.Empty Then Throw New WebException(My.Resources.RemoteNoConnectionAvailable)
             Using Client As New WebClient
-                Answer = Split(Client.DownloadString(UpgradeAddress & "?version=" & Application.ProductVersion), vbLf)
+                Answer = Split(Client.DownloadString(UpgradeAddress & "?version=" & My.Application.Info.Version.ToString), vbLf)
             End Using
             Latest = New Version(Trim(Replace(Answer(0), vbCr, "")))
         Catch ex As Exception
@@ -111,7 +111,7 @@ Public Class GeoVISpro
             Exit Sub
         End Try
 
-        If Latest > New Version(Application.ProductVersion) Then
+        If Latest > My.Application.Info.Version Then
             If MsgBox(My.Resources.RemoteUpgradeAvailable & " " & Latest.ToString & vbCr & My.Resources.RemoteNeedToUpgrade & vbCr & _
                       My.Resources.RemotePressOKtoOpenLink, MsgBoxStyle.OkCancel Or MsgBoxStyle.Information) = MsgBoxResult.Ok _
                       AndAlso Answer.Length > 1 AndAlso Trim(Answer(1)) <> String.Empty Then
