@@ -726,6 +726,7 @@ Public Class MainForm
         ' source label.
         buttonclicked = sender.FocusedItem.Name
 
+        ShowHelp(WebBrowserActions, "", buttonclicked, sender.FocusedItem.Text, "")
         ExecuteFunction(buttonclicked, "Actions tree: " & UCase(sender.FocusedItem.Text))
 
     End Sub
