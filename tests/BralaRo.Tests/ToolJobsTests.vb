@@ -1,0 +1,211 @@
+Imports System.Net.Sockets
+Imports BralaRo.GeoVIS
+
+''' <summary>
+''' Issue 12: Google overlay (J33), macros (J34), printing (J35), help, about and the upgrade check
+''' (J36), the DEBUG utilities (J40).
+''' </summary>
+Public Class ToolJobsTests
+
+    <Fact>
+    Public Sub GoogleOverlayOpensWithItsToolsAndChangesTransparency()
+        JobSteps.NewMainLayer({"CODE"}, {"A"})
+        Dim sent() As String = JobSteps.Recorded("GOGLshow")
+        JobSteps.AssertSent(sent, "GOOGLE_INTERFACE ON", "GOOGLE_ALPHA 220", "GOOGLE_INTERACT_STATUS DEFAULT")
+        Assert.True(ProgramHost.Run(Function() MainInterface.ToolMenuEnabled("GOGLfind") And MainInterface.GoogleInterface))
+        ProgramHost.Execute("GOGLlight")
+        Assert.Equal("210", ProgramHost.Request("GOOGLE_ALPHA"))
+        ProgramHost.Execute("GOGLheavy")
+        ProgramHost.Execute("GOGLheavy")
+        Assert.Equal("230", ProgramHost.Request("GOOGLE_ALPHA"))
+
+        JobSteps.AnswerMessage(DialogResult.OK)
+        ProgramHost.Answer(Sub(f) CType(f, madGoogleSegmentation).btApply.PerformClick())
+        sent = JobSteps.Recorded("GOGLsegment")
+        JobSteps.AssertSent(sent, "GOOGLE_CAPTURE2POLYGON |" & JobSteps.MainLayer & "| 0.0 300 0.0 1.0 10.0 POLYUNDER")
+
+        ProgramHost.Execute("GOGLshow")
+        Assert.Equal("0", ProgramHost.Request("GOOGLE_INTERFACE_ISOPEN"))
+        Assert.False(ProgramHost.Run(Function() MainInterface.ToolMenuEnabled("GOGLfind") Or MainInterface.GoogleInterface))
+    End Sub
+
+    <Fact>
+    Public Sub GoogleCaptureNeedsTheOverlayOpen()
+        JobSteps.NewMainLayer({"CODE"}, {"A"})
+        JobSteps.AnswerMessage(DialogResult.OK)
+        Dim sent() As String = JobSteps.Recorded("GOGLexportView")
+        Assert.Equal(BralaRo.My.Resources.ErrorStartGoogleBeforeContinue, JobSteps.Said.Single())
+        Assert.DoesNotContain(sent, Function(c) c.StartsWith("GOOGLE_CAPTURE2RASTER"))
+    End Sub
+
+    <Fact>
+    Public Sub MacroRecordsTheEditorCommandsSentBetweenStartAndStop()
+        Dim dir As String = JobSteps.NewMainLayer({"CODE"}, {"A"})
+        ProgramHost.Run(Sub() Settings.ProjectFolder = dir)
+        ProgramHost.Execute("MACROstart")
+        Assert.False(ProgramHost.Run(Function() MainInterface.ToolMenuEnabled("MACROstart")))
+        ProgramHost.Execute("GENEprinterSetup")
+        Dim shown As String = Nothing
+        ProgramHost.Answer(Sub(f)
+                               shown = CType(f, genEditMacro).rteTNL.Text
+                               f.Close()
+                           End Sub)
+        ProgramHost.Execute("MACROstop")
+        Dim tnl As String = Path.Combine(dir, "MacroTNL0.tnl")
+        Dim lines() As String = File.ReadAllLines(tnl)
+        Assert.Equal(File.ReadAllLines(Path.Combine(ProgramHost.Run(Function() Settings.DirSupport), "TNLhead.txt"))(0), lines(0))
+        Assert.Contains("PRINT_SETUP", lines)
+        Assert.DoesNotContain(lines, Function(l) l.Contains("BATCH_"))
+        Assert.Contains("PRINT_SETUP", shown)
+        Assert.True(ProgramHost.Run(Function() MainInterface.ToolMenuEnabled("MACROstart")))
+    End Sub
+
+    <Fact>
+    Public Sub MacroManagerSavesAndRunsANewMacroAndOpensItsHelp()
+        Dim tnl As String = Path.Combine(ProgramHost.NewFolder(), "print.tnl")
+        Dim help As Form = Nothing
+        ProgramHost.Run(Sub() Settings.MacroTNL = "")
+        ' the editor's buttons are pressed once this answer is over, so that the dialogs they open get theirs
+        ProgramHost.Answer(Sub(f) f.BeginInvoke(Sub()
+                                                    Dim editor = CType(f, genEditMacro)
+                                                    editor.rteTNL.AppendText("PRINT NO" & vbCrLf)
+                                                    editor.btSaveAs.PerformClick()
+                                                    editor.btRun.PerformClick()
+                                                    editor.btHelp.PerformClick()
+                                                    editor.Close()
+                                                End Sub))
+        JobSteps.AnswerFileName(tnl)
+        ProgramHost.Answer(Sub(f)
+                               help = f
+                               f.Close()
+                           End Sub)
+        Dim sent() As String = JobSteps.Recorded("MACROmanager")
+        Assert.StartsWith(File.ReadAllLines(Path.Combine(ProgramHost.Run(Function() Settings.DirSupport), "TNLhead.txt"))(0), File.ReadAllText(tnl))
+        JobSteps.AssertSent(sent, "APPLICATION_RUN |" & tnl & "|", "PRINT NO")
+        Assert.IsType(Of genBrowser)(help)
+        Assert.Equal(BralaRo.My.Resources.MacroHelp, help.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PrintingCommandsReachTheMapEditor()
+        Dim sent As New List(Of String)
+        For Each cmd In {"GENEpageSetup", "GENEprinterSetup", "GENEprint"}
+            sent.AddRange(JobSteps.Recorded(cmd))
+        Next
+        JobSteps.AssertSent(sent.ToArray(), "EXECUTE_MENU_COMMAND_ID 32894", "PRINT_SETUP", "PRINT NO")
+    End Sub
+
+    <Fact>
+    Public Sub HelpPageIsBuiltFromTheHelpTextAndTheEditedTextIsSaved()
+        Dim support As String = ProgramHost.Run(Function() Settings.DirSupport)
+        Dim text As String = Path.Combine(support, "GENEprint.txt")
+        File.WriteAllLines(text, {"Prints the map.", "--the ""view"" as shown"})
+        Try
+            ProgramHost.Run(Sub() MainInterface.ShowHelp(ProgramHost.Main.WebBrowserActions, "", "GENEprint", "Print", "&File > &Print"))
+            Dim page As String = ProgramHost.Run(Function() Settings.DirTemp & "GeoVISbrowser.htm")
+            Assert.Contains("<LI>the <B>VIEW</B> as shown<BR>", File.ReadAllText(page))
+            Assert.Contains("<i>(File > Print)</i>", File.ReadAllText(page))
+
+            ProgramHost.Answer(Sub(f) f.BeginInvoke(Sub()
+                                                        CType(f, genShowHtml).EditHtml.PerformClick()
+                                                        f.Close()
+                                                    End Sub))
+            ProgramHost.Answer(Sub(f)
+                                   Dim editor = CType(f, genEditTxt)
+                                   editor.RichTextEdit.Text = "Sends the map to the printer."
+                                   editor.Save.PerformClick()
+                                   editor.Close()
+                               End Sub)
+            ProgramHost.Run(Sub() ProgramHost.Main.OpenHelp.PerformClick())
+            Assert.Equal("Sends the map to the printer.", File.ReadAllText(text).Trim())
+            Assert.Contains("Sends the map to the printer.<BR>", File.ReadAllText(page))
+        Finally
+            File.Delete(text)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheVersionAndCopyrightYears()
+        Dim shown As String = Nothing
+        ProgramHost.Answer(Sub(f)
+                               Dim about = CType(f, appAbout)
+                               shown = about.Versione.Text & " " & about.Anno.Text
+                               f.Close()
+                           End Sub)
+        ProgramHost.Execute("HELPABOUT")
+        Assert.Equal("Version 1.0.0 © 2008-2012", shown)
+    End Sub
+
+    <Fact>
+    Public Sub UpgradeCheckTellsOfANewerVersionAndOfNoNewerOne()
+        Dim current As String = GetType(BralaRo.MainForm).Assembly.GetName().Version.ToString()
+        JobSteps.Said.Clear()
+        Try
+            For Each served In {"999.1", current}
+                Dim port As Integer = FreePort()
+                Using server = UpgradeServer.Program.Start(served, port)
+                    ProgramHost.Run(Sub() MainInterface.SaveSetting("Interface", "UpgradeAddress", "http://127.0.0.1:" & port & "/check"))
+                    JobSteps.AnswerMessage(DialogResult.Cancel)
+                    ProgramHost.Execute("HELPcheckUpgrade")
+                End Using
+            Next
+            Assert.StartsWith(BralaRo.My.Resources.RemoteUpgradeAvailable & " 999.1", JobSteps.Said(0))
+            Assert.Equal(BralaRo.My.Resources.RemoteSoftwareUpToDate, JobSteps.Said(1))
+        Finally
+            ProgramHost.Run(Sub() MainInterface.SaveSetting("Interface", "UpgradeAddress", ""))
+            JobSteps.Said.Clear()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpgradeCheckWithNoAnswerSaysItCouldNotCheckAndIsSilentAtStart()
+        JobSteps.Said.Clear()
+        Try
+            ProgramHost.Run(Sub() MainInterface.SaveSetting("Interface", "UpgradeAddress", "http://127.0.0.1:" & FreePort() & "/check"))
+            JobSteps.AnswerMessage(DialogResult.OK)
+            ProgramHost.Execute("HELPcheckUpgrade")
+            Assert.StartsWith(BralaRo.My.Resources.RemoteImpossibleToCheckUpgrade, JobSteps.Said.Single())
+            ' the check at start (not verbose) only speaks of an upgrade
+            ProgramHost.Run(Sub() Pro.CheckForUpgrade(False))
+        Finally
+            ProgramHost.Run(Sub() MainInterface.SaveSetting("Interface", "UpgradeAddress", ""))
+        End Try
+    End Sub
+
+    Private Shared Function FreePort() As Integer
+        Dim probe As New TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        FreePort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+    End Function
+
+    <Fact>
+    Public Sub DebugUtilitiesListHiddenToolsCopySupportTextsAndSaveTheEditorProject()
+        Dim tnp As String = Path.Combine(ProgramHost.NewFolder(), "editor.tnp")
+        JobSteps.Said.Clear()
+        JobSteps.AnswerMessage(DialogResult.OK)
+        ProgramHost.Execute("DEBUGgeneralHidden")
+        Assert.Contains("- GOGLEXPORTVIEW (", JobSteps.Said(0))
+        JobSteps.AnswerMessage(DialogResult.OK)
+        ProgramHost.Execute("DEBUGlccsINFO")
+        Assert.Equal("VELMELIN : not defined!", JobSteps.Said(1))
+        JobSteps.AnswerFileName(tnp)
+        ProgramHost.Execute("DEBUGsaveTNP")
+        Assert.Equal("TNPROJECT", File.ReadLines(tnp).First())
+        ' a help text still holding the placeholder counts as missing; the texts are named after the registered command
+        Dim support As String = ProgramHost.Run(Function() Settings.DirSupport)
+        File.Copy(Path.Combine(support, "Default.txt"), Path.Combine(support, "GENEPRINT.txt"))
+        Try
+            JobSteps.AnswerMessage(DialogResult.OK)
+            ProgramHost.Execute("DEBUGcopysupport")
+            Assert.Equal("Missing files:" & vbCrLf & " GENEPRINT.txt", JobSteps.Said(2))
+            Assert.True(File.Exists(Path.Combine(support, "TempCopy", "Edit", "GENEPRINT.txt")))
+        Finally
+            File.Delete(Path.Combine(support, "GENEPRINT.txt"))
+            Directory.Delete(Path.Combine(support, "TempCopy"), True)
+        End Try
+        Dim sent() As String = JobSteps.Recorded("DEBUGwinthemes")
+        JobSteps.AssertSent(sent, "THEME_WINDOW_SHOW " & ProgramHost.Run(Function() ProgramHost.Main.Handle.ToInt32()))
+    End Sub
+
+End Class
