@@ -96,15 +96,27 @@ Public Class ToolJobsTests
     End Sub
 
     <Fact>
-    Public Sub HelpPageIsBuiltFromTheHelpTextAndTheEditedTextIsSaved()
+    Public Sub HelpPageOfAnActionIsBuiltFromItsHelpTextAndTheEditedTextIsSaved()
+        ' an action of the actions tree that only asks the map editor for its table
+        Dim list As ListView = Nothing, item As ListViewItem = Nothing
+        ProgramHost.Run(Sub()
+                            For Each lv In ProgramHost.AllControls(ProgramHost.Main).OfType(Of ListView)()
+                                For Each it As ListViewItem In lv.Items
+                                    If String.Equals(it.Name, "MCMLshowTable", StringComparison.OrdinalIgnoreCase) Then list = lv : item = it
+                                Next
+                            Next
+                        End Sub)
         Dim support As String = ProgramHost.Run(Function() Settings.DirSupport)
-        Dim text As String = Path.Combine(support, "GENEprint.txt")
-        File.WriteAllLines(text, {"Prints the map.", "--the ""view"" as shown"})
+        Dim text As String = Path.Combine(support, item.Name & ".txt")
+        File.WriteAllLines(text, {"Opens the table.", "--the ""attributes"" as kept"})
         Try
-            ProgramHost.Run(Sub() MainInterface.ShowHelp(ProgramHost.Main.WebBrowserActions, "", "GENEprint", "Print", "&File > &Print"))
+            ProgramHost.Run(Sub()
+                                list.FocusedItem = item
+                                GetType(BralaRo.MainForm).GetMethod("ActionTreeListClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ProgramHost.Main, {list, EventArgs.Empty})
+                            End Sub)
             Dim page As String = ProgramHost.Run(Function() Settings.DirTemp & "GeoVISbrowser.htm")
-            Assert.Contains("<LI>the <B>VIEW</B> as shown<BR>", File.ReadAllText(page))
-            Assert.Contains("<i>(File > Print)</i>", File.ReadAllText(page))
+            Assert.Contains("<b>" & item.Text.ToUpper() & ":</b>", File.ReadAllText(page))
+            Assert.Contains("<LI>the <B>ATTRIBUTES</B> as kept<BR>", File.ReadAllText(page))
 
             ProgramHost.Answer(Sub(f) f.BeginInvoke(Sub()
                                                         CType(f, genShowHtml).EditHtml.PerformClick()
@@ -112,13 +124,13 @@ Public Class ToolJobsTests
                                                     End Sub))
             ProgramHost.Answer(Sub(f)
                                    Dim editor = CType(f, genEditTxt)
-                                   editor.RichTextEdit.Text = "Sends the map to the printer."
+                                   editor.RichTextEdit.Text = "Shows the attributes."
                                    editor.Save.PerformClick()
                                    editor.Close()
                                End Sub)
             ProgramHost.Run(Sub() ProgramHost.Main.OpenHelp.PerformClick())
-            Assert.Equal("Sends the map to the printer.", File.ReadAllText(text).Trim())
-            Assert.Contains("Sends the map to the printer.<BR>", File.ReadAllText(page))
+            Assert.Equal("Shows the attributes.", File.ReadAllText(text).Trim())
+            Assert.Contains("Shows the attributes.<BR>", File.ReadAllText(page))
         Finally
             File.Delete(text)
         End Try
