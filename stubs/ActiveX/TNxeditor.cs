@@ -58,7 +58,7 @@ namespace ActiveXStandIns
 		private Theme active;
 		private string projectPath = "", batchFile, lastCellSize = "", lastPortion = "", lastTranslate = "";
 		private List<string> batch;
-		private bool modified, advanced, googleOpen;
+		private bool modified, advanced, googleOpen, dotGridOpen;
 		private int interactState, historyAt = -1;
 		private double[] extent = { 0, 0, 100, 100 };
 
@@ -224,6 +224,7 @@ namespace ActiveXStandIns
 				case "PROJECT_SETADVANCED": advanced = Flag(Arg(t, 1)); return true;
 				case "PROJECT_SAVEAS": SaveProject(Arg(t, 1)); return true;
 				case "GOOGLE_INTERFACE": googleOpen = Flag(Arg(t, 1)); return true;
+				case "DOTGRID_IMPORT_FROM_POLYGONS": dotGridOpen = Find(Arg(t, 1)) != null; return dotGridOpen;
 				case "SET_BACK_COLOR":
 					double[] c = Numbers(t, 1, 3);
 					if (c != null) BackColor = Color.FromArgb((int)c[0], (int)c[1], (int)c[2]);
@@ -406,6 +407,22 @@ namespace ActiveXStandIns
 					Fire(Fired.AttributesChanged, th.Name, Kind(t[2]));
 					return true;
 
+				case "VELMELIN_CODE_POLYGONS_WITH_EXISTING_POLYGONS":
+					// |target| single mixed |coded| CODE LABEL PERC: each target polygon takes the values of the coded polygon
+					// under its centre (the two thresholds, for an overlay of areas, are not used here)
+					Theme coded = Find(Arg(t, 4));
+					if (th == null || coded == null) return false;
+					FeatureSet into = th.Sets["POLYGON"], from = coded.Sets["POLYGON"];
+					List<string> names = t.Skip(5).Where(n => from.Find(n) != null).ToList();
+					foreach (string n in names.Where(n => into.Find(n) == null)) into.Fields.Add(new Field { Name = n, Type = 'C', Length = 255 });
+					foreach (Feature f in into.Features.Where(f => f.Box != null))
+					{
+						Feature under = from.Features.FirstOrDefault(c => c.Contains((f.Box[0] + f.Box[2]) / 2, (f.Box[1] + f.Box[3]) / 2));
+						if (under != null) foreach (string n in names) f.Values[n] = under.Get(n);
+					}
+					Fire(Fired.AttributesChanged, th.Name, "POLYGON");
+					return true;
+
 				case "CLIPBOARD_EMPTY": clipboard.Clear(); return true;
 				case "CLIPBOARD_COPY": return Copy(Kind(Arg(t, 1)), false);
 				case "CLIPBOARD_PASTE": return Paste(Kind(Arg(t, 1)));
@@ -473,7 +490,7 @@ namespace ActiveXStandIns
 				case "RASTER_PORTION": return lastPortion;
 				case "LOADRASTER_TRANSLATE": return lastTranslate;
 				case "RASTER_INFO": return RasterInfo(Arg(t, 1));
-				case "ZOOM_CURREXTREME": return Text4(extent);
+				case "ZOOM_CURREXTREME": return " " + Text4(extent); // blank-led, as the program's readers expect (ZoomSaveExtents, project EXTENTS)
 				case "ZOOM_CURRSCALE": return CurrentScale().ToString("R", Inv);
 				case "PIXEL2WORLD":
 					double[] px = Numbers(t, 1, 2);
@@ -481,8 +498,9 @@ namespace ActiveXStandIns
 				case "INTERACT_STATE": return interactState.ToString(Inv);
 				case "GOOGLE_INTERFACE_ISOPEN": return googleOpen ? "1" : "0";
 				case "HDC_DRAW_LAST_CELLSIZE": return lastCellSize;
+				case "DOTGRID_ISOPEN": return dotGridOpen ? "1" : "0";   // the grid made from polygons, until deleted
 				// No engine window is open, no RaDEx source is connected and no engine dialog was confirmed.
-				case "DOTGRID_ISOPEN": case "MAGICWAND_DLG_ISOPEN": case "RADEX_ISCONNECTED": case "IMAGEPROCESSING_DIALOG_RESULT":
+				case "MAGICWAND_DLG_ISOPEN": case "RADEX_ISCONNECTED": case "IMAGEPROCESSING_DIALOG_RESULT":
 					return "0";
 				// The dialog is not shown, so the combination stays as asked.
 				case "IMAGE_COMBINE_RGB_THEMES_DIALOG": return Request.Trim().Substring(t[0].Length).Trim();
@@ -518,6 +536,7 @@ namespace ActiveXStandIns
 				case 57634: return Copy(null, false);
 				case 57635: return Copy(null, true);
 				case 57637: return Paste(null);
+				case 32823: dotGridOpen = false; return true;                  // delete the dot grid
 				default: return true;
 			}
 		}
@@ -703,6 +722,13 @@ namespace ActiveXStandIns
 			Fire(Fired.CoordChange, x, y);
 		}
 
+		/// <summary>A left click in the program's own coding states (40001-40003) is reported as event 36: 1, button, pixel x, pixel y.</summary>
+		protected override void OnMouseClick(MouseEventArgs e)
+		{
+			base.OnMouseClick(e);
+			if (e.Button == MouseButtons.Left && interactState >= 40001 && interactState <= 40003) Fire((Fired)36, "1", "0", e.X.ToString(Inv), e.Y.ToString(Inv));
+		}
+
 		#endregion
 
 		#region Other members of the control
@@ -880,6 +906,8 @@ namespace ActiveXStandIns
 				string token = Next;
 				at++;
 				if (token == "(") { string v = Or(); at++; return v; }
+				// CRC_NAME stands for a checksum of attribute NAME's text: its value compares the same way
+				if (token.StartsWith("CRC_", StringComparison.OrdinalIgnoreCase) && set.Find(token.Substring(4)) != null) return feature.Get(token.Substring(4));
 				if (!token.Equals("if", StringComparison.OrdinalIgnoreCase) || Next != "(") return set.Find(token) != null ? feature.Get(token) : token;
 				at++;
 				string condition = Or(); at++;
