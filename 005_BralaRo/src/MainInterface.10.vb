@@ -938,7 +938,7 @@ Partial Module MainInterface
                 End If
 
             Case "LCCSshowChanges"
-                If Pro.VELMELIN.IsSet(1) = False Then
+                If Pro.VELMELIN.IsSet(LCCSsettings.LCCSsettingType.LCCSactive) = False Then
                     '----------------------------
                     AudioUtilities.Beep()
                     MsgBox(My.Resources.InfoActiveSettingUndefined)
@@ -946,16 +946,16 @@ Partial Module MainInterface
                     ExecuteFunction_Base = True
                     Exit Function
                 Else
-                    ' Showing changes needs settings 1 and 2 both defined and using different code
+                    ' Showing changes needs the active and reference settings defined, with different code
                     ' fields; otherwise the settings dialog is opened.
-                    If Pro.VELMELIN.IsSet(2) = False Or (Pro.VELMELIN.GetCodeActive = Pro.VELMELIN.GetCodeReference) Then
+                    If Pro.VELMELIN.IsSet(LCCSsettings.LCCSsettingType.LCCSreference) = False Or (Pro.VELMELIN.GetCodeActive = Pro.VELMELIN.GetCodeReference) Then
                         '-------------------------------------------------------------------------------------
                         AudioUtilities.Beep()
                         MsgBox(My.Resources.InfoReferenceSettingUndefined)
                         ExecuteFunction("LCCSchangeSettings", "")
                         ExecuteFunction_Base = True
                         Exit Function
-                    ElseIf Pro.VELMELIN.IsSet(1) = False Or Pro.VELMELIN.IsSet(2) = False Or (Pro.VELMELIN.GetCodeActive = Pro.VELMELIN.GetCodeReference) Then
+                    ElseIf Pro.VELMELIN.IsSet(LCCSsettings.LCCSsettingType.LCCSactive) = False Or Pro.VELMELIN.IsSet(LCCSsettings.LCCSsettingType.LCCSreference) = False Or (Pro.VELMELIN.GetCodeActive = Pro.VELMELIN.GetCodeReference) Then
                         '-------------------------------------------------------------------------------------------------------------------
                         AudioUtilities.Beep()
                         MsgBox(My.Resources.InfoReferenceSettingUndefined)
@@ -967,7 +967,7 @@ Partial Module MainInterface
                         ' clash. It is computed from the two code fields and drawn on the main
                         ' layer with the DefaultChanges legend.
                         MainForm.ShArcMF.TNLexecute("DROPITEM |" & CurTheme & "| POLYGON Changed")
-                        MainForm.ShArcMF.TNLexecute("ADDITEM_FORMULA |" & CurTheme & "| POLYGON Changed |CRC_1990CODE != CRC_1995CODE| 1 1 0")
+                        MainForm.ShArcMF.TNLexecute("ADDITEM_FORMULA |" & CurTheme & "| POLYGON Changed |CRC_" & Pro.VELMELIN.GetCodeActive & " != CRC_" & Pro.VELMELIN.GetCodeReference & "| 1 1 0")
                         LoadLegendSHO(Settings.LayerMain, FeatureType.Polygons, General.VELMELINLegendType.StandardSingle, Settings.DirSupport & "DefaultChanges.sho")
                         MainForm.ShArcMultiViewerMain.Refresh()
                     End If
@@ -1239,7 +1239,7 @@ OKslicing:
                 NewOrderCommand += "|" & genCodePolByPol.cmbTargetTheme.Text & "| "
                 ' Register Number of samples for Seg & Mixed class
                 NewOrderCommand += Trim(LoadSetting("Interface", "Dot2SegSingle", "80")) & " "
-                NewOrderCommand += Trim(LoadSetting("Interface", "Dot2SegSMixed", "15")) & " "
+                NewOrderCommand += Trim(LoadSetting("Interface", "Dot2SegMixed", "15")) & " "
                 ' Register the name of the theme to be update, the fields of the input lines and how to update these lines using lines partition 
                 NewOrderCommand += "|" & genCodePolByPol.cmbSourceTheme.Text & "| " & genCodePolByPol.cmbCODE.Text & " " & genCodePolByPol.cmbUSERLABEL.Text & " " & genCodePolByPol.cmbPERC.Text
                 ' Register the command
