@@ -37,12 +37,15 @@ Public Class genSelectAttribute
 
     Private Sub btCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
         Me.CanClose = True
+        ' Set again now that the close is allowed: the button's own close may come first and be cancelled.
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
     Friend Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
         If Me.listAttribute.SelectedItems.Count > 0 Then
             Me.Tag = Me.listAttribute.SelectedItems(0).ToString
             Me.CanClose = True
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
             ' OK still sets DialogResult here, but the close is cancelled because CanClose stays
             ' False.
