@@ -169,7 +169,7 @@ Partial Module MainInterface
                         'Load VELMELIN legend
                         If madProjectByFolder.radCustom.Checked = True Then
                             If Trim(madProjectByFolder.txtLegend.Text) <> String.Empty Then
-                                FieldTemp = .SelectedPath & "\" & Trim(madProjectByFolder.txtLegend.Text)
+                                FieldTemp = Trim(madProjectByFolder.txtLegend.Text)
                                 MainForm.StatusMessage.Text = My.Resources.InfoSettingLegend & FieldTemp
                                 ' If the custom legend file is missing, no legend is loaded and no
                                 ' message is shown.

@@ -11,9 +11,8 @@ Public Class fraDeforestation
 
         lblType.Text = My.Resources.InfoType
         radLandCover.Text = My.Resources.InfoLandCoverDatabase
-        ' The designer already checks this, so no CheckedChanged fires here. The lists fill only
+        ' The type stays as the caller set it (the designer checks land cover). The lists fill only
         ' when ResetWindow runs or the type changes.
-        radLandCover.Checked = True
         radLandUse.Text = My.Resources.InfoLandUseDatabase
         lblStart.Text = My.Resources.InfoYear & " 1"
         lblEnd.Text = My.Resources.InfoYear & " 2"

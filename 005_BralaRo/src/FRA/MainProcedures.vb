@@ -68,10 +68,10 @@ Module MainProcedures
 
         attrInfo = String.Empty
         ' The list is lowercased and split on commas, so the match ignores case, and the matched
-        ' position is reused as the attribute index in the THEME_ATTRIBUTE request below.
-        If Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower) > 0 Then
+        ' position, counted from 1, is the attribute index in the THEME_ATTRIBUTE request below.
+        If Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower) >= 0 Then
 
-            attrInfo = UCase(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON " & Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower).ToString))
+            attrInfo = UCase(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON " & (Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower) + 1).ToString))
             attrDef = Split(attrInfo, ",")(1)
             attrSize = Split(attrInfo, ",")(2)
             ' The reply is uppercased and split on commas; field 1 must be "0" and field 2 is the
@@ -221,8 +221,9 @@ Module MainProcedures
         Dim attributes As String() = Split(Trim(attrList), ",", , CompareMethod.Text)
         For Each attribute In attributes
             If GeoVIS.Pro.VELMELIN.IsCodeLikeAttribute(attribute) Then
-                ' A name such as "co_lc_1990" is 10 characters, and Substring(6, 4) gives "1990".
-                If attribute.Length = 10 Then
+                ' A name such as "co_lc_1990" is 10 characters, of type "lc" (aType, LC or LU), and
+                ' Substring(6, 4) gives "1990".
+                If attribute.Length = 10 AndAlso attribute.Substring(3, 2) = aType Then
                     ' Val returns 0 for text that is not a number, so only four-digit numeric
                     ' years from 1000 up are kept.
                     If Val(attribute.Substring(6, 4)) > 999 Then
