@@ -1,0 +1,428 @@
+Imports BralaRo.GeoVIS
+Imports BralaRo.VELMELIN
+
+''' <summary>
+''' Issue 10: land-cover legends and coding (J23-J27). Each test starts a project of its own: a
+''' segmentation of three squares (a, b, c side by side, x 0-30), saved, with the VELMELIN3 legend
+''' "Forest" (classes A1 trees, B2 shrubs, mixed M1) opened on it with the code LC_CODE.
+''' </summary>
+Public Class LegendJobsTests
+
+    Friend Shared ReadOnly ForestLegend As String() = {"name=Forest",
+        "LC_LandCoverClass.A1.map_code=A1", "elements.A1.name=Trees", "elements.A1.UUID=u-a1",
+        "LC_LandCoverClass.A1.LC_HorizontalPattern_uuid.h1.name=Main layer",
+        "LC_LandCoverClass.A1.LC_HorizontalPattern_uuid.h1.LC_Stratum_uuid.s1.name=Upper stratum",
+        "LC_LandCoverClass.A1.LC_HorizontalPattern_uuid.h1.LC_Stratum_uuid.s1.elements_uuid.e1.name=Trees",
+        "LC_LandCoverClass.A1.LC_HorizontalPattern_uuid.h1.LC_Stratum_uuid.s1.elements_uuid.e1.id=E1",
+        "LC_LandCoverClass.B2.map_code=B2", "elements.B2.name=Shrubs",
+        "LC_LandCoverClass.B2.LC_HorizontalPattern_uuid.h2.name=Main layer",
+        "LC_LandCoverClass.B2.LC_HorizontalPattern_uuid.h2.LC_Stratum_uuid.s2.elements_uuid.e2.name=Shrubs",
+        "LC_MixedClasses.M1.map_code=M1", "LC_MixedClasses.M1.name=Trees and shrubs",
+        "LC_MixedClasses.M1.elements.A1.percentage.min=60", "LC_MixedClasses.M1.elements.A1.percentage.max=60",
+        "LC_MixedClasses.M1.elements.B2.percentage.min=40", "LC_MixedClasses.M1.elements.B2.percentage.max=40"}
+
+    ''' <summary>A new project with the segmentation loaded (MCMLload) and saved (PROJsaveas); its folder.</summary>
+    Friend Shared Function NewProject(ByVal fields() As String, ByVal ParamArray rows()() As String) As String
+        Dim dir As String = ProgramHost.NewFolder()
+        ProgramHost.Run(Sub() Servizio.SetProjectModified(False)) ' what an earlier test left is not saved
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("PROJnew")
+        ProgramHost.AnswerFile(TestShapefile.Write(dir, "seg", fields, rows))
+        ProgramHost.Execute("MCMLload")
+        ProgramHost.AnswerFile(Path.Combine(dir, "p.geovis"))
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("PROJsaveas")
+        Return dir
+    End Function
+
+    ''' <summary>LCCSstyleOPEN of a legend file, not copied into the project, with code field LC_CODE and the fields the dialog makes from it.</summary>
+    Friend Shared Sub OpenLegend(ByVal legend As String, Optional ByVal copyIntoProject As DialogResult = DialogResult.No)
+        ProgramHost.AnswerFile(legend)
+        ProgramHost.Answer(copyIntoProject)
+        AnswerLegendFields("LC_CODE")
+        ProgramHost.Execute("LCCSstyleOPEN")
+    End Sub
+
+    ''' <summary>Answers the legend's field dialog: the code field, the others made from it, Open (Cancel with no such field).</summary>
+    Friend Shared Sub AnswerLegendFields(ByVal code As String)
+        ProgramHost.Answer(Sub(f)
+                               Dim o = CType(f, velmelinOpenLegend)
+                               o.cmbCODE.SelectedItem = o.cmbCODE.Items.Cast(Of String).FirstOrDefault(Function(x) x.ToUpper() = code)
+                               o.btCreate.PerformClick()
+                               If o.butOpen.Enabled Then o.butOpen.PerformClick() Else o.butCancel.PerformClick()
+                           End Sub)
+    End Sub
+
+    Private Shared Function ForestProject() As String
+        Dim dir As String = NewProject({"NAME", "LC_CODE"}, {"a", ""}, {"b", "A1"}, {"c", ""})
+        File.WriteAllLines(Path.Combine(dir, "forest.velmelin"), ForestLegend)
+        OpenLegend(Path.Combine(dir, "forest.velmelin"))
+        Return dir
+    End Function
+
+    ''' <summary>The value of an attribute of the main layer's polygon number row (from 1).</summary>
+    Friend Shared Function Attr(ByVal name As String, ByVal row As Integer) As String
+        Return ProgramHost.Run(Function()
+                                   ProgramHost.Main.ShArcMF.TNLexecute("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON TNSHARCUNIQUEID = " & row)
+                                   Return ProgramHost.Main.ShArcMF.TNLrequest("THEME_SELECTED_ATTRIBVALUE |" & Settings.LayerMain & "| POLYGON |" & name & "|")
+                               End Function)
+    End Function
+
+    Friend Shared Sub Tnl(ByVal command As String)
+        ProgramHost.Run(Sub() ProgramHost.Main.ShArcMF.TNLexecute(command))
+    End Sub
+
+    ''' <summary>A left click on the map at world point x, y (the view set to 0 0 30 10).</summary>
+    Private Shared Sub ClickMap(ByVal x As Double, ByVal y As Double)
+        ProgramHost.Run(Sub()
+                            ProgramHost.Main.ShArcMF.TNLexecute("ZOOM_WINDOW 0 0 30 10")
+                            Dim map As Control = ProgramHost.Main.ShArcMF.Controls(0)
+                            Dim e As New MouseEventArgs(MouseButtons.Left, 1, CInt(x / 30 * map.ClientSize.Width), CInt((10 - y) / 10 * map.ClientSize.Height), 0)
+                            GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {e})
+                        End Sub)
+    End Sub
+
+    ''' <summary>A click on a node, as the tree view raises it.</summary>
+    Friend Shared Sub ClickNode(ByVal tree As TreeView, ByVal node As TreeNode)
+        GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0)})
+    End Sub
+
+    Private Shared Function Legend() As velmelinLegend
+        Return BralaRo.My.MyProject.Forms.velmelinLegend
+    End Function
+
+    ' ---- J23 legends
+
+    <Fact>
+    Public Sub OpenVelmelin3LegendLoadsItsClassesAndWritesTheShoBesideIt()
+        Dim dir As String = ForestProject()
+        Dim sho As String = Path.Combine(dir, "Forest_forest.sho")
+        Assert.Equal("Forest", ProgramHost.Run(Function() Pro.VELMELIN.LCCSlegendName))
+        Assert.Equal("LC_CODE LC_USLB LC_MODS", ProgramHost.Run(Function() Pro.VELMELIN.GetSetting(0)))
+        Assert.Equal({"A1", "B2", "M1"}, ProgramHost.Run(Function() General.LCCSlegendClasses.Cast(Of General.VelmelinClasses).Select(Function(c) c.Code).ToArray()))
+        Assert.True(ProgramHost.Run(Function() Legend().Visible))
+        Assert.Equal("POLYGON 3 LC_CODE", File.ReadAllLines(sho)(0))
+        ' the colours kept beside the legend are read back when it is opened again
+        Dim lines As String() = File.ReadAllLines(sho)
+        lines(3) = "1 1 1 2 3 0 0 0 0 0 0 0 0 0"
+        File.WriteAllLines(sho, lines)
+        OpenLegend(Path.Combine(dir, "forest.velmelin"))
+        Assert.Equal("1 2 3", ProgramHost.Run(Function() String.Join(" ", ClassCollection.ClassCollectionGetClassByInfo(General.VelmelinCollFindType.ByCode, "A1").Symbol.FillR, ClassCollection.ClassCollectionGetClassByInfo(General.VelmelinCollFindType.ByCode, "A1").Symbol.FillG, ClassCollection.ClassCollectionGetClassByInfo(General.VelmelinCollFindType.ByCode, "A1").Symbol.FillB)))
+    End Sub
+
+    <Fact>
+    Public Sub OpenLegendCopiedIntoTheProjectFolderLoadsTheCopy()
+        Dim dir As String = NewProject({"LC_CODE"}, {""})
+        Dim own As String = Path.Combine(ProgramHost.NewFolder(), "forest.velmelin")
+        File.WriteAllLines(own, ForestLegend)
+        OpenLegend(own, DialogResult.Yes)
+        Assert.Equal(Path.Combine(dir, "p", "forest.velmelin"), ProgramHost.Run(Function() Pro.VELMELIN.LCCSpath).Replace("\", "/"))
+        Assert.True(File.Exists(Path.Combine(dir, "p", "Forest_forest.sho")))
+    End Sub
+
+    <Fact>
+    Public Sub OpenLegendNeedsASavedProject()
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("PROJnew")
+        ProgramHost.Answer(DialogResult.OK) ' the message, and no file dialog
+        ProgramHost.Execute("LCCSstyleOPEN")
+    End Sub
+
+    <Fact>
+    Public Sub OpenAccessLegendStopsAtTheJetCall()
+        Dim dir As String = NewProject({"LC_CODE"}, {""})
+        File.WriteAllText(Path.Combine(dir, "land.mdb"), "")
+        ProgramHost.AnswerFile(Path.Combine(dir, "land.mdb"))
+        ProgramHost.Answer(DialogResult.No)
+        Dim e = Assert.Throws(Of InvalidOperationException)(Sub() ProgramHost.Execute("LCCSstyleOPEN"))
+        Assert.IsType(Of NotImplementedException)(e.InnerException)
+        Assert.Contains("LCCSloadLegendFromFile", e.InnerException.StackTrace)
+    End Sub
+
+    <Fact>
+    Public Sub CreateLegendCopiesTheTemplateThenStopsAtTheJetCall()
+        Dim dir As String = NewProject({"LC_CODE"}, {""})
+        ProgramHost.AnswerFile(Path.Combine(dir, "mine.leg"))
+        Dim e = Assert.Throws(Of InvalidOperationException)(Sub() ProgramHost.Execute("LCCSstyleCREATE"))
+        Assert.IsType(Of NotImplementedException)(e.InnerException)
+        Assert.Contains("velmelinEditLegend.LegendLoad", e.InnerException.StackTrace)
+        Assert.True(File.Exists(Path.Combine(dir, "mine.leg")))
+        Assert.True(File.Exists(Path.Combine(dir, "mine.legbak")))
+    End Sub
+
+    <Fact>
+    Public Sub EditOnlyEditsAUserDefinedLegend()
+        ForestProject()
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("LCCSstyleEDIT")
+        Assert.Equal("Forest", ProgramHost.Run(Function() Pro.VELMELIN.LCCSlegendName))
+    End Sub
+
+    <Fact>
+    Public Sub CloseUnloadsTheLegendAndHidesItsWindow()
+        ForestProject()
+        ProgramHost.Execute("LCCSstyleCLOSE")
+        Assert.False(ProgramHost.Run(Function() Pro.VELMELIN.IsLoaded(False)))
+        Assert.False(ProgramHost.Run(Function() Legend().Visible))
+        Assert.Equal("0", ProgramHost.Request("INTERACT_STATE"))
+    End Sub
+
+    <Fact>
+    Public Sub BackupAndRestoreTheClassColoursOfTheProject()
+        Dim dir As String = ForestProject()
+        ProgramHost.Execute("LCCSbackupVelmelinSHO")
+        Dim backup As String() = File.ReadAllLines(Path.Combine(dir, "p", "VELMELIN.sho"))
+        Assert.Equal({"POLYGON 3 LC_CODE", "A1"}, backup.Take(2).ToArray())
+        ProgramHost.Execute("LCCSrestoreVelmelinSHO")
+        Dim loaded As String = ProgramHost.Request("THEME_LOADLEGEND").Split("|"c, " "c).First(Function(t) t.EndsWith(".sho"))
+        Assert.Equal(backup, File.ReadAllLines(loaded))
+    End Sub
+
+    ' ---- J24 coding settings
+
+    <Fact>
+    Public Sub ChangeSettingsAddsTheFieldsOfANewSettingAndTheProjectKeepsIt()
+        Dim dir As String = ForestProject()
+        ProgramHost.Answer(Sub(f) f.BeginInvoke(New Action(Sub() CType(f, velmelinChangeSettings).btNew.PerformClick())))
+        ProgramHost.Answer(Sub(f)
+                               ProgramHost.AllControls(f).OfType(Of TextBox)().First().Text = "lc90"
+                               ProgramHost.AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                           End Sub)
+        ProgramHost.Execute("LCCSchangeSettings")
+        Assert.Equal("NAME,LC_CODE,LC_MODS,LC_USLB,lc90code,lc90uslb,lc90perc,lc90diam", ProgramHost.Request("THEME_ATTRIBUTE_NAMES |" & Settings.LayerMain & "| POLYGON"))
+        ProgramHost.Answer(Sub(f)
+                               Dim s = CType(f, velmelinChangeSettings)
+                               s.cmbCode2.SelectedItem = "lc90code" : s.cmbUser2.SelectedItem = "lc90uslb" : s.cmbPerc2.SelectedItem = "lc90perc"
+                               s.ref2.Checked = True
+                               s.btApply.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("LCCSchangeSettings")
+        Assert.Equal("lc90code", ProgramHost.Run(Function() Pro.VELMELIN.GetCodeReference()))
+        ProgramHost.Answer(DialogResult.No) ' the legend not copied into the project
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("PROJsave")
+        Assert.Contains("VELMELIN2;lc90code;lc90uslb;lc90perc;lc90diam", File.ReadAllLines(Path.Combine(dir, "p.geovis")))
+    End Sub
+
+    <Fact>
+    Public Sub EnableSettingMakesADefinedSettingActiveAndOpensTheDialogForAnUndefinedOne()
+        ForestProject()
+        ProgramHost.Execute("LCCSenableSetting1")
+        Assert.Equal(0, ProgramHost.Run(Function() Pro.VELMELIN.GetIndexActive()))
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Answer(Sub(f) If TypeOf f Is velmelinChangeSettings Then f.Close())
+        ProgramHost.Execute("LCCSenableSetting3")
+        Assert.Equal(0, ProgramHost.Run(Function() Pro.VELMELIN.GetIndexActive()))
+    End Sub
+
+    <Fact>
+    Public Sub UseVelmelinCodingAppliesTheSettingsToTheCurrentTheme()
+        ForestProject()
+        Tnl("THEME_TOOLTIPS_RESET |" & Settings.LayerMain & "| POLYGON")
+        ProgramHost.Answer(DialogResult.Yes)
+        ProgramHost.Execute("LCCSuseVelmelinCoding")
+        Assert.Equal("LC_USLB,LC_CODE", ProgramHost.Request("THEME_TOOLTIPS |" & Settings.LayerMain & "| POLYGON"))
+    End Sub
+
+    ' ---- J25 coding polygons
+
+    <Fact>
+    Public Sub AClassPickedInTheLegendWindowCodesTheSelectedPolygons()
+        ForestProject()
+        Tnl("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON NAME = c NEW")
+        ProgramHost.Run(Sub() ClickNode(Legend().tvClasses, Legend().tvClasses.Nodes.Find("B2", True)(0)))
+        Assert.Equal("0", ProgramHost.Request("THEME_SELECTED_NUMBER |" & Settings.LayerMain & "| POLYGON"))
+        Assert.Equal({"B2", "Shrubs"}, {Attr("LC_CODE", 3), Attr("LC_USLB", 3)})
+        Assert.Equal("", Attr("LC_CODE", 1))
+    End Sub
+
+    <Fact>
+    Public Sub AClassPickedWithNothingSelectedCodesTheNextPolygonClicked()
+        ForestProject()
+        ProgramHost.Run(Sub() ClickNode(Legend().tvClasses, Legend().tvClasses.Nodes.Find("B2", True)(0)))
+        Assert.Equal("40001", ProgramHost.Request("INTERACT_STATE"))
+        ClickMap(25, 5)
+        Assert.Equal("B2", Attr("LC_CODE", 3))
+    End Sub
+
+    <Fact>
+    Public Sub ClassModifiersAreEditedOnTheClickedPolygon()
+        ForestProject()
+        ProgramHost.Execute("LCCSeditMods")
+        Assert.Equal("40003", ProgramHost.Request("INTERACT_STATE"))
+        Assert.EndsWith("LCCSeditMods.cur|", ProgramHost.Request("SET_CURSOR"))
+        ProgramHost.Answer(Sub(f)
+                               Dim m = CType(f, velmelinModifyClass)
+                               Dim trees As TreeNode = m.tvMods.Nodes.Find("EV1", True)(0)
+                               m.tvMods.SelectedNode = trees
+                               ClickNode(m.tvMods, trees)
+                               m.chkSavePerc.Checked = True : m.chkSaveDiam.Checked = False : m.chkSaveHeight.Checked = False
+                               m.txtSavePerc.Text = "30"
+                               m.btCode.PerformClick()
+                               m.btCancel.PerformClick()
+                           End Sub)
+        ClickMap(15, 5)
+        Assert.Equal("E1#ECOV#30", Attr("LC_MODS", 2))
+    End Sub
+
+    <Fact>
+    Public Sub AClassPickedOnAnUncodedPolygonOpensNoModifiers()
+        ForestProject()
+        ProgramHost.Execute("LCCSeditMods")
+        ProgramHost.Answer(DialogResult.OK)
+        ClickMap(5, 5)
+        Assert.Equal("", Attr("LC_MODS", 1))
+    End Sub
+
+    <Fact>
+    Public Sub ClassGraphShowsTheClassTreeOfTheLegend()
+        ForestProject()
+        Dim shown As String = Nothing
+        ProgramHost.Answer(Sub(f)
+                               shown = CType(CType(f, genShowImage).Tag, General.VelmelinClasses).Code & " " & CType(f, genShowImage).AxImageViewer1.ImageHeight
+                               f.Close()
+                           End Sub)
+        ProgramHost.Run(Sub()
+                            ClickNode(Legend().tvClasses, Legend().tvClasses.Nodes.Find("A1", True)(0))
+                            Legend().TabBottom.SelectedTab = Legend().TabDetails
+                            Legend().btGraphClass.PerformClick()
+                        End Sub)
+        Assert.StartsWith("A1 ", shown)
+        Assert.Equal({"elements.A1.name = Trees", "elements.A1.UUID = u-a1"}, ProgramHost.Run(Function() File.ReadAllLines(VELMELIN3procedures.GraphMake(General.LCCScurrentClass, VELMELIN3procedures.GraphMakeType.Plain))))
+    End Sub
+
+    <Fact>
+    Public Sub CodeByPolygonsCopiesTheCodesOfACodedLayer()
+        Dim dir As String = NewProject({"NAME"}, {"a"}, {"b"}, {"c"})
+        Dim coded As String = TestShapefile.Write(dir, "coded", {"LCCODE", "LCUSER"}, {"A1", "Trees"}, {"B2", "Shrubs"}, {"B2", "Shrubs"})
+        ProgramHost.AnswerFile(coded)
+        ProgramHost.Execute("MCELload")
+        ProgramHost.Run(Sub()
+                            MainInterface.SaveSetting("Interface", "Dot2SegSingle", "80")
+                            MainInterface.SaveSetting("Interface", "Dot2SegMixed", "25")
+                        End Sub)
+        ProgramHost.Answer(Sub(f)
+                               Dim g = CType(f, genCodePolByPol)
+                               g.cmbTargetTheme.SelectedItem = Settings.LayerMain
+                               g.cmbSourceTheme.SelectedItem = Settings.LayerExtra
+                               g.cmbCODE.SelectedItem = "LCCODE"
+                               g.butOpen.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("POLScodeByPols")
+        Assert.Equal("|" & Settings.LayerMain & "| 80 25 |" & Settings.LayerExtra & "| LCCODE LCUSER", ProgramHost.Request("VELMELIN_CODE_POLYGONS_WITH_EXISTING_POLYGONS"))
+        Assert.Equal({"A1", "B2", "B2", "Shrubs"}, {Attr("LCCODE", 1), Attr("LCCODE", 2), Attr("LCCODE", 3), Attr("LCUSER", 3)})
+    End Sub
+
+    ' ---- J26 assisted coding
+
+    <Fact>
+    Public Sub CodeByTemplateOpensTheModifiersOfTheClickedPolygonWithTheTemplateValues()
+        ForestProject()
+        ProgramHost.Execute("RTLScodeByTemplate")
+        ProgramHost.Run(Sub() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate.btCode.PerformClick())
+        Assert.Equal("40002", ProgramHost.Request("INTERACT_STATE"))
+        Dim diameter As String = Nothing
+        ProgramHost.Answer(Sub(f)
+                               diameter = CType(f, velmelinModifyClass).txtSaveDiam.Text
+                               CType(f, velmelinModifyClass).btCancel.PerformClick()
+                           End Sub)
+        ClickMap(15, 5)
+        Assert.Equal("10.0 20.0", diameter)
+        ProgramHost.Execute("RTLScodeByTemplate")
+        Assert.False(ProgramHost.Run(Function() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub CodeBySubSampleHandsTheSampleSettingsToTheEditor()
+        ForestProject()
+        ProgramHost.Execute("RTLScodeBySubSample")
+        ProgramHost.Run(Sub() BralaRo.My.MyProject.Forms.velmelinSetCoverBySample.btCodeSample.PerformClick())
+        Assert.Equal("|" & Settings.LayerMain & "| CIRCLE  4 0", ProgramHost.Request("COVERBYSAMPLE_SETTINGS"))
+        Assert.Contains("Area", ProgramHost.Request("THEME_ATTRIBUTE_NAMES |" & Settings.LayerMain & "| POLYGON").Split(","c))
+        ProgramHost.Run(Sub() BralaRo.My.MyProject.Forms.velmelinSetCoverBySample.btClose.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub SmartLabelingOpensTheEditorsTool()
+        ForestProject()
+        ProgramHost.Execute("RTLSsmartLabeling")
+        Assert.Equal("33677", ProgramHost.Request("EXECUTE_MENU_COMMAND_ID"))
+    End Sub
+
+    <Fact>
+    Public Sub DotGridIsMadeFromThePolygonsConvertedWithTheThresholdsAndDeleted()
+        ForestProject()
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("RTLSdotGrid")
+        Assert.Equal({"1", Settings.LayerExtra}, {ProgramHost.Request("DOTGRID_ISOPEN"), ProgramHost.Request("THEME_ACTIVE")})
+        For Each threshold As String In {"70", "20"}
+            ProgramHost.Answer(Sub(f)
+                                   ProgramHost.AllControls(f).OfType(Of TextBox)().First().Text = threshold
+                                   ProgramHost.AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                               End Sub)
+        Next
+        ProgramHost.Execute("RTLSdot2seg")
+        Assert.Equal("|" & Settings.LayerMain & "| 70 20", ProgramHost.Request("DOTGRID_EXPORT_TO_POLYGONS"))
+        Assert.Equal("20", ProgramHost.Run(Function() MainInterface.LoadSetting("Interface", "Dot2SegMixed", "")))
+        ProgramHost.Execute("RTLSdotDelAll")
+        Assert.Equal({"0", Settings.LayerMain}, {ProgramHost.Request("DOTGRID_ISOPEN"), ProgramHost.Request("THEME_ACTIVE")})
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("RTLSdot2seg")
+    End Sub
+
+    <Fact>
+    Public Sub DotToggleShowsAndHidesTheGridPoints()
+        ForestProject()
+        ProgramHost.Execute("RTLSdotToggle")
+        Assert.Equal("0", ProgramHost.Request("THEME_POINTSVISIBLE |" & Settings.LayerExtra & "|"))
+        ProgramHost.Execute("RTLSdotToggle")
+        Assert.Equal("1", ProgramHost.Request("THEME_POINTSVISIBLE |" & Settings.LayerExtra & "|"))
+    End Sub
+
+    ' ---- J27 changes
+
+    Friend Shared Sub PickAttribute(ByVal name As String)
+        ProgramHost.Answer(Sub(f)
+                               CType(f, genSelectAttribute).listAttribute.SelectedItem = name
+                               CType(f, genSelectAttribute).btOK.PerformClick()
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChangesBetweenTwoCodingsAreShownAndHidden()
+        NewProject({"CODE90", "CODE00"}, {"A1", "A1"}, {"A1", "B2"})
+        PickAttribute("CODE90") : PickAttribute("CODE00")
+        ProgramHost.Execute("MCMLhighlightChanges")
+        Assert.Equal({"0", "1"}, {Attr("Changed", 1), Attr("Changed", 2)})
+        Assert.EndsWith("DefaultChangesOVER.sho| POLYGONOVER", ProgramHost.Request("THEME_LOADLEGEND"))
+        ProgramHost.Execute("MCMLhideChanges")
+        Assert.Equal("|" & Settings.LayerMain & "| POLYGONOVER", ProgramHost.Request("LEGEND_RESET"))
+    End Sub
+
+    <Fact>
+    Public Sub ShowChangesComparesTheActiveAndTheReferenceCoding()
+        ForestProject()
+        ProgramHost.Answer(Sub(f)
+                               Dim s = CType(f, velmelinChangeSettings)
+                               s.cmbCode2.SelectedItem = "NAME" : s.cmbUser2.SelectedItem = "LC_USLB" : s.cmbPerc2.SelectedItem = "LC_MODS"
+                               s.ref2.Checked = True
+                               s.btApply.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("LCCSchangeSettings")
+        Tnl("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON NAME = b NEW")
+        Tnl("THEME_ATTRIBSET |" & Settings.LayerMain & "| POLYGON NAME A1 ONLYSELECTED")
+        ProgramHost.Execute("LCCSshowChanges")
+        Assert.Equal("|" & Settings.LayerMain & "| POLYGON Changed |CRC_LC_CODE != CRC_NAME| 1 1 0", ProgramHost.Request("ADDITEM_FORMULA"))
+        Assert.Equal({"1", "0"}, {Attr("Changed", 1), Attr("Changed", 2)})
+    End Sub
+
+    <Fact>
+    Public Sub ShowChangesWithoutAReferenceSettingOpensTheSettings()
+        ForestProject()
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Answer(Sub(f) If TypeOf f Is velmelinChangeSettings Then f.Close())
+        ProgramHost.Execute("LCCSshowChanges")
+        Assert.DoesNotContain("Changed", ProgramHost.Request("THEME_ATTRIBUTE_NAMES |" & Settings.LayerMain & "| POLYGON").Split(","c))
+    End Sub
+
+End Class
