@@ -117,12 +117,13 @@ Public Class FraJobsTests
 
     <Fact>
     Public Sub StandardizeLandCoverMakesTheFieldsOfTheFourYearsAndKeepsTheCodes()
-        LegendJobsTests.NewProject({"co_lc_2000", "NAME"}, {"10", "a"}, {"20", "b"})
+        LegendJobsTests.NewProject({"co_lc_2000", "NAME", "co_lc_2010"}, {"10", "a", "20"}, {"20", "b", "20"})
         ProgramHost.Execute("FRAWstandardizeStructureLC")
         Assert.Equal("NAME,co_lc_1990,ul_lc_1990,pe_lc_1990,di_lc_1990,CO_LC_2000,ul_lc_2000,pe_lc_2000,di_lc_2000," &
-                     "co_lc_2005,ul_lc_2005,pe_lc_2005,di_lc_2005,co_lc_2010,ul_lc_2010,pe_lc_2010,di_lc_2010", Attrs())
+                     "co_lc_2005,ul_lc_2005,pe_lc_2005,di_lc_2005,CO_LC_2010,ul_lc_2010,pe_lc_2010,di_lc_2010", Attrs())
         Assert.Equal({"10", "20"}, {LegendJobsTests.Attr("co_lc_2000", 1), LegendJobsTests.Attr("co_lc_2000", 2)})
-        Assert.Equal("CO_LC_2000,0,100,0", ProgramHost.Request("THEME_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON 6"))
+        ' the codes already there become text 100, as the new ones are
+        Assert.Equal({"CO_LC_2000,0,100,0", "CO_LC_2010,0,100,0"}, {6, 14}.Select(Function(k) ProgramHost.Request("THEME_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON " & k)).ToArray())
     End Sub
 
     <Fact>

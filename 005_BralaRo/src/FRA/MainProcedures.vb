@@ -67,11 +67,12 @@ Module MainProcedures
         Dim attrSize, attrDec As Integer
 
         attrInfo = String.Empty
-        ' The list is lowercased and split on commas, so the match ignores case, and the matched
-        ' position, counted from 1, is the attribute index in the THEME_ATTRIBUTE request below.
+        ' The list is lowercased and split on commas, so the match ignores case. The position in the
+        ' layer's current list (earlier calls add and move fields), counted from 1, is the attribute
+        ' index in the THEME_ATTRIBUTE request below.
         If Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower) >= 0 Then
 
-            attrInfo = UCase(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON " & (Array.IndexOf(Split(ListAttrStr.ToLower, ",", , CompareMethod.Text), Attr.ToLower) + 1).ToString))
+            attrInfo = UCase(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON " & (Array.IndexOf(Split(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE_NAMES |" & Settings.LayerMain & "| POLYGON").ToLower, ",", , CompareMethod.Text), Attr.ToLower) + 1).ToString))
             attrDef = Split(attrInfo, ",")(1)
             attrSize = Split(attrInfo, ",")(2)
             ' The reply is uppercased and split on commas; field 1 must be "0" and field 2 is the
