@@ -159,6 +159,15 @@ Public Class LegendJobsTests
     End Sub
 
     <Fact>
+    Public Sub ToggleLegendHidesAndShowsTheCodingLegend()
+        ForestProject()
+        ProgramHost.Execute("LCCStoggleLegend")
+        Assert.False(ProgramHost.Run(Function() Legend().Visible))
+        ProgramHost.Execute("LCCStoggleLegend")
+        Assert.True(ProgramHost.Run(Function() Legend().Visible))
+    End Sub
+
+    <Fact>
     Public Sub CloseUnloadsTheLegendAndHidesItsWindow()
         ForestProject()
         ProgramHost.Execute("LCCSstyleCLOSE")
@@ -317,17 +326,23 @@ Public Class LegendJobsTests
 
     <Fact>
     Public Sub CodeByTemplateOpensTheModifiersOfTheClickedPolygonWithTheTemplateValues()
-        ForestProject()
+        Dim dir As String = ForestProject()
         ProgramHost.Execute("RTLScodeByTemplate")
         ProgramHost.Run(Sub() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate.btCode.PerformClick())
         Assert.Equal("40002", ProgramHost.Request("INTERACT_STATE"))
         Dim diameter As String = Nothing
         ProgramHost.Answer(Sub(f)
                                diameter = CType(f, velmelinModifyClass).txtSaveDiam.Text
-                               CType(f, velmelinModifyClass).btCancel.PerformClick()
+                               f.BeginInvoke(New Action(Sub()
+                                                            CType(f, velmelinModifyClass).btSettings.PerformClick()
+                                                            CType(f, velmelinModifyClass).btCancel.PerformClick()
+                                                        End Sub))
                            End Sub)
+        ProgramHost.Answer(Sub(f) CType(f, velmelinSetCoverSettings).btApply.PerformClick())
         ClickMap(15, 5)
         Assert.Equal("10.0 20.0", diameter)
+        ' the cover settings are kept with the project's legend settings
+        Assert.Contains("[COVERAGE INTERVALS]", File.ReadAllLines(Path.Combine(dir, "p", "forest.lccus")))
         ProgramHost.Execute("RTLScodeByTemplate")
         Assert.False(ProgramHost.Run(Function() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate.Visible))
     End Sub
