@@ -56,7 +56,7 @@ namespace ActiveXStandIns
 		private readonly List<double[]> history = new List<double[]>();
 		private Dictionary<string, FeatureSet> clipboard = new Dictionary<string, FeatureSet>();
 		private Theme active;
-		private string projectPath = "", batchFile, lastCellSize = "", lastPortion = "", lastTranslate = "";
+		private string projectPath = "", batchFile, lastCellSize = "", lastPortion = "", lastTranslate = "", lastRaster = "", lastRasterCommand = "";
 		private List<string> batch;
 		private bool modified, advanced, googleOpen;
 		private int interactState, historyAt = -1;
@@ -281,6 +281,7 @@ namespace ActiveXStandIns
 				case "THEME_LOADSHAPE":
 					if (th == null || !File.Exists(Arg(t, 2))) return false;
 					string kind = Kind(Arg(t, 3)) ?? KindOfFile(t[2]);
+					if (kind != KindOfFile(t[2])) return false; // a shapefile holds one kind of feature
 					th.Sets[kind].Load(t[2], t.Any(a => a.Equals("NODELETE", StringComparison.OrdinalIgnoreCase)));
 					th.Files[kind] = t[2];
 					return true;
@@ -410,6 +411,13 @@ namespace ActiveXStandIns
 				case "CLIPBOARD_COPY": return Copy(Kind(Arg(t, 1)), false);
 				case "CLIPBOARD_PASTE": return Paste(Kind(Arg(t, 1)));
 
+				case "RASTER_AVERAGE_TO_POLYGON_ATTRIBUTE": // |raster| band |theme| attribute
+					Theme target = Find(Arg(t, 3));
+					if (th == null || th.Raster == "" || target == null || target.Sets["POLYGON"].Find(Arg(t, 4)) == null) return false;
+					Average(th, "RGB".IndexOf(Arg(t, 2).ToUpperInvariant(), StringComparison.Ordinal), target.Sets["POLYGON"], t[4]);
+					Fire(Fired.AttributesChanged, target.Name, "POLYGON");
+					return true;
+
 				case "ZOOM_WINDOW": return Zoom(Numbers(t, 1, 4));
 				case "ZOOM_CENTER":
 					double[] m = Numbers(t, 1, 2);
@@ -485,7 +493,10 @@ namespace ActiveXStandIns
 				case "DOTGRID_ISOPEN": case "MAGICWAND_DLG_ISOPEN": case "RADEX_ISCONNECTED": case "IMAGEPROCESSING_DIALOG_RESULT":
 					return "0";
 				// The dialog is not shown, so the combination stays as asked.
-				case "IMAGE_COMBINE_RGB_THEMES_DIALOG": return Request.Trim().Substring(t[0].Length).Trim();
+				case "IMAGE_COMBINE_RGB_THEMES_DIALOG": // with none asked, the first three raster themes (the last repeated) make one
+					string asked = Request.Trim().Substring(t[0].Length).Trim();
+					List<string> rasters = themes.Where(x => x.Raster != "").Select(x => x.Name).ToList();
+					return asked != "" || rasters.Count == 0 ? asked : string.Join(" ", Enumerable.Range(0, 3).Select(k => "|" + rasters[Math.Min(k, rasters.Count - 1)] + "|"));
 				default:
 					string value;
 					return kept.TryGetValue(key, out value) ? value : "";
@@ -513,6 +524,7 @@ namespace ActiveXStandIns
 				case 33066: return ZoomBy(2);                                   // zoom out at the centre
 				case 32926: ZoomBack(); return true;
 				case 32854: Draw(); return true;                                // redraw
+				case 32807: return active != null && lastRaster != "" && LoadRaster(active, lastRaster, lastRasterCommand); // load raster: with no dialog, what the last load loaded
 				case 33032: if (active != null) Delete(active, "POLYGON", true); return active != null;
 				case 32784: if (active != null) Delete(active, "ARC", true); return active != null;
 				case 57634: return Copy(null, false);
@@ -593,7 +605,32 @@ namespace ActiveXStandIns
 			th.RasterBox = new[] { v[3], v[4], v[3] + v[1] * v[5], v[4] + v[0] * v[5] };
 			lastPortion = After(command, "-PORTION", 4);
 			lastTranslate = After(command, "-TRANSLATE", 3);
+			lastRaster = file;
+			lastRasterCommand = command;
 			return true;
+		}
+
+		/// <summary>Writes into each polygon the mean of the band (0 R, 1 G, 2 B) over the raster cells whose centres lie inside it, "" where none does.</summary>
+		private static void Average(Theme raster, int band, FeatureSet polygons, string attribute)
+		{
+			using (var s = File.OpenRead(raster.Raster))
+			using (var image = new Bitmap(s))
+			{
+				double[] box = raster.RasterBox;
+				double cx = (box[2] - box[0]) / image.Width, cy = (box[3] - box[1]) / image.Height;
+				foreach (Feature f in polygons.Features)
+				{
+					var values = new List<double>();
+					for (int r = 0; r < image.Height; r++)
+						for (int c = 0; c < image.Width; c++)
+							if (f.Contains(box[0] + (c + 0.5) * cx, box[3] - (r + 0.5) * cy))
+							{
+								Color p = image.GetPixel(c, r);
+								values.Add(band == 1 ? p.G : band == 2 ? p.B : p.R);
+							}
+					f.Values[attribute] = values.Count == 0 ? "" : values.Average().ToString("R", Inv);
+				}
+			}
 		}
 
 		/// <summary>"rows columns depth xmin ymin cellsize" of an image, placed by its world file when it has one.</summary>
