@@ -258,7 +258,7 @@ Public Class madRasterManager
             'scrivo list view
             theme.ShortName = fraLoadRaster.txtShortName.Text
             If fraLoadRaster.chkDateReference.Checked = True Then
-                theme.DateReference = fraLoadRaster.dtDateReference.Text
+                theme.DateReference = fraLoadRaster.dtDateReference.Value.ToShortDateString
             Else
                 theme.DateReference = String.Empty
             End If

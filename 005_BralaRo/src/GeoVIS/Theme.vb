@@ -201,7 +201,7 @@ Module Theme
                         RasterShortName = GetRasterShortName(fraLoadRaster.txtFilename.Text, Path.GetFileNameWithoutExtension(fraLoadRaster.txtFilename.Text).Substring(0, Math.Min(5, Path.GetFileNameWithoutExtension(fraLoadRaster.txtFilename.Text).Length)), False)
                     End If
                     If fraLoadRaster.chkDateReference.Checked Then
-                        DateReference = fraLoadRaster.dtDateReference.Text
+                        DateReference = fraLoadRaster.dtDateReference.Value.ToShortDateString
                     Else
                         DateReference = String.Empty
                     End If
@@ -216,7 +216,7 @@ Module Theme
                 MainForm.ShArcMF.DoCommandID(32807)
                 On Error GoTo 0
                 Settings.GeneralThemes.Item(ThemeRasterUnique).Portion = MainForm.ShArcMF.TNLrequest("RASTER_PORTION")
-                Settings.GeneralThemes.Item(ThemeRasterUnique).ChosenBands = MainForm.ShArcMF.TNLrequest("LOADRASTER_TRANLSATE")
+                Settings.GeneralThemes.Item(ThemeRasterUnique).ChosenBands = MainForm.ShArcMF.TNLrequest("LOADRASTER_TRANSLATE")
             End If
         Else
             If Bands <> String.Empty Then
