@@ -1182,7 +1182,7 @@ Module DichiarazioniGeoVIS
       Get
         Dim Out As Double = 0
         If tRows > 0 Then
-          Out = tXmin + (tCellSize * tRows)
+          Out = tXmin + (tCellSize * tColumns)
         End If
         Return Out
       End Get
@@ -1196,7 +1196,7 @@ Module DichiarazioniGeoVIS
       Get
         Dim Out As Double = 0
         If tColumns > 0 Then
-          Out = tYmin + (tCellSize * tColumns)
+          Out = tYmin + (tCellSize * tRows)
         End If
         Return Out
       End Get
