@@ -6,9 +6,10 @@ Public Class genSelectRasterBand
     End Sub
 
     Private Sub genSelectRasterBand_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Closes driven by DialogResult come with CloseReason.None and keep the selection in Tag.
-        ' Any other close clears Tag, so the caller sees no band.
-        If Not e.CloseReason = Windows.Forms.CloseReason.None Then
+        ' Closes driven by DialogResult come with CloseReason.None (under Mono an OK close comes as
+        ' a user close) and keep the selection in Tag. Any other close clears Tag, so the caller
+        ' sees no band.
+        If Not e.CloseReason = Windows.Forms.CloseReason.None And Not Me.DialogResult = Windows.Forms.DialogResult.OK Then
             Me.Tag = ""
         End If
     End Sub
