@@ -48,7 +48,7 @@ Friend NotInheritable Class ProgramHost
     ''' <summary>Queues the answer to the next file dialog: the file name typed, then OK.</summary>
     Public Shared Sub AnswerFile(ByVal fileName As String)
         answers.Enqueue(Sub(f)
-                            Dim box As Control = AllControls(f).First(Function(c) TypeOf c Is ComboBox OrElse TypeOf c Is TextBox)
+                            Dim box As Control = AllControls(f).First(Function(c) TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList OrElse TypeOf c Is TextBox)
                             box.Text = fileName
                             AllControls(f).OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
                         End Sub)
@@ -143,6 +143,8 @@ Friend NotInheritable Class ProgramHost
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse Not f.Visible OrElse answered.Contains(f) Then Continue For
             answered.Add(f)
+            ' a dialog shown again (the file dialogs are reused) is a new one to answer
+            AddHandler f.VisibleChanged, Sub() If Not f.Visible Then answered.Remove(f)
             If answers.Count > 0 Then
                 answers.Dequeue()(f)
             Else
