@@ -40,7 +40,6 @@ Module Project
                 Settings.ROIcurrent = String.Empty
                 Settings.CURcurrent = String.Empty
                 CurEnableTools(False)
-                Settings.GeneralThemes.Clear()
 
                 ' With an empty ForcedProjectNewPath, the empty ProjectPath set above is kept, so
                 ' the window title gets no project name.
