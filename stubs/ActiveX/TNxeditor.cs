@@ -281,6 +281,7 @@ namespace ActiveXStandIns
 				case "THEME_LOADSHAPE":
 					if (th == null || !File.Exists(Arg(t, 2))) return false;
 					string kind = Kind(Arg(t, 3)) ?? KindOfFile(t[2]);
+					if (kind != KindOfFile(t[2])) return false; // a shapefile holds one kind of feature
 					th.Sets[kind].Load(t[2], t.Any(a => a.Equals("NODELETE", StringComparison.OrdinalIgnoreCase)));
 					th.Files[kind] = t[2];
 					return true;
@@ -473,7 +474,7 @@ namespace ActiveXStandIns
 				case "RASTER_PORTION": return lastPortion;
 				case "LOADRASTER_TRANSLATE": return lastTranslate;
 				case "RASTER_INFO": return RasterInfo(Arg(t, 1));
-				case "ZOOM_CURREXTREME": return Text4(extent);
+				case "ZOOM_CURREXTREME": return " " + Text4(extent); // blank-led, as the program's readers expect (ZoomSaveExtents, project EXTENTS)
 				case "ZOOM_CURRSCALE": return CurrentScale().ToString("R", Inv);
 				case "PIXEL2WORLD":
 					double[] px = Numbers(t, 1, 2);

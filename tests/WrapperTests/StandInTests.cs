@@ -98,7 +98,7 @@ namespace WrapperTests
 
 			Assert.Contains("activex_connector_fire_event 11 Theme1\n" + "Main Layer", messages);
 			Assert.Equal(new[] { 10.0, 20, 30, 60 }, new[] { extent.xmin, extent.ymin, extent.xmax, extent.ymax });
-			Assert.Equal("10 20 30 60", editor.TNLrequest("ZOOM_CURREXTREME"));
+			Assert.Equal(" 10 20 30 60", editor.TNLrequest("ZOOM_CURREXTREME"));
 		}
 
 		[Fact]
