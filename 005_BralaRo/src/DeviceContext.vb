@@ -75,9 +75,13 @@ Partial Public Class DeviceContext
         ' Callers keep the last drawn coordinates themselves so they can erase by redrawing.
         Using d As Graphics = CreateGraphics()
             Dim hDC As IntPtr = d.GetHdc()
-            DrawRect(X, Y, x1, y1, hDC, PenWidth)
-            ' The HDC must be released before the Graphics is used or disposed again.
-            d.ReleaseHdc(hDC)
+            ' The HDC must be released before the Graphics is used or disposed again, also when the
+            ' drawing fails (no gdi32 under Mono): a Graphics left holding it fails in its finalizer.
+            Try
+                DrawRect(X, Y, x1, y1, hDC, PenWidth)
+            Finally
+                d.ReleaseHdc(hDC)
+            End Try
         End Using
     End Sub
 
@@ -159,9 +163,11 @@ Partial Public Class DeviceContext
             'Get the device context's handle
             Dim hDC As IntPtr = d.GetHdc()
 
-            DrawLine(ToX, ToY, FromX, FromY, PenWidth, hDC)
-
-            d.ReleaseHdc(hDC)
+            Try
+                DrawLine(ToX, ToY, FromX, FromY, PenWidth, hDC)
+            Finally
+                d.ReleaseHdc(hDC)
+            End Try
         End Using
 
     End Sub

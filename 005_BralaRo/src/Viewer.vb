@@ -504,8 +504,9 @@ Public Class Viewer
 
     Public Sub CursorPosBarChanged(ByVal X As Integer, ByVal Y As Integer)
 
-        ' With bars off, neither this view nor any linked view updates its bars.
-        If Not (m_showBars) Then Exit Sub
+        ' With bars off, or on a disabled view (whose control can still get a late mouse move),
+        ' neither this view nor any linked view updates its bars.
+        If Not (m_showBars) Or Not (m_visible) Then Exit Sub
 
         Dim ctl As Control = getControl()
         If TypeOf ctl Is DeviceContext Then
