@@ -48,7 +48,7 @@ Friend NotInheritable Class ProgramHost
     ''' <summary>Queues the answer to the next file dialog: the file name typed, then OK.</summary>
     Public Shared Sub AnswerFile(ByVal fileName As String)
         answers.Enqueue(Sub(f)
-                            Dim box As Control = AllControls(f).First(Function(c) TypeOf c Is ComboBox OrElse TypeOf c Is TextBox)
+                            Dim box As Control = AllControls(f).First(Function(c) TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList OrElse TypeOf c Is TextBox)
                             box.Text = fileName
                             AllControls(f).OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
                         End Sub)
@@ -146,7 +146,7 @@ Friend NotInheritable Class ProgramHost
             If answers.Count > 0 Then
                 answers.Dequeue()(f)
             Else
-                unexpected.Add(f.Text & " " & String.Join(" ", AllControls(f).OfType(Of Label).Select(Function(l) l.Text)))
+                unexpected.Add(f.Text & " " & String.Join(" ", AllControls(f).OfType(Of Label).Select(Function(l) l.Text))))
                 f.DialogResult = DialogResult.Cancel
             End If
         Next
