@@ -4,6 +4,13 @@ Namespace My
 
         Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
             CreateServices()
+            ' Under Mono, a closed dialog stays owned by the main window, and at exit it fails in
+            ' its finalizer once the window system is gone (exit code 255): it is disposed before.
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                                For Each Owned As Form In MainForm.OwnedForms
+                                                                    Owned.Dispose()
+                                                                Next
+                                                            End Sub
         End Sub
 
         ''' <summary>
