@@ -190,16 +190,9 @@ Public Class MainForm
             'carico progetto in modalita vuota, senza path
             '~~ Update Splash
             Call My.Forms.AppSplash.Message(My.Resources.InfoStartNewProject)
-            ' A new project has no path, so the title suffix below is skipped.
             Call NewProject(False, "", True)
             ToolMenuCheck("MULTIunique", True)
             ToolMenuCheck("MCMLfillSolidNormOutline", True)
-        End If
-
-        ' The title gets the file name without its extension. A project at "C:\data\area.rptj"
-        ' adds " : area".
-        If Settings.ProjectPath <> "" Then
-            Me.Text = Me.Text & " : " & System.IO.Path.GetFileNameWithoutExtension(Settings.ProjectPath)
         End If
 
         ' allineo handle
