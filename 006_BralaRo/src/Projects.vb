@@ -183,7 +183,7 @@ Public Class Projects
     ''' Force user to save raster and vector modifications, reset tVELMELIN legend settings
     ''' </summary>
     ''' <returns>True if the project was saved or the user chose not to save</returns>
-    Public Function CloseProject(ByVal ProjectToClosePath As String, ByRef ShArcMultiViewer As Object, _
+    Public Function CloseProject(ByRef ProjectToClosePath As String, ByRef ShArcMultiViewer As Object, _
                                  ByVal BatchFile As String, ByVal LegendType As Object, ByVal UseAdditionalLegend As Boolean, _
                                  ByVal FillType As Object, ByVal LccusFile As String) As Boolean
 
