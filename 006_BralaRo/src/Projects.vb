@@ -322,7 +322,7 @@ Public Class Projects
                 If MsgBox(PathAsSaved & vbNewLine & My.Resources.InfoDoesNotExistDoYouWantToSearchTheFile, _
                           MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     FileExt = Path.GetExtension(PathAsSaved)
-                    OpenFileDialog.Filter = "File (*." & FileExt & ")|*." & FileExt
+                    OpenFileDialog.Filter = "File (*" & FileExt & ")|*" & FileExt
                     OpenFileDialog.InitialDirectory = Path.GetDirectoryName(ProjectPath)
                     OpenFileDialog.Title = "File " & System.IO.Path.GetFileName(PathAsSaved)
                     ' This pre-fills the name box with a wildcard such as "*.shp", or "*.*" when
