@@ -353,6 +353,8 @@ Partial Module MainInterface
             .Checked = True
             .CheckState = CheckState.Unchecked
         End With
+        ' Under Mono a shortcut set on an item already in its menu stays inert, so the item is put in again.
+        If newShortcut > 0 Then wParentItem.DropDownItems.Remove(wMenuFunc) : wParentItem.DropDownItems.Add(wMenuFunc)
         ' Unlike MenuItemAdd and MenuDropItemAdd, the group value here is stored exactly as
         ' FuncClass holds it, without UCase.
         If newGruppoExcl <> "" Then
