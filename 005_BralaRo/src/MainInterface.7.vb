@@ -222,6 +222,8 @@ Partial Module MainInterface
 
             .TableActionsTree.PerformLayout()
             .TableActionsTree.ResumeLayout()
+            ' The titles take the colours of the sections they now hold.
+            .ActionTitleMouseLeave(MainForm, Nothing)
         End With
 
     End Sub
