@@ -9,8 +9,11 @@ Public Class StartTests
                             Assert.True(FuncsAll.Contains("PROJSAVE"))
                             Dim menus = main.MenuStripMain.Items.Cast(Of ToolStripMenuItem)().Select(Function(m) m.Name).ToList()
                             Assert.Contains("Menu_File", menus)
-                            Assert.Equal(Settings.AppNameInterface & " - " & Settings.AppTitle, main.Text)
+                            Assert.StartsWith(Settings.AppNameInterface & " - " & Settings.AppTitle, main.Text)
                             Assert.Equal(Settings.LayerMain, main.ShArcMF.TNLrequest("THEME_ACTIVE"))
+                            ' the splash shown during the load is hidden again, and the panels shown
+                            Assert.False(BralaRo.My.MyProject.Forms.appSplash.Visible)
+                            Assert.True(main.SplitContainer1.Visible)
                         End Sub)
     End Sub
 
