@@ -146,7 +146,7 @@ Friend NotInheritable Class ProgramHost
             If answers.Count > 0 Then
                 answers.Dequeue()(f)
             Else
-                unexpected.Add(f.Text & " " & String.Join(" ", AllControls(f).OfType(Of Label).Select(Function(l) l.Text))))
+                unexpected.Add(f.Text & " " & String.Join(" ", AllControls(f).OfType(Of Label).Select(Function(l) l.Text)))
                 f.DialogResult = DialogResult.Cancel
             End If
         Next
