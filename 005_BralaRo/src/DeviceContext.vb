@@ -76,9 +76,11 @@ Partial Public Class DeviceContext
         Using d As Graphics = CreateGraphics()
             Dim hDC As IntPtr = d.GetHdc()
             ' The HDC must be released before the Graphics is used or disposed again, also when the
-            ' drawing fails (no gdi32 under Mono): a Graphics left holding it fails in its finalizer.
+            ' drawing fails: a Graphics left holding it fails in its finalizer. Where gdi32 has no
+            ' XOR pen (Mono), the rectangle is not drawn.
             Try
                 DrawRect(X, Y, x1, y1, hDC, PenWidth)
+            Catch ex As EntryPointNotFoundException
             Finally
                 d.ReleaseHdc(hDC)
             End Try
@@ -165,6 +167,7 @@ Partial Public Class DeviceContext
 
             Try
                 DrawLine(ToX, ToY, FromX, FromY, PenWidth, hDC)
+            Catch ex As EntryPointNotFoundException
             Finally
                 d.ReleaseHdc(hDC)
             End Try

@@ -294,6 +294,8 @@ Public Class ProjectJobsTests
     Public Sub MultipleViewsShowOneTwoOrFourLinkedViews()
         ProgramHost.Execute("MULTIfour")
         Assert.Equal({True, True, True, True}, ProgramHost.Run(Function() Enumerable.Range(0, 4).Select(Function(i) Views()(i).EnabledState).ToArray()))
+        ' the highlight of a view's header button (XOR rectangle) under the mouse
+        ProgramHost.Run(Sub() CType(Views()(1).getControl(), DeviceContext).DrawRect(1, 1, 20, 20))
         ProgramHost.Execute("MULTIvertical")
         Assert.Equal({True, True, False, False}, ProgramHost.Run(Function() Enumerable.Range(0, 4).Select(Function(i) Views()(i).EnabledState).ToArray()))
         ProgramHost.Execute("MULTIsyncronize")
