@@ -457,6 +457,7 @@ namespace ActiveXStandIns
 					char type = key == "ADDITEM" ? char.ToUpperInvariant((Arg(t, 4) + "C")[0]) : Arg(t, 5) == "0" ? 'C' : Arg(t, 5) == "1" ? 'N' : 'S';
 					set.Fields.Add(new Field { Name = t[3], Type = type, Length = len, Decimals = dec });
 					if (off == 1) foreach (Feature f in set.Features) f.Values[t[3]] = new Formula(Arg(t, 4), set, f).Value();
+					else if (type == 'S') foreach (Feature f in set.Features) f.Values[t[3]] = Math.Abs(f.Parts().Sum(Feature.Area)).ToString("F" + dec, CultureInfo.InvariantCulture);
 					Fire(Fired.AttributesChanged, th.Name, Kind(t[2]));
 					return true;
 				case "DROPITEM": case "DROPITEM_ALL":
