@@ -196,7 +196,7 @@ Partial Class velmelinLegend
                     MainForm.ShArcMF.TNLexecute("SET_CURSOR |" _
                          & Settings.DirSupport & "VELMELIN3code.cur|")
                     MainForm.ShArcMF.TNLexecute("SET_INTERACT_STATE 40001")
-                Case LCCSversionType.VELMELIN2, LCCSversionType.VELMELIN1
+                Case LCCSversionType.VELMELIN2userdefined, LCCSversionType.VELMELIN2
 
                     MainInterface.ToolMenuCheck("IACTdigitStop", True)
 
@@ -281,7 +281,7 @@ Partial Class velmelinLegend
                     ' components carry classifiers and no UUID.
                     FlagAddOk = LCCScurrentClass.MixedCompAdd(False, velmelinClasse.VerboselyCode, velmelinClasse.VerboselyName, _
                         velmelinClasse.VerboselyDescription, "", velmelinClasse.MapCode, velmelinClasse.UUID, "")
-                Case LCCSversionType.VELMELIN2, LCCSversionType.VELMELIN1
+                Case LCCSversionType.VELMELIN2userdefined, LCCSversionType.VELMELIN2
                     FlagAddOk = LCCScurrentClass.MixedCompAdd(False, velmelinClasse.VerboselyCode, velmelinClasse.VerboselyName, _
                         velmelinClasse.VerboselyDescription, "", velmelinClasse.MapCode, "", velmelinClasse.Classifiers)
             End Select
@@ -335,7 +335,7 @@ Partial Class velmelinLegend
                     Case LCCSversionType.VELMELIN3
                         LCCScurrentClass.MixedCompAdd(True, velmelinClasse.VerboselyCode, velmelinClasse.VerboselyName, _
                             velmelinClasse.VerboselyDescription, "", velmelinClasse.MapCode, velmelinClasse.UUID, "")
-                    Case LCCSversionType.VELMELIN2, LCCSversionType.VELMELIN1
+                    Case LCCSversionType.VELMELIN2userdefined, LCCSversionType.VELMELIN2
                         LCCScurrentClass.MixedCompAdd(True, velmelinClasse.VerboselyCode, velmelinClasse.VerboselyName, _
                             velmelinClasse.VerboselyDescription, "", velmelinClasse.MapCode, "", velmelinClasse.Classifiers)
                 End Select
@@ -392,7 +392,7 @@ Partial Class velmelinLegend
                 MainForm.ShArcMF.TNLexecute("SET_CURSOR |" _
                      & Settings.DirSupport & "VELMELIN3code.cur|")
                 MainForm.ShArcMF.TNLexecute("SET_INTERACT_STATE 40001")
-            Case LCCSversionType.VELMELIN2, LCCSversionType.VELMELIN1
+            Case LCCSversionType.VELMELIN2userdefined, LCCSversionType.VELMELIN2
 
                 MainInterface.ToolMenuCheck("IACTdigitStop", True)
 
@@ -762,7 +762,7 @@ Partial Class velmelinLegend
                     ' arguments the command turns labels off.
                     MainForm.ShArcMF.TNLexecute("VELMELIN_AUTOLABEL " & Settings.LayerMain & " " & _
                         Pro.VELMELIN.GetCode(LCCSsettingType.ShowCodeLabels) & " " & strSize)
-                Case LCCSversionType.VELMELIN2, LCCSversionType.VELMELIN1
+                Case LCCSversionType.VELMELIN2userdefined, LCCSversionType.VELMELIN2
                     MainForm.ShArcMF.TNLexecute("VELMELIN_AUTOLABEL " & Settings.LayerMain & " " & _
                         Pro.VELMELIN.GetUser(LCCSsettingType.ShowCodeLabels) & " " & strSize)
             End Select
@@ -869,7 +869,7 @@ Partial Class velmelinLegend
 
             ' VELMELIN1 uses nine fixed roots. A class with Group 1 to 8 goes to that root and any
             ' other value goes to group 9; for example, Group 3 lands in "VELMELIN2_GROUP_3".
-            Case LCCSversionType.VELMELIN1
+            Case LCCSversionType.VELMELIN2
 
                 ObjNodo = Me.tvClasses.Nodes.Add("VELMELIN2_GROUP_1", "Cultivated and Managed Terrestrial Area(s)", "VELMELIN2_GROUP_1")
                 ObjNodo.SelectedImageKey = "VELMELIN2_GROUP_1"
@@ -907,7 +907,7 @@ Partial Class velmelinLegend
                 ObjNodo.SelectedImageKey = "VELMELIN2_GROUP_9"
                 ObjNodo.Tag = "VELMELIN2_GROUP_9"
                 ObjNodo.Checked = True
-            Case LCCSversionType.VELMELIN2
+            Case LCCSversionType.VELMELIN2userdefined
 
                 ObjNodo = Me.tvClasses.Nodes.Add("VELMELIN2_GROUP", "VELMELIN2 Userdefined Legend", "VELMELIN2_GROUP")
                 ObjNodo.SelectedImageKey = "VELMELIN2_GROUP"
@@ -947,7 +947,7 @@ Partial Class velmelinLegend
                     ObjSubNodo.Tag = ObjSubLaso.Key
                     ObjSubNodo.ToolTipText = ObjSubLaso.UserLabel
                     ObjSubNodo.Checked = True
-                Case LCCSversionType.VELMELIN1
+                Case LCCSversionType.VELMELIN2
                     If ObjSubLaso.Group >= 1 And ObjSubLaso.Group <= 8 Then
                         ObjNodo = Me.tvClasses.Nodes("VELMELIN2_GROUP_" & Trim(ObjSubLaso.Group))
                     Else
@@ -958,7 +958,7 @@ Partial Class velmelinLegend
                     ObjSubNodo.Tag = ObjSubLaso.Key
                     ObjSubNodo.Checked = True
                     ObjSubNodo.ToolTipText = ObjSubLaso.UserLabel
-                Case LCCSversionType.VELMELIN2
+                Case LCCSversionType.VELMELIN2userdefined
                     ObjNodo = Me.tvClasses.Nodes("VELMELIN2_GROUP")
                     ObjSubNodo = ObjNodo.Nodes.Add(ObjSubLaso.Key, ObjSubLaso.MapCode, ObjSubLaso.Key)
                     ObjSubNodo.SelectedImageKey = ObjSubLaso.Key
@@ -972,14 +972,14 @@ Partial Class velmelinLegend
             Case LCCSversionType.VELMELIN3
                 ' Templates need the templates root created at the top of this method.
                 UserSettings_LoadTemplateClasses()
-            Case LCCSversionType.VELMELIN1
             Case LCCSversionType.VELMELIN2
+            Case LCCSversionType.VELMELIN2userdefined
         End Select
 
         Select Case Pro.VELMELIN.GetVersion()
 
             Case LCCSversionType.VELMELIN3
-            Case LCCSversionType.VELMELIN1
+            Case LCCSversionType.VELMELIN2
 
                 ' Empty VELMELIN1 and VELMELIN2 roots are removed. VELMELIN3 roots stay even when empty, so
                 ' classes can be moved into them.
@@ -992,7 +992,7 @@ Partial Class velmelinLegend
                 If Me.tvClasses.Nodes("VELMELIN2_GROUP_7").Nodes.Count = 0 Then Me.tvClasses.Nodes("VELMELIN2_GROUP_7").Remove()
                 If Me.tvClasses.Nodes("VELMELIN2_GROUP_8").Nodes.Count = 0 Then Me.tvClasses.Nodes("VELMELIN2_GROUP_8").Remove()
                 If Me.tvClasses.Nodes("VELMELIN2_GROUP_9").Nodes.Count = 0 Then Me.tvClasses.Nodes("VELMELIN2_GROUP_9").Remove()
-            Case LCCSversionType.VELMELIN2
+            Case LCCSversionType.VELMELIN2userdefined
 
                 If Me.tvClasses.Nodes("VELMELIN2_GROUP").Nodes.Count = 0 Then Me.tvClasses.Nodes("VELMELIN2_GROUP").Remove()
 

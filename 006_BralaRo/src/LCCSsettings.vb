@@ -10,7 +10,6 @@ Public Class LCCSsettings
 
     Public Enum LCCSversionType
         Undefined = -1
-        VELMELIN1 = 0
         VELMELIN2 = 1
         VELMELIN2userdefined = 2
         VELMELIN3 = 3
