@@ -286,8 +286,9 @@ Public Class velmelinEditLegend
         End Select
     End Sub
     Private Sub butCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butCancel.Click
-        ' Hide keeps the form and its in-memory edits; FormClosed is not raised, and Load does not
-        ' run again if the form is shown again.
+        ' The dialog result ends the modal dialog, as on the other dialogs; the form keeps its
+        ' in-memory edits.
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
     Private Sub butDel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butDel.Click
@@ -446,6 +447,7 @@ Public Class velmelinEditLegend
         End If
         objConn.Dispose()
         objConn = Nothing
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
     Friend Function ShiftClasses(ByVal PositionFrom As Integer, ByVal PositionTo As Integer) As Boolean

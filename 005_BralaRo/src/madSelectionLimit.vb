@@ -11,8 +11,8 @@ Public Class madSelectionLimit
     End Sub
 
     Private Sub madSelectionLimit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Only user closes mark "cancel". Apply and the other button set CanClose and hide the
-        ' form, so Tag stays "" also where hiding a dialog raises this event.
+        ' Only user closes mark "cancel". Apply and the other button set CanClose and end the
+        ' dialog, so Tag stays "" also where ending it raises this event.
         If e.CloseReason = CloseReason.UserClosing And Not CanClose Then
             Me.Tag = "cancel"
         End If
@@ -59,6 +59,7 @@ Public Class madSelectionLimit
         CanClose = True
         ' This overrides the checkbox choice.
         FlagShowSelectionLimit = True
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
@@ -69,6 +70,7 @@ Public Class madSelectionLimit
         MainForm.ShArcMF.TNLexecute("SELECTION_RUBBER_EXCLUDE ")
         CanClose = True
 
+        Me.DialogResult = DialogResult.Cancel
         Me.Hide()
     End Sub
 
