@@ -64,12 +64,12 @@ Public Class FraJobsTests
     Public Sub NewFraProjectStandardizesTheSegmentationLoadsTheLegendAndIsSaved()
         Dim dir As String = ProgramHost.NewFolder()
         Dim shp As String = TestShapefile.Write(dir, "seg", {"co_lc_2000"}, {"10"}, {"20"})
-        File.WriteAllLines(Path.Combine(dir, "forest.velmelin"), LegendJobsTests.ForestLegend)
+        File.Copy(Path.Combine(ProgramHost.Run(Function() Settings.DirSupport), "FRALandCover.dat"), Path.Combine(dir, "landcover.mdb"))
         InFra(Sub()
                   ProgramHost.Run(Sub() Servizio.SetProjectModified(False))
                   ProgramHost.Answer(DialogResult.OK)
                   ProgramHost.AnswerFile(shp)
-                  ProgramHost.AnswerFile(Path.Combine(dir, "forest.velmelin"))
+                  ProgramHost.AnswerFile(Path.Combine(dir, "landcover.mdb"))
                   LegendJobsTests.AnswerLegendFields("CO_LC_2000")
                   ProgramHost.Answer(Sub(f) If TypeOf f Is fraLoadRaster Then f.DialogResult = DialogResult.Cancel)
                   ProgramHost.Answer(Sub(f) If TypeOf f Is madReferenceManager Then f.DialogResult = DialogResult.Cancel)
@@ -79,8 +79,8 @@ Public Class FraJobsTests
                   ProgramHost.Execute("FRAWnewProject")
               End Sub)
         Assert.StartsWith("co_lc_1990,ul_lc_1990,pe_lc_1990,di_lc_1990,CO_LC_2000,ul_lc_2000,", Attrs())
-        Assert.Equal("Forest", ProgramHost.Run(Function() Pro.VELMELIN.LCCSlegendName))
-        Assert.Contains("VELMELIN1;CO_LC_2000;ul_lc_2000;mo_LC_2000;", File.ReadAllLines(Path.Combine(dir, "fra.geovis")))
+        Assert.Equal("UserDefinedLegend", ProgramHost.Run(Function() Pro.VELMELIN.LCCSlegendName))
+        Assert.Contains("VELMELIN1;CO_LC_2000;ul_lc_2000;pe_lc_2000;di_lc_2000", File.ReadAllLines(Path.Combine(dir, "fra.geovis")))
     End Sub
 
     <Fact>
@@ -135,14 +135,18 @@ Public Class FraJobsTests
     End Sub
 
     <Fact>
-    Public Sub StandardLandCoverLegendIsCopiedBesideTheProgramThenStopsAtTheJetCall()
-        LegendJobsTests.NewProject({"co_lc_2000"}, {"10"})
-        Dim e = Assert.Throws(Of InvalidOperationException)(Sub() InFra(Sub() ProgramHost.Execute("FRAWopenLandCoverLegend")))
-        Assert.IsType(Of NotImplementedException)(e.InnerException)
-        Assert.Contains("LCCSloadLegendFromFile", e.InnerException.StackTrace)
+    Public Sub StandardLandCoverLegendIsCopiedBesideTheProgramLoadedAndCodes()
+        LegendJobsTests.NewProject({"co_lc_2000"}, {""})
+        InFra(Sub()
+                  LegendJobsTests.AnswerLegendFields("CO_LC_2000")
+                  ProgramHost.Execute("FRAWopenLandCoverLegend")
+              End Sub)
         Dim program As String = ProgramHost.Run(Function() Settings.DirSupport) & "\..\"
-        Assert.True(File.Exists(program & "LandCover.mdb"))
-        Assert.True(File.Exists(program & "UserDefinedLegend_LandCover.sho"))
+        Assert.Equal(Path.GetFullPath(program & "LandCover.mdb"), ProgramHost.Run(Function() Pro.VELMELIN.LCCSpath))
+        Assert.Equal(12, ProgramHost.Run(Function() BralaRo.VELMELIN.General.LCCSlegendClasses.Count))
+        LegendJobsTests.Tnl("THEME_SELECTION_ALL |" & Settings.LayerMain & "| POLYGON")
+        ProgramHost.Run(Sub() LegendJobsTests.ClickNode(BralaRo.My.MyProject.Forms.velmelinLegend.tvClasses, BralaRo.My.MyProject.Forms.velmelinLegend.tvClasses.Nodes.Find("10", True)(0)))
+        Assert.Equal("10", LegendJobsTests.Attr("co_lc_2000", 1))
     End Sub
 
     <Fact>

@@ -267,7 +267,7 @@ Public Class LayerJobsTests
     End Function
 
     ''' <summary>Answers the next input box with the text.</summary>
-    Private Shared Sub AnswerText(ByVal text As String)
+    Friend Shared Sub AnswerText(ByVal text As String)
         ProgramHost.Answer(Sub(f)
                                ProgramHost.AllControls(f).OfType(Of TextBox).First().Text = text
                                f.DialogResult = DialogResult.OK

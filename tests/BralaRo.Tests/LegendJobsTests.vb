@@ -45,12 +45,13 @@ Public Class LegendJobsTests
 
     ''' <summary>Answers the legend's field dialog: the code field, the others made from it, Open (Cancel with no such field).</summary>
     Friend Shared Sub AnswerLegendFields(ByVal code As String)
-        ProgramHost.Answer(Sub(f)
-                               Dim o = CType(f, velmelinOpenLegend)
-                               o.cmbCODE.SelectedItem = o.cmbCODE.Items.Cast(Of String).FirstOrDefault(Function(x) x.ToUpper() = code)
-                               o.btCreate.PerformClick()
-                               If o.butOpen.Enabled Then o.butOpen.PerformClick() Else o.butCancel.PerformClick()
-                           End Sub)
+        ProgramHost.Answer(Sub(f) PickLegendFields(CType(f, velmelinOpenLegend), code))
+    End Sub
+
+    Private Shared Sub PickLegendFields(ByVal o As velmelinOpenLegend, ByVal code As String)
+        o.cmbCODE.SelectedItem = o.cmbCODE.Items.Cast(Of String).FirstOrDefault(Function(x) x.ToUpper() = code)
+        o.btCreate.PerformClick()
+        If o.butOpen.Enabled Then o.butOpen.PerformClick() Else o.butCancel.PerformClick()
     End Sub
 
     Private Shared Function ForestProject() As String
@@ -128,26 +129,74 @@ Public Class LegendJobsTests
         ProgramHost.Execute("LCCSstyleOPEN")
     End Sub
 
-    <Fact>
-    Public Sub OpenAccessLegendStopsAtTheJetCall()
-        Dim dir As String = NewProject({"LC_CODE"}, {""})
-        File.WriteAllText(Path.Combine(dir, "land.mdb"), "")
-        ProgramHost.AnswerFile(Path.Combine(dir, "land.mdb"))
-        ProgramHost.Answer(DialogResult.No)
-        Dim e = Assert.Throws(Of InvalidOperationException)(Sub() ProgramHost.Execute("LCCSstyleOPEN"))
-        Assert.IsType(Of NotImplementedException)(e.InnerException)
-        Assert.Contains("LCCSloadLegendFromFile", e.InnerException.StackTrace)
+    ''' <summary>A legend database (VELMELIN2) with a table a legend: name, then its codes; each class labelled "label code", positions given in reverse.</summary>
+    Friend Shared Sub WriteLegendDatabase(ByVal path As String, ByVal ParamArray legends()() As String)
+        Using db As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & path & ";Pooling=False")
+            db.Open()
+            Dim sql As New List(Of String) From {"CREATE TABLE Notes (Text TEXT)"}
+            For Each legend As String() In legends
+                sql.Add("CREATE TABLE [" & legend(0) & "] (LC TEXT, LPos INTEGER, LCCCode TEXT, ID INTEGER, LCCLevel TEXT, LCCOwnLabel TEXT, LCCOwnDescr TEXT, LCCLabel TEXT, MapCode TEXT)")
+                For i As Integer = 1 To legend.Length - 1
+                    sql.Add("INSERT INTO [" & legend(0) & "] VALUES ('" & i & "', " & (legend.Length - i) & ", '" & legend(i) & "', 0, '', 'label " & legend(i) & "', '', '', '" & legend(i) & "')")
+                Next
+            Next
+            Using command = db.CreateCommand()
+                command.CommandText = String.Join(";", sql)
+                command.ExecuteNonQuery()
+            End Using
+        End Using
     End Sub
 
     <Fact>
-    Public Sub CreateLegendCopiesTheTemplateThenStopsAtTheJetCall()
+    Public Sub LegendDatabaseOpensOnTheLegendChosenAndItsClassesCode()
+        Dim dir As String = NewProject({"NAME", "LC_CODE"}, {"a", ""}, {"b", ""})
+        WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Urban", "5U1", "5U2"}, {"Vegetation", "2F1", "1C2", "8W3"})
+        Dim listed As String = Nothing
+        ProgramHost.AnswerFile(Path.Combine(dir, "land.mdb"))
+        ProgramHost.Answer(DialogResult.No)
+        ProgramHost.Answer(Sub(f)
+                               Dim o = CType(f, velmelinOpenLegend)
+                               listed = String.Join(" ", o.lstLegends.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text))
+                               o.lstLegends.Items(1).Selected = True
+                               PickLegendFields(o, "LC_CODE")
+                           End Sub)
+        ProgramHost.Execute("LCCSstyleOPEN")
+        Assert.Equal("Urban=2 Vegetation=3", listed)
+        Assert.Equal("Vegetation", ProgramHost.Run(Function() Pro.VELMELIN.LCCSlegendName))
+        Assert.Equal({"8W3", "1C2", "2F1"}, ProgramHost.Run(Function() General.LCCSlegendClasses.Cast(Of General.VelmelinClasses).Select(Function(c) c.Code).ToArray()))
+        Tnl("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON NAME = b NEW")
+        ProgramHost.Run(Sub() ClickNode(Legend().tvClasses, Legend().tvClasses.Nodes.Find("1C2", True)(0)))
+        Assert.Equal({"", "1C2"}, {Attr("LC_CODE", 1), Attr("LC_CODE", 2)})
+    End Sub
+
+    <Fact>
+    Public Sub LegendCreatedFromTheTemplateIsEditedSavedAndOpenedAgain()
         Dim dir As String = NewProject({"LC_CODE"}, {""})
-        ProgramHost.AnswerFile(Path.Combine(dir, "mine.leg"))
-        Dim e = Assert.Throws(Of InvalidOperationException)(Sub() ProgramHost.Execute("LCCSstyleCREATE"))
-        Assert.IsType(Of NotImplementedException)(e.InnerException)
-        Assert.Contains("velmelinEditLegend.LegendLoad", e.InnerException.StackTrace)
-        Assert.True(File.Exists(Path.Combine(dir, "mine.leg")))
-        Assert.True(File.Exists(Path.Combine(dir, "mine.legbak")))
+        Dim mine As String = Path.Combine(dir, "mine.mdb")
+        ProgramHost.AnswerFile(mine)
+        ProgramHost.Answer(Sub(f) f.BeginInvoke(New Action(Sub()
+                                                              Dim editor = CType(f, velmelinEditLegend)
+                                                              editor.butAdd.PerformClick()
+                                                              editor.butAdd.PerformClick()
+                                                              editor.butSave.PerformClick()
+                                                          End Sub)))
+        LayerJobsTests.AnswerText("P1")
+        LayerJobsTests.AnswerText("P2")
+        AnswerLegendFields("LC_CODE")
+        ProgramHost.Execute("LCCSstyleCREATE")
+        Assert.Equal("UserDefinedLegend", ProgramHost.Run(Function() Pro.VELMELIN.LCCSlegendName))
+        ' the coding legend lists the two classes and the main window is usable again
+        Assert.Equal({"True", "2"}, ProgramHost.Run(Function() {CStr(ProgramHost.Main.Enabled), CStr(Legend().tvClasses.Nodes(0).Nodes.Count)}))
+        ProgramHost.Execute("LCCSstyleCLOSE")
+        OpenLegend(mine)
+        Dim labels As String() = Nothing
+        ProgramHost.Answer(Sub(f)
+                               labels = CType(f, velmelinEditLegend).workClasses.Cast(Of velmelinEditLegend.VelmelinClasses).Select(Function(c) c.UserLabel).ToArray()
+                               CType(f, velmelinEditLegend).butCancel.PerformClick()
+                           End Sub)
+        AnswerLegendFields("LC_CODE")
+        ProgramHost.Execute("LCCSstyleEDIT")
+        Assert.Equal({"User label 1", "User label 2"}, labels)
     End Sub
 
     <Fact>

@@ -9,19 +9,24 @@ Imports BralaRo.GeoVIS
 Public Class ReportJobsTests
 
     <Fact>
-    Public Sub ChangeReportSavesTheLayerWithAreaAndReadsItThroughJet()
-        Dim dir As String = JobSteps.NewMainLayer({"CODE1", "USER1", "PERC1", "CODE2", "USER2", "PERC2"}, {"A", "a", "100", "B", "b", "100"})
+    Public Sub ShortChangeReportListsTheClassesOfTheTwoCodingsWithTheirAreas()
+        Dim dir As String = JobSteps.NewMainLayer({"CODE1", "USER1", "PERC1", "CODE2", "USER2", "PERC2"},
+                                                  {"1A", "", "", "1A", "", ""}, {"1A", "", "", "2B", "", ""}, {"2B", "", "", "2B", "", ""})
+        LegendJobsTests.WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Land", "1A", "2B"})
         ProgramHost.Run(Sub()
                             Settings.ProjectFolder = dir
                             Pro.VELMELIN.EditSettings({"CODE1 USER1 PERC1", "CODE2 USER2 PERC2"})
+                            Pro.VELMELIN.LCCSpath = Path.Combine(dir, "land.mdb")
+                            Pro.VELMELIN.LCCSlegendName = "Land"
                         End Sub)
-        ' the change tables come from ChngDB.dbf through Jet's dBASE driver, which Mono lacks
-        Dim failed = Assert.Throws(Of InvalidOperationException)(Sub() ProgramHost.Execute("LCCSshowReportLong"))
-        Assert.IsType(Of NotImplementedException)(failed.InnerException)
-        Assert.Contains("OleDb", failed.InnerException.Message)
-        Assert.True(File.Exists(Path.Combine(dir, "ChngDB.dbf")))
+        JobSteps.AnswerMessage(DialogResult.No) ' no export
+        ProgramHost.Answer(DialogResult.Cancel) ' the report window
+        ProgramHost.Execute("LCCSshowReportShort")
+        Dim report As String = File.ReadAllText(Path.Combine(dir, "ChangesReport_SHORT.htm"))
+        Assert.Contains("2 codings, 2 classes, 3 polygons, area 300.00, changed 100.00.", report)
+        Assert.Contains("<TD>1A</TD><TD>label 1A</TD><TD>200.00</TD><TD>100.00</TD>", report)
+        Assert.Contains("<TD>2B</TD><TD>label 2B</TD><TD>100.00</TD><TD>200.00</TD>", report)
         Assert.False(File.Exists(Path.Combine(dir, "ChngDB.shp")))
-        Assert.EndsWith(",Area", ProgramHost.Request("THEME_ATTRIBUTE_NAMES |" & JobSteps.MainLayer & "| POLYGON"))
     End Sub
 
     <Fact>

@@ -63,11 +63,12 @@ Public Class ToolJobsTests
     <Fact>
     Public Sub MacroManagerSavesAndRunsANewMacroAndOpensItsHelp()
         Dim tnl As String = Path.Combine(ProgramHost.NewFolder(), "print.tnl")
-        Dim help As Form = Nothing
+        Dim help As Form = Nothing, listed As String = Nothing
         ProgramHost.Run(Sub() Settings.MacroTNL = "")
         ' the editor's buttons are pressed once this answer is over, so that the dialogs they open get theirs
         ProgramHost.Answer(Sub(f) f.BeginInvoke(Sub()
                                                     Dim editor = CType(f, genEditMacro)
+                                                    listed = editor.tvMethods.Nodes("Zoom").Nodes("ZOOM_WINDOW").Text & ";" & editor.tvRequests.Nodes("Zoom").Nodes("ZOOM_CURRSCALE").Text
                                                     editor.rteTNL.AppendText("PRINT NO" & vbCrLf)
                                                     editor.btSaveAs.PerformClick()
                                                     editor.btRun.PerformClick()
@@ -82,6 +83,8 @@ Public Class ToolJobsTests
         Dim sent() As String = JobSteps.Recorded("MACROmanager")
         Assert.StartsWith(File.ReadAllLines(Path.Combine(ProgramHost.Run(Function() Settings.DirSupport), "TNLhead.txt"))(0), File.ReadAllText(tnl))
         JobSteps.AssertSent(sent, "APPLICATION_RUN |" & tnl & "|", "PRINT NO")
+        ' the method and request trees list the categories and commands of Support\TNL.mdb
+        Assert.Equal("ZOOM_WINDOW value value value value;ZOOM_CURRSCALE", listed)
         Assert.IsType(Of genBrowser)(help)
         Assert.Equal(BralaRo.My.Resources.MacroHelp, help.Text)
     End Sub
