@@ -802,8 +802,10 @@ namespace ActiveXStandIns
 
 		private void SetState(int state)
 		{
+			bool changed = state != interactState;
 			interactState = state;
 			drawn.Clear();
+			if (!changed) return;
 			events.Raise(s => s.InteractStateChanged(state));
 			Fire(Fired.InteractStateChanged, state.ToString(Inv));
 		}

@@ -251,6 +251,18 @@ Public Class ProjectJobsTests
     End Sub
 
     <Fact>
+    Public Sub OptionsSynchronisationSwitchedTwiceComesBack()
+        For Each radio As String In {"radioSyncroNo", "radioSyncroFull"}
+            ProgramHost.Answer(Sub(f)
+                                   CType(ProgramHost.AllControls(f).First(Function(c) c.Name = radio), RadioButton).Checked = True
+                                   f.Close()
+                               End Sub)
+            ProgramHost.Execute("GENEoptions")
+        Next
+        Assert.True(ProgramHost.Run(Function() Views()(0).IsLinked))
+    End Sub
+
+    <Fact>
     Public Sub ActionsTreeOrderIsWrittenToTheInterfaceIniAndReset()
         Dim ini As String = ProgramHost.Run(Function() Settings.AppInterfaceIniFile)
         Dim moved As String() = Nothing
