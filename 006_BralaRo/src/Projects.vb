@@ -772,10 +772,10 @@ Public Class Projects
 
             If tVELMELIN.GetVersion = LCCSsettings.LCCSversionType.VELMELIN3 Then
                 If File.Exists(LccusFile) Then
-                    ' Path.ChangeExtension with "" leaves a trailing dot, and GetFullPath
-                    ' normalises it away. For example, C:\Maps\Area.geovis gives
+                    ' Path.ChangeExtension with Nothing drops the extension and its dot.
+                    ' For example, C:\Maps\Area.geovis gives
                     ' C:\Maps\Area\VELMELIN_users.txt, which is inside the project sub-folder.
-                    tPathLCCSusers = Path.GetFullPath(Path.ChangeExtension(ProjectPathWhereToSave, "") & "\" & Path.GetFileName(LccusFile))
+                    tPathLCCSusers = Path.GetFullPath(Path.ChangeExtension(ProjectPathWhereToSave, Nothing) & "\" & Path.GetFileName(LccusFile))
                     ' Under Option Compare Text this comparison ignores case, so a users file that
                     ' is already in the sub-folder is not copied onto itself.
                     If Path.GetFullPath(LccusFile) <> tPathLCCSusers Then

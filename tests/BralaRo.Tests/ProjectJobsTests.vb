@@ -263,6 +263,19 @@ Public Class ProjectJobsTests
     End Sub
 
     <Fact>
+    Public Sub ProjectWithAVelmelinLegendSavedTwiceKeepsItsLines()
+        Dim dir As String = LegendJobsTests.NewProject({"LC_CODE"}, {""})
+        File.WriteAllLines(Path.Combine(dir, "forest.velmelin"), LegendJobsTests.ForestLegend)
+        LegendJobsTests.OpenLegend(Path.Combine(dir, "forest.velmelin"))
+        For i As Integer = 1 To 2
+            ProgramHost.Answer(DialogResult.No) ' the legend not copied into the project
+            ProgramHost.Answer(DialogResult.OK)
+            ProgramHost.Execute("PROJsave")
+        Next
+        Assert.Contains(File.ReadAllLines(Path.Combine(dir, "p.geovis")), Function(l) l.StartsWith("VELMELIN;" & Path.Combine(dir, "forest.velmelin") & ";Forest;"))
+    End Sub
+
+    <Fact>
     Public Sub ActionsTreeOrderIsWrittenToTheInterfaceIniAndReset()
         Dim ini As String = ProgramHost.Run(Function() Settings.AppInterfaceIniFile)
         Dim moved As String() = Nothing
