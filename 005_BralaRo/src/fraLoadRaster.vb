@@ -138,7 +138,7 @@ Public Class fraLoadRaster
                 Dim rsRefDate As String = GetRasterDataReference(IO.Path.GetFileNameWithoutExtension(Me.txtFilename.Text), False)
                 If Not rsRefDate = String.Empty Then
                     ' The returned string must parse as a date for the picker.
-                    Me.dtDateReference.Text = rsRefDate
+                    Me.dtDateReference.Value = Date.ParseExact(rsRefDate, "d/M/yyyy", Globalization.CultureInfo.InvariantCulture)
                     Me.dtDateReference.Enabled = True
                     Me.chkDateReference.Checked = True
                 Else

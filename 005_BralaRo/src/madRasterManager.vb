@@ -248,7 +248,7 @@ Public Class madRasterManager
         ' An empty DateReference means no date: the checkbox stays unchecked, and unchecking it on
         ' OK stores an empty string again.
         If theme.DateReference <> String.Empty Then
-            fraLoadRaster.dtDateReference.Text = theme.DateReference
+            fraLoadRaster.dtDateReference.Value = Date.ParseExact(theme.DateReference, {"d", "d'/'M'/'yyyy"}, Nothing, Globalization.DateTimeStyles.None)
             fraLoadRaster.chkDateReference.Checked = True
         Else
             fraLoadRaster.chkDateReference.Checked = False

@@ -154,6 +154,36 @@ Public Class LayerJobsTests
     End Sub
 
     <Fact>
+    Public Sub RasterNamedWithADateGetsThatDateWhenLoadedAndEdited()
+        Dim img As String = WriteRaster(ProgramHost.NewFolder(), "scene20200615", {1})
+        NewProject()
+        ProgramHost.Execute("APPLFRAtools")
+        Dim dates As New List(Of Date)
+        ProgramHost.Answer(Sub(f) f.BeginInvoke(New Action(Sub()
+                                                               Dim m As madRasterManager = CType(f, madRasterManager)
+                                                               m.btLoadRaster.PerformClick()
+                                                               m.listThemes.Items(0).Selected = True
+                                                               GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m.listThemes, {EventArgs.Empty})
+                                                               m.btExit.PerformClick()
+                                                           End Sub)))
+        ProgramHost.Answer(Sub(f) f.BeginInvoke(New Action(Sub()
+                                                               Dim l As fraLoadRaster = CType(f, fraLoadRaster)
+                                                               l.btOpen.PerformClick()
+                                                               dates.Add(l.dtDateReference.Value)
+                                                               l.btOpenFull.PerformClick()
+                                                           End Sub)))
+        ProgramHost.AnswerFile(img)
+        AnswerText("SCN")
+        ProgramHost.Answer(Sub(f)
+                               dates.Add(CType(f, fraLoadRaster).dtDateReference.Value)
+                               CType(f, fraLoadRaster).btOpenFull.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("MADCATrasterManager")
+        ProgramHost.Execute("APPLMADtools")
+        Assert.Equal({New Date(2020, 6, 15), New Date(2020, 6, 15)}, dates)
+    End Sub
+
+    <Fact>
     Public Sub MadCatLoadRasterTakesWhatTheEnginesDialogLoaded()
         Dim img As String = WriteRaster(ProgramHost.NewFolder(), "scene", {1})
         NewProject()

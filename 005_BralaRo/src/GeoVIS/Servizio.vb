@@ -750,10 +750,10 @@ Module Servizio
         dta = RasterThmName
         If dta.Length >= 8 Then
             dta = dta.Substring(dta.Length - 8, 8)
-            ' The last eight characters are read as YYYYMMDD and rearranged to "#DD/MM/YYYY#"
-            ' before IsDate checks them. A name shorter than eight characters is kept only if
+            ' The last eight characters are read as YYYYMMDD and rearranged to "YYYY-MM-DD", which
+            ' IsDate reads alike in every culture. A name shorter than eight characters is kept only if
             ' IsDate accepts it whole.
-            dta = "#" & dta.Substring(6, 2) & "/" & dta.Substring(4, 2) & "/" & dta.Substring(0, 4) & "#"
+            dta = dta.Substring(0, 4) & "-" & dta.Substring(4, 2) & "-" & dta.Substring(6, 2)
 
             If IsDate(dta) = False Then
                 dta = String.Empty
