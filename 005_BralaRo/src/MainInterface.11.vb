@@ -257,6 +257,7 @@ Partial Module MainInterface
 
                 sNomeTheme = Theme.ThemeNew("", True, ThemeType.SamplesLayer, 9999, False)
                 If sNomeTheme = "" Then
+                    sReturn = True
                     ExecuteFunction_MadCat = sReturn
                     Exit Function
                 End If
@@ -562,6 +563,7 @@ Partial Module MainInterface
 
                                     If Not genCreateRampLegend.Tag = "UPDATE" Then
                                         AudioUtilities.Beep()
+                                        sReturn = True
                                         ExecuteFunction_MadCat = sReturn
                                         Exit Function
                                     End If
@@ -1514,6 +1516,7 @@ Partial Module MainInterface
 
                             If Not genCreateRampLegend.Tag = "UPDATE" Then
                                 AudioUtilities.Beep()
+                                sReturn = True
                                 ExecuteFunction_MadCat = sReturn
                                 Exit Function
                             End If
@@ -1700,6 +1703,7 @@ Partial Module MainInterface
                 ' whether or not the dialog was confirmed.
                 sLayer = Theme.ThemeNew("#TMPCHANGEDETECTION#", False, ThemeType.SamplesLayer, 9999)
                 If sLayer = "" Then
+                    sReturn = True
                     ExecuteFunction_MadCat = sReturn
                     Exit Function
                 End If
@@ -2036,6 +2040,7 @@ Partial Module MainInterface
 
                             If Not genCreateRampLegend.Tag = "UPDATE" Then
                                 AudioUtilities.Beep()
+                                sReturn = True
                                 ExecuteFunction_MadCat = sReturn
                                 Exit Function
                             End If

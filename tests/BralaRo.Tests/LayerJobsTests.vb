@@ -184,6 +184,15 @@ Public Class LayerJobsTests
     End Sub
 
     <Fact>
+    Public Sub CalculatorCancelledAtTheThemeNameIsNotAnUnknownCommand()
+        Dim img As String = WriteRaster(ProgramHost.NewFolder(), "scene", {1})
+        NewProject()
+        ProgramHost.Run(Sub() Theme.ThemeNewRaster(True, img))
+        AnswerText("")
+        ProgramHost.Execute("RTLSrasterCalculate")
+    End Sub
+
+    <Fact>
     Public Sub MadCatLoadRasterTakesWhatTheEnginesDialogLoaded()
         Dim img As String = WriteRaster(ProgramHost.NewFolder(), "scene", {1})
         NewProject()
