@@ -388,6 +388,23 @@ Public Class EditingJobsTests
     End Function
 
     <Fact>
+    Public Sub LandCoverToLandUseKeepsAValueThatIsNotANumber()
+        LegendJobsTests.NewProject({"co_lc_2000"}, {"10"}, {""})
+        ProgramHost.Execute("APPLFRAtools")
+        Dim listed As String = ""
+        ProgramHost.Answer(Sub(f)
+                               Dim r = CType(f, genReclassTableValue)
+                               r.cmbAttribute.SelectedItem = "co_lc_2000"
+                               r.btLC2LU.PerformClick()
+                               listed = String.Join(",", r.listValues.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & ">" & i.SubItems(1).Text))
+                               r.btCancel.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("FRAWcover2use")
+        ProgramHost.Execute("APPLMADtools")
+        Assert.Equal("10>11,>", listed)
+    End Sub
+
+    <Fact>
     Public Sub ReclassWritesTheRecodedValuesIntoAnotherAttribute()
         NewProjectWithSquares()
         ProgramHost.Execute("MCMLshowTable")

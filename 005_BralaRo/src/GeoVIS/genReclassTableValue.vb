@@ -398,7 +398,7 @@ Public Class genReclassTableValue
             ' Only the To column changes here, and nothing is written until Apply. Several codes
             ' map to one, for example 10 and 12 both become 11. Codes not listed keep their
             ' current To value.
-            Select Case CInt(Me.listValues.Items(kk).Text)
+            Select Case If(IsNumeric(Me.listValues.Items(kk).Text), CInt(Me.listValues.Items(kk).Text), -1)
                 Case 10 'Arable land
                     Me.listValues.Items(kk).SubItems(1).Text = 11
                     edited = True
