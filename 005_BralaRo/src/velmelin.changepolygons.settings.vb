@@ -569,7 +569,6 @@ Public Class velmelinChangeSettings
         dtp2.Visible = chkDate2.Checked And chkDate2.Enabled
         dtp3.Visible = chkDate3.Checked And chkDate3.Enabled
         dtp4.Visible = chkDate4.Checked And chkDate4.Enabled
-        Me.Width = 554 : Me.Height = 559
     End Sub
 
     ''' <summary>
