@@ -727,7 +727,7 @@ Partial Module MainInterface
                     Dim undefString As String = ""
                     ' This only matches when ProjectFolder has no trailing separator, the form the
                     ' "\" joins below rely on.
-                    If Path.GetDirectoryName(LegendPath) <> Settings.ProjectFolder Then
+                    If Path.GetDirectoryName(LegendPath) <> Path.GetFullPath(Settings.ProjectFolder) Then
                         '---------------------------------------------------------------------------
                         If MsgBox(My.Resources.InfoVelmelinDoYouWantToSaveLocally, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                             '--------------------------------------------------------------------------------------------

@@ -259,7 +259,7 @@ Module Project
                 ' Option Compare Text makes this folder comparison case-insensitive. The same
                 ' holds for the ".mdb" test below. The copy is offered only for an existing legend
                 ' stored outside the project folder.
-                If IO.File.Exists(VelmelinPath) And System.IO.Path.GetDirectoryName(VelmelinPath) <> Settings.ProjectFolder Then
+                If IO.File.Exists(VelmelinPath) And System.IO.Path.GetDirectoryName(VelmelinPath) <> System.IO.Path.GetFullPath(Settings.ProjectFolder) Then
                     If MsgBox(My.Resources.InfoVelmelinDoYouWantToSaveLocally, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         If System.IO.Path.GetExtension(VelmelinPath) = ".mdb" Then
                             CopyLegend(VelmelinPath, Settings.ProjectFolder, True)
