@@ -273,7 +273,7 @@ Public Class Projects
                     Path.GetFileName(PathAsSaved)
         If My.Computer.FileSystem.FileExists(LocalPath) Then
             'file path does exist
-            If LocalPath <> PathAsSaved Then
+            If Path.GetFullPath(LocalPath) <> Path.GetFullPath(PathAsSaved) Then
                 'file path as saved does not correspond to local. This can occurr only for a re-sourcing of main project or
                 'a re-organization of data sourcing to the users desks
                 If My.Computer.FileSystem.FileExists(PathAsSaved) Then

@@ -153,7 +153,8 @@ Public Class LegendJobsTests
         WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Urban", "5U1", "5U2"}, {"Vegetation", "2F1", "1C2", "8W3"})
         Dim listed As String = Nothing
         ProgramHost.AnswerFile(Path.Combine(dir, "land.mdb"))
-        ProgramHost.Answer(DialogResult.No)
+        ProgramHost.Answer(DialogResult.Yes) ' copied into the project folder
+        ProgramHost.Answer(DialogResult.Yes) ' simplified: the tables that are no legend dropped
         ProgramHost.Answer(Sub(f)
                                Dim o = CType(f, velmelinOpenLegend)
                                listed = String.Join(" ", o.lstLegends.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text))
@@ -167,6 +168,12 @@ Public Class LegendJobsTests
         Tnl("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON NAME = b NEW")
         ProgramHost.Run(Sub() ClickNode(Legend().tvClasses, Legend().tvClasses.Nodes.Find("1C2", True)(0)))
         Assert.Equal({"", "1C2"}, {Attr("LC_CODE", 1), Attr("LC_CODE", 2)})
+        ' saved and opened again, the project asks nothing about the legend in its folder
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("PROJsave")
+        ProgramHost.AnswerFile(Path.Combine(dir, "p.geovis"))
+        ProgramHost.Execute("PROJopen")
+        Assert.Equal(Path.Combine(dir, "p", "land.mdb"), ProgramHost.Run(Function() Pro.VELMELIN.LCCSpath))
     End Sub
 
     <Fact>
