@@ -277,8 +277,8 @@ Partial Class velmelinLegend
             Dim FlagAddOk As Boolean = False
             Select Case Pro.VELMELIN.GetVersion()
                 Case LCCSversionType.VELMELIN3
-                    ' VELMELIN3 components carry the UUID and no classifiers; VELMELIN2 and VELMELIN1
-                    ' components carry classifiers and no UUID.
+                    ' VELMELIN3 components carry the UUID and no classifiers; VELMELIN2 components,
+                    ' standard or user-defined, carry classifiers and no UUID.
                     FlagAddOk = LCCScurrentClass.MixedCompAdd(False, velmelinClasse.VerboselyCode, velmelinClasse.VerboselyName, _
                         velmelinClasse.VerboselyDescription, "", velmelinClasse.MapCode, velmelinClasse.UUID, "")
                 Case LCCSversionType.VELMELIN2userdefined, LCCSversionType.VELMELIN2
@@ -758,7 +758,7 @@ Partial Class velmelinLegend
             Select Case Pro.VELMELIN.GetVersion()
                 Case LCCSversionType.VELMELIN3
 
-                    ' VELMELIN3 labels use GetCode, and VELMELIN2 or VELMELIN1 labels use GetUser. With no
+                    ' VELMELIN3 labels use GetCode, and VELMELIN2 labels (standard or user-defined) use GetUser. With no
                     ' arguments the command turns labels off.
                     MainForm.ShArcMF.TNLexecute("VELMELIN_AUTOLABEL " & Settings.LayerMain & " " & _
                         Pro.VELMELIN.GetCode(LCCSsettingType.ShowCodeLabels) & " " & strSize)
@@ -867,7 +867,7 @@ Partial Class velmelinLegend
                     Next
                 End If
 
-            ' VELMELIN1 uses nine fixed roots. A class with Group 1 to 8 goes to that root and any
+            ' A standard VELMELIN2 legend uses nine fixed roots. A class with Group 1 to 8 goes to that root and any
             ' other value goes to group 9; for example, Group 3 lands in "VELMELIN2_GROUP_3".
             Case LCCSversionType.VELMELIN2
 
@@ -981,7 +981,7 @@ Partial Class velmelinLegend
             Case LCCSversionType.VELMELIN3
             Case LCCSversionType.VELMELIN2
 
-                ' Empty VELMELIN1 and VELMELIN2 roots are removed. VELMELIN3 roots stay even when empty, so
+                ' Empty roots of standard and user-defined VELMELIN2 legends are removed. VELMELIN3 roots stay even when empty, so
                 ' classes can be moved into them.
                 If Me.tvClasses.Nodes("VELMELIN2_GROUP_1").Nodes.Count = 0 Then Me.tvClasses.Nodes("VELMELIN2_GROUP_1").Remove()
                 If Me.tvClasses.Nodes("VELMELIN2_GROUP_2").Nodes.Count = 0 Then Me.tvClasses.Nodes("VELMELIN2_GROUP_2").Remove()

@@ -131,19 +131,23 @@ Public Class LegendJobsTests
 
     ''' <summary>A legend database (VELMELIN2) with a table a legend: name, then its codes; each class labelled "label code", positions given in reverse.</summary>
     Friend Shared Sub WriteLegendDatabase(ByVal path As String, ByVal ParamArray legends()() As String)
-        Using db As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & path & ";Pooling=False")
+        Using db As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & path & ";Pooling=False"), command = db.CreateCommand()
             db.Open()
-            Dim sql As New List(Of String) From {"CREATE TABLE Notes (Text TEXT)"}
+            command.CommandText = "CREATE TABLE Notes (Text TEXT)"
+            command.ExecuteNonQuery()
             For Each legend As String() In legends
-                sql.Add("CREATE TABLE [" & legend(0) & "] (LC TEXT, LPos INTEGER, LCCCode TEXT, ID INTEGER, LCCLevel TEXT, LCCOwnLabel TEXT, LCCOwnDescr TEXT, LCCLabel TEXT, MapCode TEXT)")
+                command.CommandText = "CREATE TABLE [" & legend(0) & "] (LC TEXT, LPos INTEGER, LCCCode TEXT, ID INTEGER, LCCLevel TEXT, LCCOwnLabel TEXT, LCCOwnDescr TEXT, LCCLabel TEXT, MapCode TEXT)"
+                command.ExecuteNonQuery()
+                command.CommandText = "INSERT INTO [" & legend(0) & "] VALUES ($lc, $pos, $code, 0, '', $label, '', '', $code)"
                 For i As Integer = 1 To legend.Length - 1
-                    sql.Add("INSERT INTO [" & legend(0) & "] VALUES ('" & i & "', " & (legend.Length - i) & ", '" & legend(i) & "', 0, '', 'label " & legend(i) & "', '', '', '" & legend(i) & "')")
+                    command.Parameters.Clear()
+                    command.Parameters.AddWithValue("$lc", CStr(i))
+                    command.Parameters.AddWithValue("$pos", legend.Length - i)
+                    command.Parameters.AddWithValue("$code", legend(i))
+                    command.Parameters.AddWithValue("$label", "label " & legend(i))
+                    command.ExecuteNonQuery()
                 Next
             Next
-            Using command = db.CreateCommand()
-                command.CommandText = String.Join(";", sql)
-                command.ExecuteNonQuery()
-            End Using
         End Using
     End Sub
 
