@@ -130,6 +130,7 @@ Public Class velmelinEditLegend
             fromDB.UserLabel = objReader("LCCOwnLabel")
             fromDB.UserDescription = objReader("LCCOwnDescr")
             fromDB.VELMELINLabel = objReader("LCCLabel")
+            fromDB.MapCode = objReader("MapCode").ToString
             workClasses.Add(fromDB, fromDB.Key)
 
         End While
@@ -495,8 +496,8 @@ Public Class velmelinEditLegend
     End Sub
     ''' <summary>
     ''' One legend class. Key holds its 1-based position as a string and must equal the key it was
-    ''' added under in workClasses, since list rows find their class through that key. LC, LPos and
-    ''' MapCode are not read from the database.
+    ''' added under in workClasses, since list rows find their class through that key. LC and LPos
+    ''' are not read from the database.
     ''' </summary>
     Friend Class VelmelinClasses
         Public LC As String

@@ -201,13 +201,19 @@ Public Class LegendJobsTests
         ProgramHost.Execute("LCCSstyleCLOSE")
         OpenLegend(mine)
         Dim labels As String() = Nothing
-        ProgramHost.Answer(Sub(f)
-                               labels = CType(f, velmelinEditLegend).workClasses.Cast(Of velmelinEditLegend.VelmelinClasses).Select(Function(c) c.UserLabel).ToArray()
-                               CType(f, velmelinEditLegend).butCancel.PerformClick()
-                           End Sub)
+        ProgramHost.Answer(Sub(f) f.BeginInvoke(New Action(Sub()
+                                                              Dim editor = CType(f, velmelinEditLegend)
+                                                              labels = editor.workClasses.Cast(Of velmelinEditLegend.VelmelinClasses).Select(Function(c) c.UserLabel).ToArray()
+                                                              editor.listClasses.SelectedItems.Clear() ' added last
+                                                              editor.butAdd.PerformClick()
+                                                              editor.butSave.PerformClick()
+                                                          End Sub)))
+        LayerJobsTests.AnswerText("P3")
         AnswerLegendFields("LC_CODE")
         ProgramHost.Execute("LCCSstyleEDIT")
         Assert.Equal({"User label 1", "User label 2"}, labels)
+        ' edited a second time, the classes left untouched keep their map codes
+        Assert.Equal({"User label 1", "User label 2", "User label 3"}, ProgramHost.Run(Function() Legend().tvClasses.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()))
     End Sub
 
     <Fact>
