@@ -590,7 +590,6 @@ Partial Class velmelinChangeSettings
         'btApply
         '
         Me.btApply.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.btApply.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btApply.Location = New System.Drawing.Point(419, 498)
         Me.btApply.Name = "btApply"
         Me.btApply.Size = New System.Drawing.Size(113, 25)

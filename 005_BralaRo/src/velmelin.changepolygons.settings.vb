@@ -321,6 +321,9 @@ Public Class velmelinChangeSettings
         MainForm.ShArcMultiViewerMain.Refresh()
 
         btApply.Enabled = False
+        ' Apply closes the dialog once the settings are read: with the result on the button, Mono
+        ' closes the form, blanking the InfoNone combos, before this handler runs.
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
     ''' <summary>

@@ -564,7 +564,8 @@ Public Class LCCSsettings
     End Function
 
     ''' <summary>
-    ''' Empty when the slot has fewer than four fields, since the diameter field is optional.
+    ''' Empty when the slot has fewer than four fields or its diameter is InfoNone (the dialog's
+    ''' choice of no diameter), since the diameter field is optional.
     ''' </summary>
     Public Function GetDiam(ByVal aSetting As String) As String
 
@@ -575,7 +576,7 @@ Public Class LCCSsettings
 
         ASplit = Split(aSetting, " ")
 
-        If ASplit.Length > 3 Then Return ASplit(3)
+        If ASplit.Length > 3 AndAlso ASplit(3) <> My.Resources.Resources.InfoNone Then Return ASplit(3)
 
     End Function
 

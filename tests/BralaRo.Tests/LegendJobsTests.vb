@@ -280,6 +280,23 @@ Public Class LegendJobsTests
     End Sub
 
     <Fact>
+    Public Sub ChoicesPutToNoneAndAppliedAreNoLongerSet()
+        ForestProject()
+        ProgramHost.Run(Sub() Pro.VELMELIN.EditSettings({"", "NAME LC_USLB LC_MODS LC_MODS"}))
+        ProgramHost.Answer(Sub(f)
+                               Dim s = CType(f, velmelinChangeSettings)
+                               s.cmbCode2.SelectedIndex = 0 ' <none>, which every combo lists first
+                               s.cmbDiam1.SelectedIndex = 0
+                               s.btApply.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("LCCSchangeSettings")
+        Assert.Equal({True, False}, ProgramHost.Run(Function() {Pro.VELMELIN.IsSet(0), Pro.VELMELIN.IsSet(1)}))
+        ' setting 1 keeps no diameter, and no attribute is named after the choice of none
+        Assert.Equal("", ProgramHost.Run(Function() Pro.VELMELIN.GetDiam(0)))
+        Assert.Equal("NAME,LC_CODE,LC_MODS,LC_USLB", ProgramHost.Request("THEME_ATTRIBUTE_NAMES |" & Settings.LayerMain & "| POLYGON"))
+    End Sub
+
+    <Fact>
     Public Sub EnableSettingMakesADefinedSettingActiveAndOpensTheDialogForAnUndefinedOne()
         ForestProject()
         ProgramHost.Execute("LCCSenableSetting1")
