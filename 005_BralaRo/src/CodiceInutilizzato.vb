@@ -97,6 +97,7 @@ Module CodiceInutilizzato
              & ";Extended Properties=dBASE IV;User ID=Admin;Password="
         objConn = New System.Data.OleDb.OleDbConnection(ConnectionString)
         If objConn.State = ConnectionState.Closed Then objConn.Open()
+        Try
         'Calcolo Baseline
         For Each TempClass In BralaRo.GeoVIS.DichiarazioniGeoVIS.ClassStatList
             ' A class other than NC reads rows holding it in at least one year. NC reads rows with
@@ -670,7 +671,10 @@ Module CodiceInutilizzato
                 objDR.Close()
             End If
         Next
-        objConn.Close()
+        Finally
+            If objDR IsNot Nothing Then objDR.Close()
+            objConn.Close()
+        End Try
         For Each TempClass In BralaRo.GeoVIS.DichiarazioniGeoVIS.ClassStatList
             ' GlobalStat fields are added to, not assigned, and this loop does not zero them
             ' first. The year change totals sum only the new side of each transition, so a row
