@@ -43,7 +43,7 @@ Partial Public Class DeviceContext
         Dim Y As Integer
     End Structure
 
-    Private Declare Function MoveToEx Lib "gdi32" (ByVal hdc As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal lpPoint As POINTAPI) As Boolean
+    Private Declare Function MoveToEx Lib "gdi32" (ByVal hdc As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByRef lpPoint As POINTAPI) As Boolean
 
     Private Declare Function MoveToExIntPtr Lib "gdi32" Alias "MoveToEx" (ByVal hdc As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal lpPoint As IntPtr) As Boolean
 
@@ -515,8 +515,9 @@ L0:
         If (m_panDrawing) Then Return
         If (Me.DesignMode) Then Return
 
-        Dim g As Graphics = CreateGraphics()
-        RefreshView(g, ClientRectangle.Width, ClientRectangle.Height)
+        Using g As Graphics = CreateGraphics()
+            RefreshView(g, ClientRectangle.Width, ClientRectangle.Height)
+        End Using
     End Sub
 
     ''' <summary>
@@ -965,6 +966,7 @@ L0:
                 End If
 
                 g.FillRectangle(brush, rect)
+                brush.Dispose()
 
                 m_toolbarRect.X = x
                 m_toolbarRect.Y = y
@@ -1127,13 +1129,16 @@ L0:
                 Dim textBrush As Brush
                 Dim captionFormat As StringFormat
                 captionRect = New RectangleF(x, y, w1, h)
-                g.FillRectangle(New SolidBrush(Color.FromArgb(160, Color.White)), captionRect)
+                Using fillBrush As New SolidBrush(Color.FromArgb(160, Color.White))
+                    g.FillRectangle(fillBrush, captionRect)
+                End Using
                 textBrush = New SolidBrush(Color.Black)
                 ' GenericDefault is a shared instance, so setting Trimming here changes it for
                 ' every user of that instance.
                 captionFormat = StringFormat.GenericDefault
                 captionFormat.Trimming = StringTrimming.EllipsisCharacter
                 g.DrawString(parentFrame.Caption, Font, textBrush, captionRect, captionFormat)
+                textBrush.Dispose()
             End If
         End If
 
@@ -1402,9 +1407,11 @@ L0:
                     DrawHeader(bmpG, ClientRectangle.Width, ClientRectangle.Height)
 
                     ' done
-                    bmpG = Nothing
+                    bmpG.Dispose()
+                    brush.Dispose()
                     g.DrawImage(bmp, 0, 0)
-                    bmp = Nothing
+                    g.Dispose()
+                    bmp.Dispose()
                     m_panDrawing = False
 
                     tooltipIdentify.RemoveAll()
@@ -1482,6 +1489,7 @@ L0:
                     ElseIf (m_currentState = DeviceContextStates.Pan) Then
 
                         ' The cached image is released here, and RefreshView builds a new one.
+                        If (m_panBitmap IsNot Nothing) Then m_panBitmap.Dispose()
                         m_panBitmap = Nothing
                         ' Dragging the image right by dx moves the centre left by dx × cell size.
                         ' y has the opposite sign because screen y runs downward.
