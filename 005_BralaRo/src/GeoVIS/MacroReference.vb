@@ -123,7 +123,7 @@ Module MacroReference
             ' & upper-cased category. For example, "Draw" links to
             ' MacroCommands.htm#MethodsCategory_DRAW.
             TmpStrArray(0) = "<a href=""MacroCommands.htm#MethodsCategory_"
-            TmpStrArray(1) = UCase$(TmpCat)
+            TmpStrArray(1) = UCase$(Replace(Replace(Replace(Replace(TmpCat, "&", ""), "©", "(C)"), "<", "&lt;"), ">", "&gt;"))
             ' The link opens in the frame named textdoc, not in the index frame.
             TmpStrArray(2) = """ target=""textdoc"">"
             TmpStrArray(3) = TmpCat
@@ -139,6 +139,7 @@ Module MacroReference
         SR.WriteLine("<a name=""Requests""></a>")
         SR.WriteLine("<font face=""Verdana"" color=""#ff6600"" size = ""1""><b>REQUESTS</b><br></font>")
 
+        MtrIndice.Close()
         Cmd = "SELECT DISTINCT Category, Count(Func) AS NumFunc FROM Requests GROUP BY Category ORDER BY Category"
         Comando_OleDB = New System.Data.OleDb.OleDbCommand(Cmd, Conn_OleDB)
         MtrIndice = Comando_OleDB.ExecuteReader()
@@ -151,7 +152,7 @@ Module MacroReference
             ReDim TmpStrArray(6)            '0 based, quindi sono 7
             ' Same anchor rule as above, with the Requests prefix.
             TmpStrArray(0) = "<a href=""MacroCommands.htm#RequestsCategory_"
-            TmpStrArray(1) = UCase$(TmpCat)
+            TmpStrArray(1) = UCase$(Replace(Replace(Replace(Replace(TmpCat, "&", ""), "©", "(C)"), "<", "&lt;"), ">", "&gt;"))
             TmpStrArray(2) = """ target=""textdoc"">"
             TmpStrArray(3) = TmpCat
             TmpStrArray(4) = " ("
@@ -206,13 +207,14 @@ Module MacroReference
     ''' </summary>
     Friend Function HelpWrite_MR_Commands(ByVal HelpFile As String, ByVal BaseFontSizeTitolo As Long, ByVal BaseFontSizeTesto As Long, ByVal Tipo As String) As Boolean
         Dim SR As New System.IO.StreamWriter(CStr(HelpFile), True)
-        Dim Conn_OleDB As System.Data.OleDb.OleDbConnection
+        Dim Conn_OleDB As System.Data.OleDb.OleDbConnection = Nothing
         Dim NomeDBGeoWeb As String
         Dim Comando_OleDB As System.Data.OleDb.OleDbCommand
-        Dim MtrFunz As System.Data.OleDb.OleDbDataReader
+        Dim MtrFunz As System.Data.OleDb.OleDbDataReader = Nothing
         Dim Cmd As String
 
         HelpWrite_MR_Commands = False
+        Try
 
         SR.WriteLine("")
         SR.WriteLine("&nbsp;<br>")
@@ -319,6 +321,11 @@ Module MacroReference
         SR.Close()
 
         HelpWrite_MR_Commands = True
+        Finally
+            If MtrFunz IsNot Nothing Then MtrFunz.Close()
+            If Conn_OleDB IsNot Nothing Then Conn_OleDB.Close()
+            SR.Close()
+        End Try
     End Function
 
 End Module
