@@ -341,7 +341,7 @@ Partial Module MainInterface
                 AllAttr = Split(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE_NAMES |" + ThemeName + "| POLYGON"), ",")
         End Select
 
-        If AllAttr.Length < 1 Then
+        If AllAttr.Length < 1 OrElse (AllAttr.Length = 1 AndAlso AllAttr(0) = "") Then
             Beep()
             MsgBox(My.Resources.ErrorNoAttributeAvailable)
             Return ""
