@@ -43,6 +43,7 @@ Partial Module ReportChanges
         ' name in the query.
         ConString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & My.Computer.FileSystem.GetParentPath(FileServizio) & ";Extended Properties=dBASE IV;User ID=Admin;Password="
         cnn = New OleDb.OleDbConnection(ConString)
+        Try
         If cnn.State = ConnectionState.Closed Then cnn.Open()
 
         'Calcola le variazioni tra le coppie di anni e carica le corrispondenti matrici
@@ -224,8 +225,8 @@ Partial Module ReportChanges
             ' polygon count split among classes.
             For RecCounter = 1 To UBound(matYear12, 1) - 1
                 'ci---(Tot, colonna, 1), (Tot, colonna, 3), (Tot,Tot,1), (Tot,Tot,3) non ha senso perche tra colonne e righe abbiamo tempi 2 distinti
-                matYear12(UBound(matYear12, 1), RecCounter, 1) = matYear12(UBound(matYear12, 1), RecCounter, 0) / matYear12(UBound(matYear12, 1), UBound(matYear12, 1), 0)
-                matYear12(UBound(matYear12, 1), RecCounter, 3) = matYear12(UBound(matYear12, 1), RecCounter, 2) / matYear12(UBound(matYear12, 1), UBound(matYear12, 1), 2)
+                matYear12(UBound(matYear12, 1), RecCounter, 1) = If(matYear12(UBound(matYear12, 1), UBound(matYear12, 1), 0) <> 0, matYear12(UBound(matYear12, 1), RecCounter, 0) / matYear12(UBound(matYear12, 1), UBound(matYear12, 1), 0), 0.0#)
+                matYear12(UBound(matYear12, 1), RecCounter, 3) = If(matYear12(UBound(matYear12, 1), UBound(matYear12, 1), 2) <> 0, matYear12(UBound(matYear12, 1), RecCounter, 2) / matYear12(UBound(matYear12, 1), UBound(matYear12, 1), 2), 0.0#)
                 'ci=---(RecCounter, colonna(num. poligoni di tutta la riga), 1) = (RecCounter, colonna, 0) / (RAttributeCODE_Current.ClassCounter, Tot, 0)
             Next
 
@@ -520,6 +521,11 @@ Partial Module ReportChanges
         ' True means every requested pair was processed. Records with unknown later-year codes
         ' that the user chose to skip are missing from both the cells and the totals.
         RC_FillMatrix = True
+
+        Finally
+            If resultSet IsNot Nothing Then resultSet.Close()
+            cnn.Close()
+        End Try
 
     End Function
 
