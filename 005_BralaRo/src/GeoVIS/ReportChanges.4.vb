@@ -58,6 +58,8 @@ Partial Module ReportChanges
         Dim ClassStat As ClassStatistics
         Dim ChangeStat As ClassVariations
 
+        Try
+
         '_______________________________________________ Analisi finale di tutti i livelli _______________________
 
         For Each ClassStat In ClassStatList
@@ -321,15 +323,15 @@ Partial Module ReportChanges
                         SQLQuery(1) = "SELECT * FROM [" & Replace(My.Computer.FileSystem.GetName(FileServizio), ".dbf", "") & "]"
                         If AssumeNullEqualPreviousYear = True Then
                             ' In SQL a NULL compared with "<>" is not true, so rows with a NULL
-                            ' year-1 value are not returned by this query.
-                            If AttributeCODE1 <> "" Then SQLQuery(1) = SQLQuery(1) & " WHERE [" & AttributeCODE1 & "] <> '" & "XX$$XX" & "'"
+                            ' year-1 value are matched by a separate IS NULL test.
+                            If AttributeCODE1 <> "" Then SQLQuery(1) = SQLQuery(1) & " WHERE ( [" & AttributeCODE1 & "] <> '" & "XX$$XX" & "' OR [" & AttributeCODE1 & "] IS NULL )"
                             If AttributeCODE2 <> "" Then SQLQuery(1) = SQLQuery(1) & " AND [" & AttributeCODE2 & "] = '" & "XX$$XX" & "'"
                             If AttributeCODE3 <> "" Then SQLQuery(1) = SQLQuery(1) & " AND ( [" & AttributeCODE3 & "] = '" & "XX$$XX" & "' OR [" & AttributeCODE3 & "] = " & "''" & " OR [" & AttributeCODE3 & "] IS NULL )"
                             If AttributeCODE4 <> "" Then SQLQuery(1) = SQLQuery(1) & " AND ( [" & AttributeCODE4 & "] = '" & "XX$$XX" & "' OR [" & AttributeCODE4 & "] = " & "''" & " OR [" & AttributeCODE4 & "] IS NULL )"
                             CodeFlagged(1) = True
                         Else
 
-                            If AttributeCODE1 <> "" Then SQLQuery(1) = SQLQuery(1) & " WHERE [" & AttributeCODE1 & "] <> '" & "XX$$XX" & "'"
+                            If AttributeCODE1 <> "" Then SQLQuery(1) = SQLQuery(1) & " WHERE ( [" & AttributeCODE1 & "] <> '" & "XX$$XX" & "' OR [" & AttributeCODE1 & "] IS NULL )"
                             If AttributeCODE2 <> "" Then SQLQuery(1) = SQLQuery(1) & " AND [" & AttributeCODE2 & "] = '" & "XX$$XX" & "'"
                             If AttributeCODE3 <> "" Then SQLQuery(1) = SQLQuery(1) & " AND [" & AttributeCODE3 & "] = '" & "XX$$XX" & "'"
                             If AttributeCODE4 <> "" Then SQLQuery(1) = SQLQuery(1) & " AND [" & AttributeCODE4 & "] = '" & "XX$$XX" & "'"
@@ -461,12 +463,11 @@ StartCalc:
                     SQLQuery(0) = SQLQuery(0) & " OR [" & AttributeCODE2 & "] = '" & "XX$$XX" & "'"
                 Else
 
-                    ' Under AssumeNullEqualPreviousYear a blank year 2 inherits year 1, so NC in
-                    ' year 2 needs both columns blank.
+                    ' Under AssumeNullEqualPreviousYear a blank year 2 inherits year 1, so every
+                    ' row that is NC in year 1 or year 2 has a blank year 1.
                     If AssumeNullEqualPreviousYear = True Then
                         SQLQuery(0) = "SELECT * FROM [" & Replace(My.Computer.FileSystem.GetName(FileServizio), ".dbf", "") & "]"
                         SQLQuery(0) = SQLQuery(0) & " WHERE ( [" & AttributeCODE1 & "] = " & "''" & " OR [" & AttributeCODE1 & "] IS NULL )"
-                        SQLQuery(0) = SQLQuery(0) & " AND ( [" & AttributeCODE2 & "] = " & "''" & " OR [" & AttributeCODE2 & "] IS NULL )"
 
                     Else
                         SQLQuery(0) = "SELECT * FROM [" & Replace(My.Computer.FileSystem.GetName(FileServizio), ".dbf", "") & "]"
@@ -834,8 +835,11 @@ StartCalc:
             End If
         Next
 
-        ' Closed only after every reader is done; the remaining statistics come from memory.
-        dbc.Close()
+        Finally
+            If sqlDataSet IsNot Nothing Then sqlDataSet.Close()
+            ' Closed only after every reader is done; the remaining statistics come from memory.
+            dbc.Close()
+        End Try
 
         ' Sums every class, NC included, onto whatever GlobalStat already holds.
         For Each ClassStat In ClassStatList
