@@ -17,7 +17,7 @@ Partial Module ReportChanges
 		Dim FileOut As String = String.Empty
 		Dim TextBuffer As String
 		Dim FileWrite As StreamWriter
-		Dim FileRead As StreamReader
+		Dim FileRead As StreamReader = Nothing
 		Dim Loopclass As Boolean
 		Dim LoopYears As Boolean
 		Dim Loopspecial As Boolean
@@ -29,6 +29,7 @@ Partial Module ReportChanges
 		If File.Exists(FileOut) Then File.Delete(FileOut)
 
 		FileWrite = New StreamWriter(FileOut)
+		Try
 
 		'verifica che siano presenti le immagini
 		If Not File.Exists(Settings.ProjectFolder & "\ArrowDown.gif") Then
@@ -97,8 +98,8 @@ Partial Module ReportChanges
 			End If
 		End If
 
-		' The template is read from the support folder. The output file is already open, so it
-		' exists even if this line throws.
+		' The template is read from the support folder. The output file is already open, and it
+		' is closed and removed again if this line throws.
 		FileRead = New StreamReader(Settings.DirSupport & "\" & NameTemplate)
 		Do Until FileRead.EndOfStream
 			Riga = FileRead.ReadLine
@@ -325,6 +326,12 @@ Partial Module ReportChanges
 		Loop
 		FileRead.Close()
 		FileWrite.Close()
+		Catch
+			If FileRead IsNot Nothing Then FileRead.Close()
+			FileWrite.Close()
+			If File.Exists(FileOut) Then File.Delete(FileOut)
+			Throw
+		End Try
 
 		' The caller receives the path of the written report.
 		RC_FillReport = FileOut
