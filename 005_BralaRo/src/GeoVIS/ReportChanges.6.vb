@@ -105,21 +105,21 @@ Partial Module ReportChanges
                     Testo = Replace(Testo, "%%MatConf12TotalArea%%", Format(matYear12(matYear12.GetUpperBound(0), Curr.ClassCounter, 0), "#,##0.00"))
                     Testo = Replace(Testo, "%%MatConf12TotalAreaPerc%%", Format(matYear12(matYear12.GetUpperBound(0), Curr.ClassCounter, 1), "Percent"))
                     Testo = Replace(Testo, "%%MatConf12TotalPols%%", matYear12(matYear12.GetUpperBound(0), Curr.ClassCounter, 2))
-                    Testo = Replace(Testo, "%%MatConf12TotalPolsPerc%%", Format(matYear12(matYear12.GetUpperBound(0), Curr.ClassCounter, 3), "#,##0.00"))
+                    Testo = Replace(Testo, "%%MatConf12TotalPolsPerc%%", Format(matYear12(matYear12.GetUpperBound(0), Curr.ClassCounter, 3), "Percent"))
                 End If
 
                 If DichiarazioniGeoVIS.YearsList.Count >= 3 Then
                     Testo = Replace(Testo, "%%MatConf23TotalArea%%", Format(matYear23(matYear23.GetUpperBound(0), Curr.ClassCounter, 0), "#,##0.00"))
                     Testo = Replace(Testo, "%%MatConf23TotalAreaPerc%%", Format(matYear23(matYear23.GetUpperBound(0), Curr.ClassCounter, 1), "Percent"))
                     Testo = Replace(Testo, "%%MatConf23TotalPols%%", matYear23(matYear23.GetUpperBound(0), Curr.ClassCounter, 2))
-                    Testo = Replace(Testo, "%%MatConf23TotalPolsPerc%%", Format(matYear23(matYear23.GetUpperBound(0), Curr.ClassCounter, 3), "#,##0.00"))
+                    Testo = Replace(Testo, "%%MatConf23TotalPolsPerc%%", Format(matYear23(matYear23.GetUpperBound(0), Curr.ClassCounter, 3), "Percent"))
                 End If
 
                 If DichiarazioniGeoVIS.YearsList.Count >= 4 Then
                     Testo = Replace(Testo, "%%MatConf34TotalArea%%", Format(matYear34(matYear34.GetUpperBound(0), Curr.ClassCounter, 0), "#,##0.00"))
                     Testo = Replace(Testo, "%%MatConf34TotalAreaPerc%%", Format(matYear34(matYear34.GetUpperBound(0), Curr.ClassCounter, 1), "Percent"))
                     Testo = Replace(Testo, "%%MatConf34TotalPols%%", matYear34(matYear34.GetUpperBound(0), Curr.ClassCounter, 2))
-                    Testo = Replace(Testo, "%%MatConf34TotalPolsPerc%%", Format(matYear34(matYear34.GetUpperBound(0), Curr.ClassCounter, 3), "#,##0.00"))
+                    Testo = Replace(Testo, "%%MatConf34TotalPolsPerc%%", Format(matYear34(matYear34.GetUpperBound(0), Curr.ClassCounter, 3), "Percent"))
                 End If
                 TextProcessed = TextProcessed & vbCr & Testo
             Next
@@ -131,21 +131,21 @@ Partial Module ReportChanges
                 Testo = Replace(Testo, "%%MatConf12TotalArea%%", Format(matYear12(matYear12.GetUpperBound(0), matYear12.GetUpperBound(0), 0), "#,##0.00"))
                 Testo = Replace(Testo, "%%MatConf12TotalAreaPerc%%", Format(matYear12(matYear12.GetUpperBound(0), matYear12.GetUpperBound(0), 1), "Percent"))
                 Testo = Replace(Testo, "%%MatConf12TotalPols%%", matYear12(matYear12.GetUpperBound(0), matYear12.GetUpperBound(0), 2))
-                Testo = Replace(Testo, "%%MatConf12TotalPolsPerc%%", Format(matYear12(matYear12.GetUpperBound(0), matYear12.GetUpperBound(0), 3), "#,##0.00"))
+                Testo = Replace(Testo, "%%MatConf12TotalPolsPerc%%", Format(matYear12(matYear12.GetUpperBound(0), matYear12.GetUpperBound(0), 3), "Percent"))
             End If
 
             If DichiarazioniGeoVIS.YearsList.Count >= 3 Then
                 Testo = Replace(Testo, "%%MatConf23TotalArea%%", Format(matYear23(matYear23.GetUpperBound(0), matYear23.GetUpperBound(0), 0), "#,##0.00"))
                 Testo = Replace(Testo, "%%MatConf23TotalAreaPerc%%", Format(matYear23(matYear23.GetUpperBound(0), matYear23.GetUpperBound(0), 1), "Percent"))
                 Testo = Replace(Testo, "%%MatConf23TotalPols%%", matYear23(matYear23.GetUpperBound(0), matYear23.GetUpperBound(0), 2))
-                Testo = Replace(Testo, "%%MatConf23TotalPolsPerc%%", Format(matYear23(matYear23.GetUpperBound(0), matYear23.GetUpperBound(0), 3), "#,##0.00"))
+                Testo = Replace(Testo, "%%MatConf23TotalPolsPerc%%", Format(matYear23(matYear23.GetUpperBound(0), matYear23.GetUpperBound(0), 3), "Percent"))
             End If
 
             If DichiarazioniGeoVIS.YearsList.Count >= 4 Then
                 Testo = Replace(Testo, "%%MatConf34TotalArea%%", Format(matYear34(matYear34.GetUpperBound(0), matYear34.GetUpperBound(0), 0), "#,##0.00"))
                 Testo = Replace(Testo, "%%MatConf34TotalAreaPerc%%", Format(matYear34(matYear34.GetUpperBound(0), matYear34.GetUpperBound(0), 1), "Percent"))
                 Testo = Replace(Testo, "%%MatConf34TotalPols%%", matYear34(matYear34.GetUpperBound(0), matYear34.GetUpperBound(0), 2))
-                Testo = Replace(Testo, "%%MatConf34TotalPolsPerc%%", Format(matYear34(matYear34.GetUpperBound(0), matYear34.GetUpperBound(0), 3), "#,##0.00"))
+                Testo = Replace(Testo, "%%MatConf34TotalPolsPerc%%", Format(matYear34(matYear34.GetUpperBound(0), matYear34.GetUpperBound(0), 3), "Percent"))
             End If
             TextProcessed = TextProcessed & vbCr & Testo
 
@@ -730,21 +730,21 @@ Partial Module ReportChanges
                     Testo = Replace(Testo, "%%MatConf12TotalArea%%", Format(matYear12(CurClass.ClassCounter, matYear12.GetUpperBound(0), 0), "#,##0.00"))
                     Testo = Replace(Testo, "%%MatConf12TotalAreaPerc%%", Format(matYear12(CurClass.ClassCounter, matYear12.GetUpperBound(0), 1), "Percent"))
                     Testo = Replace(Testo, "%%MatConf12TotalPols%%", matYear12(CurClass.ClassCounter, matYear12.GetUpperBound(0), 2))
-                    Testo = Replace(Testo, "%%MatConf12TotalPolsPerc%%", Format(matYear12(CurClass.ClassCounter, matYear12.GetUpperBound(0), 3), "#,##0.00"))
+                    Testo = Replace(Testo, "%%MatConf12TotalPolsPerc%%", Format(matYear12(CurClass.ClassCounter, matYear12.GetUpperBound(0), 3), "Percent"))
                 End If
 
                 If DichiarazioniGeoVIS.YearsList.Count >= 3 Then
                     Testo = Replace(Testo, "%%MatConf23TotalArea%%", Format(matYear23(CurClass.ClassCounter, matYear23.GetUpperBound(0), 0), "#,##0.00"))
                     Testo = Replace(Testo, "%%MatConf23TotalAreaPerc%%", Format(matYear23(CurClass.ClassCounter, matYear23.GetUpperBound(0), 1), "Percent"))
                     Testo = Replace(Testo, "%%MatConf23TotalPols%%", matYear23(CurClass.ClassCounter, matYear23.GetUpperBound(0), 2))
-                    Testo = Replace(Testo, "%%MatConf23TotalPolsPerc%%", Format(matYear23(CurClass.ClassCounter, matYear23.GetUpperBound(0), 3), "#,##0.00"))
+                    Testo = Replace(Testo, "%%MatConf23TotalPolsPerc%%", Format(matYear23(CurClass.ClassCounter, matYear23.GetUpperBound(0), 3), "Percent"))
                 End If
 
                 If DichiarazioniGeoVIS.YearsList.Count >= 4 Then
                     Testo = Replace(Testo, "%%MatConf34TotalArea%%", Format(matYear34(CurClass.ClassCounter, matYear34.GetUpperBound(0), 0), "#,##0.00"))
                     Testo = Replace(Testo, "%%MatConf34TotalAreaPerc%%", Format(matYear34(CurClass.ClassCounter, matYear34.GetUpperBound(0), 1), "Percent"))
                     Testo = Replace(Testo, "%%MatConf34TotalPols%%", matYear34(CurClass.ClassCounter, matYear34.GetUpperBound(0), 2))
-                    Testo = Replace(Testo, "%%MatConf34TotalPolsPerc%%", Format(matYear34(CurClass.ClassCounter, matYear34.GetUpperBound(0), 3), "#,##0.00"))
+                    Testo = Replace(Testo, "%%MatConf34TotalPolsPerc%%", Format(matYear34(CurClass.ClassCounter, matYear34.GetUpperBound(0), 3), "Percent"))
                 End If
                 TextProcessed = TextProcessed & vbCr & Testo
 
