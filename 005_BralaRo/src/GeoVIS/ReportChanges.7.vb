@@ -182,7 +182,7 @@ Partial Module ReportChanges
                     exWST2.Range(exWST2.Cells(2 + initialrow, 2), exWST2.Cells(ClassStatList.Count + 2 + initialrow, ClassStatList.Count + 2)).HorizontalAlignment =
                     Excel.XlHAlign.xlHAlignGeneral
 
-                    exWST2.Range(exWST2.Cells(2 + initialrow, 2), exWST2.Cells(ClassStatList.Count + 2 + initialrow, ClassStatList.Count + 2)).NumberFormat = "#0,00"
+                    exWST2.Range(exWST2.Cells(2 + initialrow, 2), exWST2.Cells(ClassStatList.Count + 2 + initialrow, ClassStatList.Count + 2)).NumberFormat = "#0.00"
                     exWST2.Range(exWST2.Cells(1 + initialrow, 1), exWST2.Cells(ClassStatList.Count + 2 + initialrow, ClassStatList.Count + 2)).Borders.Weight = Excel.XlBorderWeight.xlThin
                     exWST2.Range(exWST2.Cells(1 + initialrow, 1), exWST2.Cells(1 + initialrow, ClassStatList.Count + 2)).EntireColumn.AutoFit()
                 Next
