@@ -331,7 +331,7 @@ Partial Module ReportChanges
     Public Function RC_FillClassList(ByVal FileServizio As String, ByVal FlagFirstYear As Boolean, ByVal FlagLastYear As Boolean, ByVal YearSet As YearSettings) As Double
         Dim dbCmd As OleDbCommand
         Dim dbConn As OleDbConnection
-        Dim dbReader As OleDbDataReader
+        Dim dbReader As OleDbDataReader = Nothing
         Dim conString As String, cmdString As String
         Dim LegendCode As String
         Dim areaPart As Double, LegendUserLabel As String
@@ -348,6 +348,7 @@ Partial Module ReportChanges
         ' as the table. Jet 4.0 runs only in 32-bit processes.
         conString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & My.Computer.FileSystem.GetParentPath(FileServizio) & ";Extended Properties=dBASE IV;User ID=Admin;Password="
         dbConn = New OleDbConnection(conString)
+        Try
         If dbConn.State = ConnectionState.Closed Then
             dbConn.Open()
         End If
@@ -402,14 +403,17 @@ Partial Module ReportChanges
         ' stiamo chiudendo la tabella del db principale (o leveling)
         ' carichiamo i valori della legenda
 
-        dbReader.Close()
+        Finally
+        If dbReader IsNot Nothing Then dbReader.Close()
         dbConn.Close()
+        End Try
 
         numTmp = 0
 
         currConnString = Pro.VELMELIN.LCCSpath
 
         dbConn = New OleDbConnection()
+        Try
 
         ' Mode=Read opens the legend database read-only.
         dbConn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Pro.VELMELIN.LCCSpath &
@@ -431,6 +435,7 @@ Partial Module ReportChanges
                 ' The count restarts on every call, so the numbering from the last year loaded is
                 ' kept.
                 If ClassStatList.Contains(dbReader.Item("LCCCode")) Then
+                    If LegendCodeNotUsed.Contains(dbReader.Item("LCCCode")) Then LegendCodeNotUsed.Remove(CStr(dbReader.Item("LCCCode")))
                     numTmp = numTmp + 1
                     [myClass] = ClassStatList.Item(dbReader.Item("LCCCode"))
                     [myClass].ClassCounter = numTmp
@@ -448,8 +453,10 @@ Partial Module ReportChanges
             End Try
         Loop
 
+        Finally
         dbReader.Close()
         dbConn.Close()
+        End Try
 
     End Function
 
