@@ -650,8 +650,8 @@ Module Servizio
 
             End Select
         Else 'nessun elemento in edit
-            ' With no edit handle, this If/ElseIf chain runs at most one branch. In Auto mode the
-            ' polygon condition is always true, so the point and arc branches are never reached.
+            ' With no edit handle, each matching feature type is tried in turn. In Auto mode
+            ' polygons are tried first, then points, then arcs.
             If FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Polygons Or FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Auto Then ' se e' un poligono lo elimino
                 Dim dr As Long = CLng(MainForm.ShArcMF.TNLrequest("THEME_SELECTED_NUMBER |" & Theme.CurTheme & "| POLYGON"))
 
@@ -666,7 +666,8 @@ Module Servizio
                     Return True
                 End If
 
-            ElseIf FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Points Or FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Auto Then  'se Ŕ un punto lo elimino 
+            End If
+            If FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Points Or FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Auto Then  'se Ŕ un punto lo elimino 
                 Dim dr As Long = CLng(MainForm.ShArcMF.TNLrequest("THEME_SELECTED_NUMBER |" & Theme.CurTheme & "| POINT"))
 
                 If dr > 0 Then
@@ -678,7 +679,8 @@ Module Servizio
                     Return True
                 End If
 
-            ElseIf FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Arcs Or FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Auto Then  ' se e' un arco lo elimino
+            End If
+            If FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Arcs Or FeatureType = DichiarazioniGeoVIS.FeatureTypeToDel.Auto Then  ' se e' un arco lo elimino
                 Dim dr As Long = CLng(MainForm.ShArcMF.TNLrequest("THEME_SELECTED_NUMBER |" & Theme.CurTheme & "| ARC"))
 
                 If dr > 0 Then
@@ -689,7 +691,7 @@ Module Servizio
                     MainForm.ShArcMF.TNLexecute("DIGIT_STOP")
                     Return True
                 End If
-            Else 'caso impossibile
+            ElseIf FeatureType <> DichiarazioniGeoVIS.FeatureTypeToDel.Polygons And FeatureType <> DichiarazioniGeoVIS.FeatureTypeToDel.Points Then 'caso impossibile
                 QUARELIO.AudioUtilities.Beep()
             End If
 
@@ -806,7 +808,7 @@ TestEmpty:
             While ShortName.IndexOf(" ") > 0
                 ShortName = ShortName.Replace(" ", "")
             End While
-            ShortName = System.IO.Path.GetFileName(RasterName).Substring(0, 5)
+            ShortName = ShortName.Substring(0, Math.Min(5, ShortName.Length))
         End If
 
         If AskUser Then
@@ -831,7 +833,7 @@ TestAgain:
         notfound = True
         While notfound
             notfound = False
-            For control = 0 To Settings.GeneralThemes.CountThemes()
+            For control = 1 To Settings.GeneralThemes.CountThemes()
                 ' Option Compare Text makes this match case-insensitive, so "abcd1" collides with
                 ' "ABCD1".
                 If Settings.GeneralThemes.Item(control).ShortName = ShortName Then
@@ -871,7 +873,7 @@ Ext:
         FillRasterShortName = False
         Dim co As Integer
         Dim ShRst As ThemesPRO.Theme
-        For co = 0 To Settings.GeneralThemes.CountThemes()
+        For co = 1 To Settings.GeneralThemes.CountThemes()
             ShRst = Settings.GeneralThemes.Item(co)
             If (ShRst.ThemeType = GeoVISpro.ThemeType.Image_rgb_32bit Or ShRst.ThemeType = GeoVISpro.ThemeType.ImmaginiPiramidi) And ShRst.ShortName = String.Empty Then
 
@@ -1172,6 +1174,7 @@ Ext:
 
         ' pass with object list to delete duplicates
         file = New System.IO.StreamReader(FileShoLegenda)
+        Try
         ' Each record is six lines. Only the fourth line is parsed and the last two are skipped. A
         ' record cut short before its fourth line ends the loop.
         While file.EndOfStream = False
@@ -1210,7 +1213,10 @@ Ext:
             Legendline = file.ReadLine ' empty
 
         End While
-        file.Close()
+        Finally
+            file.Close()
+            System.IO.File.Delete(FileShoLegenda)
+        End Try
         ' Outlined means every record shares one fill triple (tokens 2 to 4) while the outline
         ' triples (tokens 5 to 7) differ. A legend with a single record is therefore never
         ' outlined.
@@ -1245,6 +1251,7 @@ Ext:
         FillStandard = True
 
         file = New System.IO.StreamReader(FileShoLegenda)
+        Try
         While file.EndOfStream = False
 
             Legendline = file.ReadLine ' number of catagories
@@ -1296,7 +1303,10 @@ Ext:
             Legendline = file.ReadLine ' empty
 
         End While
-        file.Close()
+        Finally
+            file.Close()
+            System.IO.File.Delete(FileShoLegenda)
+        End Try
         ' Outlined takes precedence over the other two. A legend with no records leaves both flags
         ' True, so the result stays 0.
         If FillDiverso = False And NoDiverso = True Then
