@@ -575,7 +575,7 @@ Public Class MainForm
             ' Exactly four values are expected. Otherwise the uncorrected area is shown, marked "
             ' (***)".
             If Appoggio.Length = 4 Then
-                Yc = Utilities.ToDouble(Appoggio(0))
+                Yc = (Utilities.ToDouble(Appoggio(1)) + Utilities.ToDouble(Appoggio(3))) / 2
                 RealArea = CoordUtilities.RealArea_FromMercator(Area, Yc)
                 MsgBox(My.Resources.InfoMeasuredArea & " = " & vbTab & vbTab & vbTab & Format(RealArea, "#,##0.000") & vbCr & vbCr & My.Resources.InfoMeasureMercatorFactor & " = " & vbTab & Format(CoordUtilities.MercatorFactor(Yc), "0.000000"), MsgBoxStyle.Information, My.Resources.InfoMeasuredPolygon)
             Else
