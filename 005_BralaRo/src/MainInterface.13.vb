@@ -106,13 +106,16 @@ Partial Module MainInterface
                         If DichiarazioniGeoVIS.Settings.CURid >= DichiarazioniGeoVIS.Settings.CURlist.Count Then
                             DichiarazioniGeoVIS.Settings.CURid = DichiarazioniGeoVIS.Settings.CURlist.Count
                         End If
+                        If DichiarazioniGeoVIS.Settings.CURlist.Count < 1 Then
+                            Return
+                        End If
                     End If
                 End If
 
             Case CurMoveToIDEnum.Locate
-                ' Only positions from 1 to Count - 1 are accepted. Any other FindID beeps and
+                ' Only positions from 1 to Count are accepted. Any other FindID beeps and
                 ' leaves CURid and the view unchanged.
-                If FindID >= 1 And FindID < DichiarazioniGeoVIS.Settings.CURlist.Count Then
+                If FindID >= 1 And FindID <= DichiarazioniGeoVIS.Settings.CURlist.Count Then
                     DichiarazioniGeoVIS.Settings.CURid = FindID
                 Else
                     AudioUtilities.Beep()
