@@ -23,6 +23,7 @@ Partial Module MainInterface
         Dim ii As Integer
 
         ' Clearing first lets MenuMake run again after a project change without duplicating menus.
+        MenuImagesRelease(wMenuStrip.Items)
         wMenuStrip.Items.Clear()
 
         'File---------------------------------------------------------------------------------
@@ -257,6 +258,13 @@ Partial Module MainInterface
         End If
         MenuItemAdd = wMenuItem
     End Function
+
+    Private Sub MenuImagesRelease(ByVal wItems As ToolStripItemCollection)
+        For Each wItem As ToolStripItem In wItems
+            If TypeOf wItem Is ToolStripMenuItem Then MenuImagesRelease(CType(wItem, ToolStripMenuItem).DropDownItems)
+            If wItem.Image IsNot Nothing Then wItem.Image.Dispose()
+        Next
+    End Sub
 
     Public Sub MenuSeparatorAdd(ByRef wMenuStrip As MenuStrip)
         wMenuStrip.Items.Add(New ToolStripSeparator)
