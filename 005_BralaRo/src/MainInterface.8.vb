@@ -149,7 +149,11 @@ Partial Module MainInterface
 
         'RICARICA I DATI
 
-        wWebBrowser.Navigate(Settings.DirTemp & "GeoVISaction.htm")
+        If FileHtml <> "" Then
+            wWebBrowser.Navigate(FileHtml)
+        Else
+            wWebBrowser.Navigate(Settings.DirTemp & "GeoVISaction.htm")
+        End If
         ' The page path is the same for every tool, so Refresh reloads it after the file has been
         ' rewritten.
         wWebBrowser.Refresh()
@@ -286,7 +290,7 @@ Partial Module MainInterface
             If File.Exists(FileDestinazione) Then File.Delete(FileDestinazione)
             If File.Exists(NomeFileDestinazioneLocale) Then File.Delete(NomeFileDestinazioneLocale)
         Catch
-            MakeHtml = True
+            MakeHtml = False
             Exit Function
         End Try
 
@@ -315,6 +319,7 @@ Partial Module MainInterface
         'Inserisce il titolo dopo la parte iniziale del file di Show
         OUT_Browser = New StreamWriter(NomeFileDestinazioneLocale, True)
         OUT_Action = New StreamWriter(FileDestinazione, True)
+        Try
 
         ' This is always true here, because blank or whitespace-only Cmd values are rejected at
         ' the top of the function.
@@ -450,8 +455,10 @@ Partial Module MainInterface
         [IN].Close()
 
         ' Closing flushes the writers. Until then, the pages the browsers load are incomplete.
-        OUT_Action.Close()
-        OUT_Browser.Close()
+        Finally
+            OUT_Action.Close()
+            OUT_Browser.Close()
+        End Try
         MakeHtml = True
     End Function
 
