@@ -114,7 +114,7 @@ Partial Module MainInterface
                     ' The info file is the ROI path with "nfo" appended, so "area.roi" is read
                     ' from "area.roinfo".
                     If IO.File.Exists(ROIpath & "nfo") Then
-                        Dim mfSR As New IO.StreamReader(ROIpath & "nfo")
+                        Using mfSR As New IO.StreamReader(ROIpath & "nfo")
                         outMessage &= InfoInformationAtSavingTime & ":" & vbCrLf
                         '1° riga
                         ListInfo = Split(mfSR.ReadLine, ";")
@@ -125,7 +125,7 @@ Partial Module MainInterface
                         outMessage &= " / " & ListInfo(1) & vbCrLf
                         ListInfo = Split(mfSR.ReadLine, ";")
                         outMessage &= InfoSavingTime & ": " & ListInfo(1)
-                        mfSR.Close()
+                        End Using
                     Else
                         outMessage &= ErrorFileNotFound & ": " & ROIpath & "nfo"
                     End If
@@ -157,7 +157,7 @@ Partial Module MainInterface
         If Not Trim(CURpath) = "" Then
             If IO.File.Exists(CURpath) Then
                 'Apertura file
-                Dim mfSR As New IO.StreamReader(CURpath)
+                Using mfSR As New IO.StreamReader(CURpath)
                 'Importo il nome delle aree
                 Dim tmp As Object = Split(mfSR.ReadLine, ";") 'tutto il testo 1° colonna(idWksite) 2° colonna Nome area 3° colonna(identificativi delle aree)
                 ' The second ';' field of the first line holds the comma-separated polygon IDs to
@@ -207,7 +207,7 @@ Partial Module MainInterface
                 End If
                 ' The reader is closed only here because the verbose block above still reads from
                 ' it.
-                mfSR.Close()
+                End Using
 
                 'Cur2CurPos fa le stesse cose ma modifica anche le variabili della pagina. Se voglio evitarlo le faccio a manina
                 CurManageTools(CurMoveToIDEnum.MoveFirst, -1)
