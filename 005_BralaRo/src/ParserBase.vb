@@ -86,6 +86,8 @@ Public MustInherit Class ParserBase
             Else
                 m_name = value
             End If
+        Else
+            m_argsPart = value.Trim
         End If
         ' Arguments stays Nothing when nothing follows the name, and HasArguments covers that
         ' case.
@@ -128,6 +130,9 @@ Public MustInherit Class ParserBase
                             temp = item
                         End If
                     End If
+                ElseIf temp IsNot Nothing Then
+                    go = False
+                    temp += m_tokenSeparator + item
                 Else
                     go = True
                     temp = item
@@ -141,6 +146,7 @@ Public MustInherit Class ParserBase
                 temp = Nothing
             End If
         Next
+        If temp IsNot Nothing Then items.Add(temp)
         ReDim args(items.Count - 1)
         items.CopyTo(args)
         Return args
