@@ -60,14 +60,17 @@ Friend Module Utilities
         Dim ValDec32 As Double
         Dim strSep As String
         ' A comma is tested before a dot, so text holding both is split at the comma.
-        If InStr(aStr, ",") > 0 Then
+        If InStr(UCase(aStr), "E") > 0 Then
+            ValInt32 = VB.Val(Replace(aStr, ",", "."))
+            ValDec32 = 0
+        ElseIf InStr(aStr, ",") > 0 Then
             ValInt32 = VB.Val(StringBefore(aStr, ","))
             ' The digits after the separator are divided by 10 to the power of their count, so
             ' leading zeros count: "1.05" gives 1 + 5/100.
-            strSep = "," : ValDec32 = VB.Val(StringAfter(aStr, strSep) / 10 ^ (StringAfter(aStr, strSep).Length))
+            strSep = "," : ValDec32 = VB.Val(StringAfter(aStr, strSep)) / 10 ^ (StringAfter(aStr, strSep).Length)
         ElseIf InStr(aStr, ".") > 0 Then
             ValInt32 = VB.Val(StringBefore(aStr, "."))
-            strSep = "." : ValDec32 = VB.Val(StringAfter(aStr, strSep) / 10 ^ (StringAfter(aStr, strSep).Length))
+            strSep = "." : ValDec32 = VB.Val(StringAfter(aStr, strSep)) / 10 ^ (StringAfter(aStr, strSep).Length)
         Else
             ValInt32 = VB.Val(aStr)
             ValDec32 = 0
@@ -252,9 +255,14 @@ Friend Module Utilities
         ' the folder is left as found.
         TempFile = GetTempFileName(FolderPathName)
         NumFreeFile = FreeFile()
-        FileOpen(NumFreeFile, TempFile, OpenMode.Output)
-        PrintLine(NumFreeFile, "Test")    ' Vbcrlf, ecc..
-        FileClose(NumFreeFile)    ' (ReturnWritePermission è ancora False)
+        Try
+            FileOpen(NumFreeFile, TempFile, OpenMode.Output)
+            PrintLine(NumFreeFile, "Test")    ' Vbcrlf, ecc..
+            FileClose(NumFreeFile)    ' (ReturnWritePermission è ancora False)
+        Catch ex As Exception
+            FileClose(NumFreeFile)
+            Return False
+        End Try
         If IO.File.Exists(TempFile) Then
             ReturnWritePermission = True
             IO.File.Delete(TempFile)
