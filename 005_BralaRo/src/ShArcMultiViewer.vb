@@ -260,7 +260,7 @@ Public Class ShArcMultiViewer
     Private Sub axShArc_MessageChange(ByVal sender As Object, ByVal e As AxTNXEDITORLib._DTNxeditorEvents_MessageChangeEvent) Handles axShArc.MessageChange
         Dim M As MessageParser
         M = New MessageParser(e.strMessage)
-        If e.strMessage.Substring(0, 6) = "GOOGLE" Then
+        If e.strMessage.StartsWith("GOOGLE", StringComparison.Ordinal) Then
         End If
 
         If M.IsValid Then
@@ -843,8 +843,8 @@ Public Class ShArcMultiViewer
                     ' negative recomputes cs from the shared extents and the editor's client size.
                     If cellSize < 0 Then
                         If cellSize = -2 Then
-                            cx = LinkedViewers.Extents.CenterX
-                            cy = LinkedViewers.Extents.CenterY
+                            c1 = LinkedViewers.Extents.CenterX
+                            c2 = LinkedViewers.Extents.CenterY
                             cs = -1
                         Else
                             cs = LinkedViewers.CalculateCellsize(LinkedViewers.Extents.Width, LinkedViewers.Extents.Height, axShArc.ClientRectangle.Width, axShArc.ClientRectangle.Height)
