@@ -170,6 +170,8 @@ Module UserManual
                         Splitta = Split(MenuT.shortcutkeys.ToString, ",")
                         If Splitta.Length = 1 Then
                           Scorcia = MenuT.Text & " (" & Trim(UCase(Splitta(0))) & ")"
+                        ElseIf Splitta.Length = 3 Then
+                          Scorcia = MenuT.Text & " (" & Trim(UCase(Splitta(2))) & "+" & Trim(UCase(Splitta(1))) & "+" & Trim(UCase(Splitta(0))) & ")"
                         Else
                           Scorcia = MenuT.Text & " (" & Trim(UCase(Splitta(1))) & "+" & Trim(UCase(Splitta(0))) & ")"
                         End If
@@ -198,6 +200,8 @@ Module UserManual
                     Splitta = Split(MenuS.shortcutkeys.ToString, ",")
                     If Splitta.Length = 1 Then
                       Scorcia = MenuS.Text & " (" & Trim(UCase(Splitta(0))) & ")"
+                    ElseIf Splitta.Length = 3 Then
+                      Scorcia = MenuS.Text & " (" & Trim(UCase(Splitta(2))) & "+" & Trim(UCase(Splitta(1))) & "+" & Trim(UCase(Splitta(0))) & ")"
                     Else
                       Scorcia = MenuS.Text & " (" & Trim(UCase(Splitta(1))) & "+" & Trim(UCase(Splitta(0))) & ")"
                     End If
@@ -372,7 +376,13 @@ Module UserManual
     sw.WriteLine("<font face=""Arial"" size = """ & BaseFontSizeTesto & """>")
     ' Each command needs a text file named after it in DirSupport; the reader is opened without an
     ' existence check.
-    Dim sr As New StreamReader(PathFile)
+    Dim sr As StreamReader = Nothing
+    Try
+      sr = New StreamReader(PathFile)
+    Catch
+      sw.Close()
+      Throw
+    End Try
 
     Dim lim As Boolean = False
 
