@@ -84,6 +84,7 @@ Namespace VELMELIN
                         Dim strGroup As String = ""
                         LCCSlegendUserGroups = New Collection
                         fs = New System.IO.StreamReader(LCCUSpath(aLCCSpath, aLCCSlegendName))
+                        Try
                         While Not fs.EndOfStream
                             Dim strNode As String
                             Dim strLine As String = fs.ReadLine()
@@ -108,8 +109,10 @@ Namespace VELMELIN
                                 velmelinClass.Group = strGroup
                             End If
                         End While
+                        Finally
                         fs.Close()
                         fs.Dispose()
+                        End Try
                     End If
 
                 Case LCCSsettings.LCCSversionType.VELMELIN2, LCCSsettings.LCCSversionType.VELMELIN2userdefined
@@ -220,6 +223,7 @@ Namespace VELMELIN
             VB.Randomize(Now.Second)
             'MODIFICA 2009/11/16 - STOP
             lngCounter = 0
+            On Error GoTo CloseReader
             While lbdREA.Read
                 ' Every field is reset for each row, so a DBNull column gives an empty string
                 ' rather than the value from the previous row.
@@ -239,6 +243,7 @@ Namespace VELMELIN
                 ' are dropped by ClassCollectionAddClass, and its result is not checked here.
                 ClassCollectionAddClass(vLCCScode, vLCCSlevel, vLCCSownLabel, vLCCSownDescr, vLCCSlabel, vLCCSmapCode)
             End While
+            On Error GoTo 0
 
             lbdCMD.Dispose()
             lbdCMD = Nothing
@@ -248,6 +253,11 @@ Namespace VELMELIN
             Exit Function
 
 CloseLegend:
+            If lbdCMD.CommandText = "SELECT * FROM [UserDefinedLegend] ORDER BY MapCode" Then
+                lbdCMD.Dispose()
+                lbdCNN.Dispose()
+                Exit Function
+            End If
 
             ' If the SELECT on the requested legend table fails, the handler switches to the fixed
             ' table UserDefinedLegend, ordered by MapCode only. Resume then runs the ExecuteReader
@@ -257,6 +267,13 @@ CloseLegend:
             lbdCMD.CommandText = "SELECT * FROM [" & aLCCSlegendName & "] ORDER BY MapCode"
             lbdCMD.CommandType = CommandType.Text
             Resume
+
+CloseReader:
+            Dim readError As Exception = Err.GetException()
+            lbdREA.Close()
+            lbdCMD.Dispose()
+            lbdCNN.Dispose()
+            Throw readError
         End Function
 
         Public Function ClassCollectionAddClassVELMELIN3(ByVal aMapCode As String, ByVal IsMixed As Boolean, Optional ByVal aVelmelinSymbol As VelmelinSymbol = Nothing) As Boolean
@@ -378,7 +395,7 @@ CloseLegend:
             velmelinClasses.ModifiableObjects(0) = velmelinObj
 
 
-            ReDim velmelinClasses.ModifiableObjects(0)
+            ReDim Preserve velmelinClasses.ModifiableObjects(0)
             'Set in random color
 
             If aVelmelinSymbol Is Nothing Then
