@@ -159,9 +159,9 @@ Friend Module Coding
         ' becomes 2, and a width of 1 becomes 0, which leaves a zero half-box.
         PixelAsWorld = PixelAsWorld / 2
         tmpStr = MainForm.ShArcMF.TNLrequest("PIXEL2WORLD " & X & " " & Y)
-        Dim x0 As Integer = Utilities.ToLong(Split(tmpStr, " ")(0))
+        Dim x0 As Double = Utilities.ToDouble(Split(tmpStr, " ")(0), -1)
         Dim x1, x2 As Integer
-        Dim y0 As Integer = Utilities.ToLong(Split(tmpStr, " ")(1))
+        Dim y0 As Double = Utilities.ToDouble(Split(tmpStr, " ")(1), -1)
         Dim y1, y2 As Integer
         x1 = x0 - PixelAsWorld
         y1 = y0 - PixelAsWorld
@@ -174,7 +174,7 @@ Friend Module Coding
         'Seleziona tutto quello che contiene il punto
         'attualmente identificato dal mouse in modalità micro-image
         tmpStr = "THEME_SELECTION_BYPOINT |" & _
-         thmID & "| POLYGON " & x0 & " " & y0 & " NEW"
+         thmID & "| POLYGON " & x0.ToString(Globalization.CultureInfo.InvariantCulture) & " " & y0.ToString(Globalization.CultureInfo.InvariantCulture) & " NEW"
 
         ' The point selection replaces whatever was selected. It is cleared again after reading,
         ' so any selection made earlier is not restored.
@@ -187,7 +187,7 @@ Friend Module Coding
             'Get Class Code
             tmpStr = MainForm.ShArcMF.TNLrequest("PROJECT_FIND_NEAREST_ATTRIBUTE |" & _
                thmID & "| POLYGON " & GeoVIS.DichiarazioniGeoVIS.Pro.VELMELIN.GetCode(LCCSsettings.LCCSsettingType.IsLcamCollection) & _
-                " " & x0 & " " & y0)
+                " " & x0.ToString(Globalization.CultureInfo.InvariantCulture) & " " & y0.ToString(Globalization.CultureInfo.InvariantCulture))
             ' Only the first line of the reply is kept when several values come back.
             SelectClassCode = Split(tmpStr, vbLf)(0)
             'Get Class Cover Percentage
@@ -198,6 +198,7 @@ Friend Module Coding
             ' The cover percentage comes from the selected polygon's attribute, while the code
             ' comes from the nearest attribute at the clicked point.
             velmelinLegend.HighlightCurrentClass(SelectClassCode, SelectClassCoverPerc)
+            IdentifyPolygon = True
 
             MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & thmID & "| POLYGON")
         End If
