@@ -469,7 +469,7 @@ Module General
                                 ' unique across components. Only the first matching modification
                                 ' is shown for each component.
                                 tModKey = "Mod" & i & "_" & j
-                                If tModArray(j).ModUUID = tMixNode.Tag Then
+                                If tModArray(j) IsNot Nothing AndAlso tModArray(j).ModUUID = tMixNode.Tag Then
                                     tModNode = tMixNode.Nodes.Add(tModKey, tModArray(j).Description, "Mod" & tMixNode.ImageKey)
                                     tModNode.Tag = tModArray(j)
                                     tModNode.ForeColor = Color.Blue
@@ -1059,12 +1059,12 @@ Module General
             tWriter.WriteLine(XMLstring)
             tWriter.Close()
             tWriter.Dispose()
+            ' The return value is False when the temporary file is missing.
+            Result = False
             If IO.File.Exists(tFilePath) Then
-                FillByXml(tFilePath)
+                Result = FillByXml(tFilePath)
                 IO.File.Delete(tFilePath)
             End If
-            ' The return value is False on every path.
-            Result = False
             Return Result
         End Function
 
@@ -1120,6 +1120,7 @@ Module General
                     ' Lists from VELMELIN3procedures are separated by vbLf, one entry per line.
                     tMixSplit = Split(tMixList, vbLf)
                     For w = 0 To UBound(tMixSplit)
+                        If tMixSplit(w) = String.Empty Then Continue For
                         tMixIdx += 1
                         ' Percentage min and max are formatted to one decimal. When they differ,
                         ' both are kept with a space between them. For example, 20 and 40 give
