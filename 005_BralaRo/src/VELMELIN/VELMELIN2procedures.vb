@@ -41,6 +41,7 @@ Module VELMELIN2procedures
                 JetDatabase = New System.Data.OleDb.OleDbConnection
                 ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & JetPathTMP & ";Mode=ReadWrite; Jet OLEDB:Database password=<DB_PASSWORD>"
                 JetDatabase.ConnectionString = ConnectionString
+                Try
                 JetDatabase.Open()
 
                 SchemaTable = JetDatabase.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, Nothing})
@@ -82,9 +83,12 @@ Module VELMELIN2procedures
                     MapDatabase.ExecuteNonQuery()
                 Next
 
+                Finally
+                If MapReader IsNot Nothing Then MapReader.Close()
                 ' The connection must be closed before compacting, because CompactDatabase needs
                 ' the source free.
                 JetDatabase.Close()
+                End Try
                 JetDatabase = Nothing
                 JetPathOrig = JetPathTMP
                 JetPathTMP = BralaRo.GeoVIS.DichiarazioniGeoVIS.Settings.ProjectFolder & "\" & System.IO.Path.GetFileName(JetPathOrig)
@@ -119,8 +123,10 @@ Module VELMELIN2procedures
             JetPathOrig = FilePath
             If JetPathOrig.Contains(System.IO.Path.GetFileNameWithoutExtension(LegendIn)) Then
                 JetPathTMP = BralaRo.GeoVIS.DichiarazioniGeoVIS.Settings.ProjectFolder & "\" & System.IO.Path.GetFileName(JetPathOrig)
+                If System.IO.Path.GetFullPath(JetPathTMP) <> System.IO.Path.GetFullPath(JetPathOrig) Then
                 System.IO.File.Delete(JetPathTMP)
                 System.IO.File.Copy(JetPathOrig, JetPathTMP)
+                End If
             End If
         Next
         CopyLegend = True
