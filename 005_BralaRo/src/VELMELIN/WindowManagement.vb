@@ -119,12 +119,12 @@ Module WindowManagement
             myNodeChild.ToolTipText = aClasse.UserLabel
             myNodeChild.EnsureVisible()
         End If
+        LCCScurrentClass = aClasse
+        ClassCollection.LastManagedClass = LCCScurrentClass
+
         If velmelinLegend.Visible And HighlightNode Then
             velmelinLegend.HighlightCurrentClass(LCCScurrentClass.Key, "")
         End If
-
-        LCCScurrentClass = aClasse
-        ClassCollection.LastManagedClass = LCCScurrentClass
 
         res = True
         Return res
