@@ -66,6 +66,7 @@ Public Class velmelinEditLegend
         objConn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Me.txtLegend.Tag & ";Mode=ReadWrite"
         objConn.Open()
         objDT = objConn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, Nothing})
+        objConn.Dispose()
         For inIndex = 0 To objDT.Rows.Count - 1
             If objDT.Rows(inIndex)("TABLE_TYPE").ToString() = "TABLE" Then
                 ' The legend's companion "_Fields" table is matched ignoring case; root editing is
@@ -208,8 +209,8 @@ Public Class velmelinEditLegend
         End If
         fromDB = workClasses(lvw.SelectedItems.Item(0).SubItems(1).Text)
         ' listClasses.Tag and each box's Tag are set before its Text, because every Text
-        ' assignment raises TextChanged, which finds the class through listClasses.Tag and skips
-        ' boxes whose Tag is blank.
+        ' assignment raises TextChanged, which finds the class through listClasses.Tag and reads
+        ' the box's Tag.
         Me.listClasses.Tag = fromDB.Key
         Me.txtCode.Tag = fromDB.CodeNoGroup
         Me.txtClassifiers.Tag = fromDB.Classifiers
@@ -242,9 +243,9 @@ Public Class velmelinEditLegend
     End Sub
     Private Sub txtCode_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserLabel.TextChanged, txtUserDescription.TextChanged, txtCode.TextChanged, txtClassifiers.TextChanged, txtVELMELINLabel.TextChanged
         Dim toDB As VelmelinClasses
-        ' Each box's Tag holds its last accepted value; a blank Tag means the change is not
-        ' stored.
-        If Trim(sender.tag) = "" Then Exit Sub
+        ' Each box's Tag holds its last accepted value; with no class selected, or none loaded into
+        ' the boxes yet (Load leaves listClasses.Tag blank), the change is not stored.
+        If Me.listClasses.SelectedItems.Count < 1 OrElse Trim(Me.listClasses.Tag) = "" Then Exit Sub
         toDB = workClasses(Me.listClasses.Tag)
         Dim allF As VelmelinClasses
         Select Case sender.Name
@@ -253,9 +254,9 @@ Public Class velmelinEditLegend
                 If Me.txtCode.Text = "" Then Me.txtCode.Text = Me.txtCode.Tag
                 If Not (Me.FlagSelecting) Then
                     For Each allF In workClasses
-                        ' A code clashes when any class's full code equals its own group plus the
+                        ' A code clashes when any other class's full code equals its own group plus the
                         ' new text; on a clash the box reverts to the last accepted code.
-                        If UCase(allF.Code) = UCase(allF.Group) & UCase(Me.txtCode.Text) Then
+                        If Not (allF Is toDB) AndAlso UCase(allF.Code) = UCase(allF.Group) & UCase(Me.txtCode.Text) Then
                             MsgBox(My.Resources.ErrorDuplicatedCode)
                             Me.txtCode.Text = Me.txtCode.Tag
                             Exit Sub
