@@ -209,13 +209,15 @@ Public Class Viewer
         Dim ctl As Control = getControl()
 
         If ctl IsNot Nothing AndAlso TypeOf ctl Is AxTNXEDITORLib.AxTNxeditor Then
-            With Panel.CreateGraphics
-                ' Inset alignment keeps the pen inside the panel bounds.
-                Dim r As New Pen(Color.Red, Panel.Padding.All)
-                r.Alignment = Drawing2D.PenAlignment.Inset
-                .DrawRectangle(r, 0, 0, Panel.Width, Panel.Height)
-                r = Nothing
-            End With
+            Using g As System.Drawing.Graphics = Panel.CreateGraphics
+                With g
+                    ' Inset alignment keeps the pen inside the panel bounds.
+                    Using r As New Pen(Color.Red, Panel.Padding.All)
+                        r.Alignment = Drawing2D.PenAlignment.Inset
+                        .DrawRectangle(r, 0, 0, Panel.Width, Panel.Height)
+                    End Using
+                End With
+            End Using
         End If
 
     End Sub
