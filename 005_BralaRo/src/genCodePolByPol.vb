@@ -2,7 +2,7 @@ Imports BralaRo.GeoVIS.DichiarazioniGeoVIS
 
 Partial Public Class genCodePolByPol
 
-	Public FieldsCollection As Collection
+	Public FieldsCollection As Collection = New Collection
 
 	Private Sub genCodePolByPol_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 		MainForm.ShArcMF.TNLexecute("GOOGLE_RESET_OWNER " & Handle.ToString)
@@ -84,10 +84,11 @@ Partial Public Class genCodePolByPol
             QUARELIO.AudioUtilities.Beep()
             Me.cmbCODE.SelectedItem = Nothing
             Me.cmbCODE.Tag = Nothing
+            Me.ResetButtons()
         Else
             Me.cmbCODE.Tag = Me.cmbCODE.Text
 
-            If Me.cmbCODE.SelectedItem <> String.Empty Then
+            If Me.cmbCODE.SelectedItem <> String.Empty AndAlso Me.cmbCODE.SelectedItem.Length >= 4 Then
 
                 ' Sibling fields are found by swapping the last four characters. For example,
                 ' "lc_code" gives "lc_uslb". If that is missing, "lc_user" is tried, then the
