@@ -81,6 +81,8 @@ Public Class genCreateRampLegend
         ' changes mostly left to right.
         Dim myBrush As New LinearGradientBrush(New Point(0, 0), New Point(w, h), Me.lblColorFrom.BackColor, Me.lblColorTo.BackColor)
         g.FillRectangle(myBrush, 0, 0, w, h)
+        myBrush.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub btCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
@@ -107,7 +109,7 @@ Public Class genCreateRampLegend
     Private Sub txtNumberClasses_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNumberClasses.TextChanged
         ' Writing Text raises TextChanged again; the second pass finds a valid whole number and
         ' leaves it as it is.
-        If Not IsNumeric(Me.txtNumberClasses.Text) OrElse CInt(Me.txtNumberClasses.Text) < 1 Then
+        If Not IsNumeric(Me.txtNumberClasses.Text) OrElse CDbl(Me.txtNumberClasses.Text) < 1 OrElse CDbl(Me.txtNumberClasses.Text) > Integer.MaxValue Then
             Me.txtNumberClasses.Text = "1"
         Else
             ' CInt rounds to the nearest whole number and halves to even, so "3.6" becomes "4" and
@@ -118,7 +120,7 @@ Public Class genCreateRampLegend
 
     ' This ensures that the border width is not negative
     Private Sub txtBorderWidth_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBorderWidth.TextChanged
-        If Not IsNumeric(Me.txtBorderWidth.Text) OrElse CInt(Me.txtBorderWidth.Text) < 0 Then
+        If Not IsNumeric(Me.txtBorderWidth.Text) OrElse CDbl(Me.txtBorderWidth.Text) < 0 OrElse CDbl(Me.txtBorderWidth.Text) > Integer.MaxValue Then
             Me.txtBorderWidth.Text = "0"
         Else
             Me.txtBorderWidth.Text = CInt(Me.txtBorderWidth.Text)
