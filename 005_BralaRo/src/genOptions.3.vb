@@ -327,13 +327,14 @@ Partial Public Class genOptions
             ' order. Names not found in ToolbarAll are dropped.
             DichiarazioniGeoVIS.ToolbarUsed.Clear()
             stIniFileContent = New StreamReader(Settings.AppInterfaceIniFile)
+            Try
             Do While stIniFileContent.EndOfStream = False
                 ' RICAVA IL TESTO DELL'ACTION FROM REGISTRY ---------------------------  
                 stCurLine = stIniFileContent.ReadLine
                 ' Each line has a fixed layout: a keyword in the first 30 characters, compared
-                ' without case, then the action name from column 30 on. Every line must be at
-                ' least 30 characters long, or Substring throws.
-                If String.Compare(Trim(stCurLine.Substring(0, 30)), "ACTION", True) = 0 Then
+                ' without case, then the action name from column 30 on. Lines shorter than
+                ' 30 characters are skipped.
+                If stCurLine.Length >= 30 AndAlso String.Compare(Trim(stCurLine.Substring(0, 30)), "ACTION", True) = 0 Then
                     stTempoCurAction = Trim(stCurLine.Substring(30))
 
                     If DichiarazioniGeoVIS.ToolbarAll.Contains(stTempoCurAction) Then
@@ -354,8 +355,10 @@ Partial Public Class genOptions
 
                 End If
             Loop
-            ' The reader is closed only after the loop finishes normally.
+            Finally
+            ' The reader is closed however the loop ends.
             stIniFileContent.Close()
+            End Try
 
             MainInterface.ActionsTreeMake()
             MainInterface.ActionTreeReset(Nothing, Nothing)
