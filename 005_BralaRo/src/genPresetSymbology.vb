@@ -24,9 +24,12 @@ Public Class genPresetSymbology
     End Sub
 
     ''' <summary>
-    ''' Only btClose sets CanClose, so every other attempt to close is refused while it is False.
+    ''' Only btClose sets CanClose, so other attempts to close are refused while it is False, except
+    ''' when the owner closes, the application exits or Windows shuts down.
     ''' </summary>
     Private Sub genAdditionalSymbology_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason = CloseReason.FormOwnerClosing Or e.CloseReason = CloseReason.ApplicationExitCall Or _
+            e.CloseReason = CloseReason.WindowsShutDown Then Return
         e.Cancel = Not Me.CanClose
     End Sub
 
