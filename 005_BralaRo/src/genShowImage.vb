@@ -58,7 +58,7 @@ Public Class genShowImage
         ByVal e As System.EventArgs) _
         Handles btSave.Click
 
-        Dim d As New System.Windows.Forms.SaveFileDialog
+        Using d As New System.Windows.Forms.SaveFileDialog
         Dim sBuf As String
 
         ' Tag must hold the VelmelinClasses set by LoadImage, otherwise this cast throws. The bitmap
@@ -84,6 +84,7 @@ Public Class genShowImage
             End If
             System.IO.File.Copy(sBuf, d.FileName)
         End If
+        End Using
 
     End Sub
 
