@@ -140,7 +140,7 @@ Public Class madProjectByFolder
                 Case ".shp"
                     cmbSegmentation.Items.Add(IO.Path.GetFileName(fn))
                     clbReference.Items.Add(IO.Path.GetFileName(fn), False)
-                Case ".tif", ".jpg", ".jp2", ".bmp", ".gif", ".png", ".tni", ".bil", ".bip", ".bsp"
+                Case ".tif", ".jpg", ".jp2", ".bmp", ".gif", ".png", ".tni", ".bil", ".bip", ".bsq"
                     clbRaster.Items.Add(IO.Path.GetFileName(fn), False)
             End Select
         Next
