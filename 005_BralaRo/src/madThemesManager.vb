@@ -222,6 +222,7 @@ Public Class madThemesManager
         ' Only the row holding the active view's combination is checked. With no combination on
         ' this view, every RGB row stays unchecked.
         If CombRGBtemp <> "" Then
+            StatusChecking = True
             For Each localitem In listThemes.Items
                 If localitem.SubItems(1).Text = "RGB" Then
                     If localitem.SubItems(3).Text = CombRGBtemp Then
@@ -231,6 +232,7 @@ Public Class madThemesManager
                     End If
                 End If
             Next
+            StatusChecking = False
         End If
 
         'Scorre i vari temi
@@ -432,7 +434,7 @@ Public Class madThemesManager
                 For Each item In listThemes.CheckedItems
                     If Replace(item.SubItems(1).Text, "(*) ", "", 1, -1, CompareMethod.Text) = "RGB" Or _
                            Replace(item.SubItems(1).Text, "(*) ", "", 1, -1, CompareMethod.Text) = "RASTER" Or _
-                           item.SubItems(1).Text = "RDE" Then  'Rgb compresi combinati o Raster senza combinati (nome intero)
+                           Replace(item.SubItems(1).Text, "(*) ", "", 1, -1, CompareMethod.Text) = "RDE" Then  'Rgb compresi combinati o Raster senza combinati (nome intero)
                         ' The row just checked keeps its check. Rows are matched by their name
                         ' text.
                         If item.Text = e.Item.Text Then  'spento selezionato
