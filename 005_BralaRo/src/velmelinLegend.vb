@@ -243,9 +243,9 @@ Partial Class velmelinLegend
         velmelinClasse = LCCSlegendClasses(NodoClasse.Tag)
         If velmelinClasse Is Nothing Then Exit Sub
         ' Ctrl-click adds the class as a component of the current mixed class and is ignored from
-        ' the recent tree. The add is refused when either class is already mixed or when the class
-        ' is already a component. ControlPressed is cleared on every path, so the next click is
-        ' plain. This path relies on LCCScurrentClass having been set by an earlier plain click.
+        ' the recent tree. The add is refused when there is no current class yet (ResetList clears
+        ' it), when either class is already mixed or when the class is already a component.
+        ' ControlPressed is cleared on every path, so the next click is plain.
         If ControlPressed And sender.name <> "tvRecentClasses" Then
 
 
@@ -255,7 +255,7 @@ Partial Class velmelinLegend
                 Me.ControlPressed = False
                 Exit Sub
             Else
-                If LCCScurrentClass.IsMixed Then
+                If LCCScurrentClass Is Nothing OrElse LCCScurrentClass.IsMixed Then
                     AudioUtilities.Beep()
                     Me.ControlPressed = False
                     Exit Sub
