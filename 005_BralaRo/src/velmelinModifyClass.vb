@@ -91,7 +91,8 @@ Public Class velmelinModifyClass
         ' 0 means no coverage intervals, and CoverInterval then returns the bare value. The value
         ' loaded here replaces the initial 5.
         COVERDIAMcoverageIntervals = ToLong(LoadSetting("Interface", "CoverageIntervals", "10"))
-        COVERDIAMdiameterSize = ToSingle(LoadSetting("Interface", "DiameterSize", COVERDIAMdiameterSize), -1)
+        ' DiameterSize is stored in the slider's tenths, as velmelinSetCoverSettings reads it back.
+        COVERDIAMdiameterSize = ToSingle(LoadSetting("Interface", "DiameterSize", COVERDIAMdiameterSize * 10), -1) / 10
         COVERDIAMheightFactor = CSng(LoadSetting("Interface", "HeightFactor", COVERDIAMheightFactor))
     End Sub
 
@@ -388,8 +389,8 @@ Public Class velmelinModifyClass
             ' Restores the panel state saved just before the text boxes were refilled.
             panelCode.Enabled = ResetEnableStatus
 
-            Select Case Me.curClass.VelmelinVersion
-                Case "VELMELIN3"
+            Select Case Pro.VELMELIN.GetVersion
+                Case LCCSversionType.VELMELIN3
                     txtSavePerc.Text = Me.CoverInterval(velmelinModifyClass.FormatIntervalType.SaveVELMELIN3)
                     txtSaveDiam.Text = Me.DiamSizeInterval(DiamSizeType.Diameter, velmelinModifyClass.FormatIntervalType.SaveVELMELIN3)
                     txtSaveHeight.Text = Me.HeightInterval(velmelinModifyClass.FormatIntervalType.SaveVELMELIN3)
