@@ -375,7 +375,7 @@ Public Class velmelinOpenLegend
         End If
 
         If cmbUSERLABEL.Text = String.Empty Then
-            If Not cmbUSERLABEL.Items.Contains(attUSLB) Then
+            If cmbUSERLABEL.FindStringExact(attUSLB) < 0 Then
                 ' The marker is set before the text so that the TextChanged handler accepts the
                 ' new name.
                 cmbUSERLABEL.Tag = "$$NEW$$"
@@ -384,7 +384,7 @@ Public Class velmelinOpenLegend
             cmbUSERLABEL.Text = attUSLB
         End If
         If cmbPERC.Text = String.Empty Then
-            If Not cmbPERC.Items.Contains(attPERC) Then
+            If cmbPERC.FindStringExact(attPERC) < 0 Then
                 cmbPERC.Tag = "$$NEW$$"
                 cmbPERC.Items.Add(attPERC)
             End If
@@ -392,7 +392,7 @@ Public Class velmelinOpenLegend
         End If
         If cmbDIAM.Text = String.Empty Then
             ' For VELMELIN3 the diameter name is empty, so nothing is added and the combo stays empty.
-            If Not cmbDIAM.Items.Contains(attDIAM) And (attDIAM <> String.Empty) Then
+            If (cmbDIAM.FindStringExact(attDIAM) < 0) And (attDIAM <> String.Empty) Then
                 cmbDIAM.Tag = "$$NEW$$"
                 cmbDIAM.Items.Add(attDIAM)
             End If
