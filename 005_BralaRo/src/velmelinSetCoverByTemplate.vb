@@ -179,9 +179,10 @@ Public Class velmelinSetCoverByTemplate
             Exit Sub
         End Try
 
-        If TreeDiameter < 0.01 Then TreeDiameter = 0.01
-
-        txtDiam.Text = TreeDiameter
+        If TreeDiameter < 0.01 Then
+            TreeDiameter = 0.01
+            txtDiam.Text = TreeDiameter
+        End If
         SaveSetting("Interface", "TreeDiameter", TreeDiameter)
 
         velmelinModifyClass.COVERDIAMdiameter = TreeDiameter
@@ -390,6 +391,8 @@ Public Class velmelinSetCoverByTemplate
         Dim brush1 As SolidBrush = New SolidBrush(Color.DarkGreen)
         Dim brush2 As SolidBrush = New SolidBrush(Color.LightGreen)
         If radRect.Checked Then
+            brush1.Dispose()
+            brush2.Dispose()
             brush1 = New SolidBrush(Color.DarkSlateGray)
             brush2 = New SolidBrush(Color.LightSlateGray)
         End If
@@ -400,7 +403,12 @@ Public Class velmelinSetCoverByTemplate
             g.FillRectangle(Brushes.Red, RectGrid)
             lblError.Text = My.Resources.ErrorTreesTooManyTrees & " (" & NumeroAutoincrement.ToString & ")"
 
+            g.Dispose()
+            brush1.Dispose()
+            brush2.Dispose()
+            Dim PrevImage As Image = picPreview.Image
             picPreview.Image = bmp
+            If PrevImage IsNot Nothing Then PrevImage.Dispose()
             Exit Function
         End If
 
@@ -468,7 +476,7 @@ Public Class velmelinSetCoverByTemplate
             l = l + 1
 
             '/////////////////////////////////////////////////////////////////////// DETERMINO QUADRANTE
-            Processing = Int((CelleDisponibili.Count - 1) * Microsoft.VisualBasic.Rnd())
+            Processing = Int(CelleDisponibili.Count * Microsoft.VisualBasic.Rnd())
             Processing = Processing + 1
             Key = CelleDisponibili(Processing)
 
@@ -486,6 +494,7 @@ Public Class velmelinSetCoverByTemplate
                 FillTreeW = Quad.Left + Int((Quad.Width - TreeW) * Microsoft.VisualBasic.Rnd())
                 FillTreeH = Quad.Top + Int((Quad.Height - TreeH) * Microsoft.VisualBasic.Rnd())
 
+                CoperturaPrecedente = CoperturaPrecedente + (TreeW * TreeH)
                 g.FillRectangle(brush1, FillTreeW, FillTreeH, TreeW, TreeH)
 
 
@@ -607,7 +616,12 @@ Public Class velmelinSetCoverByTemplate
             lblError.Text = Format((CoperturaPrecedente / AreaGruppoPixel), "#.0 % ") & My.Resources.InfoTruePercentage
         End If
 
+        g.Dispose()
+        brush1.Dispose()
+        brush2.Dispose()
+        Dim OldPreview As Image = picPreview.Image
         picPreview.Image = bmp
+        If OldPreview IsNot Nothing Then OldPreview.Dispose()
 
         ' Remembers the cover that last produced a full preview; it is read back when no cell size
         ' fits.
