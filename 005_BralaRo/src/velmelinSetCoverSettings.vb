@@ -70,7 +70,7 @@ Public Class velmelinSetCoverSettings
         ResetDiameterIntervals()
         '
         Me.lblDiameter.Text = My.Resources.InfoDiameterIntervals _
-                            & " (" & tbDiameter.Value & ")"
+                            & " (" & (tbDiameter.Value / 10) & ")"
         '
         Me.chkDiameter.Text = My.Resources.InfoCovDiamUseRealValue
         '
@@ -490,7 +490,7 @@ Public Class velmelinSetCoverSettings
                 tvCoverageIntervals.Items(intSIN).SubItems(0).Text = _
                                 Format(NewLowerBound, PrecisionFormat)
                 '
-            ElseIf UpperBound = 100 And NewLowerBound < UpperBound Then
+            ElseIf UpperBound = 100 And NewLowerBound < NewUpperBound And NewLowerBound > LowerBound Then
                 '
                 tvCoverageIntervals.Items(intSIN - 1).SubItems(1).Text = _
                                 Format(NewLowerBound, PrecisionFormat)
@@ -519,7 +519,7 @@ Public Class velmelinSetCoverSettings
                 tvCoverageIntervals.Items(intSIN + 1).SubItems(0).Text = _
                                 Format(NewUpperBound, PrecisionFormat)
                 '
-            ElseIf LowerBound = 0 And NewUpperBound > LowerBound Then
+            ElseIf LowerBound = 0 And NewUpperBound > LowerBound And NewUpperBound < UpperBound Then
                 '
                 tvCoverageIntervals.Items(intSIN).SubItems(1).Text = _
                                 Format(NewUpperBound, PrecisionFormat)
@@ -548,7 +548,7 @@ Public Class velmelinSetCoverSettings
         '
         intSIN = CInt(btSplit.Tag)
         '
-        If tbCoverage.Value < tbCoverage.Maximum And Not velmelinModifyClass.COVERDIAMcoverageManualIntervals Is Nothing Then
+        If tbCoverage.Value < tbCoverage.Maximum Then
             '
             'add new (copy last)
             lvi = tvCoverageIntervals.Items.Add(tvCoverageIntervals.Items(tbCoverage.Value - 1).Text)
@@ -581,7 +581,9 @@ Public Class velmelinSetCoverSettings
             tvCoverageIntervals.Items(intSIN + 1).Tag = tvCoverageIntervals.Items(intSIN + 1).Text
             ' By now the row at intSIN + 2 holds the old upper bound of the split row, so its
             ' lower bound becomes the new row's upper bound.
-            tvCoverageIntervals.Items(intSIN + 1).SubItems(1).Text = tvCoverageIntervals.Items(intSIN + 2).Text
+            If intSIN + 2 < tvCoverageIntervals.Items.Count Then
+                tvCoverageIntervals.Items(intSIN + 1).SubItems(1).Text = tvCoverageIntervals.Items(intSIN + 2).Text
+            End If
             tvCoverageIntervals.Items(intSIN + 1).SubItems(1).Tag = _
                                             tvCoverageIntervals.Items(intSIN + 1).SubItems(1).Text
             '
