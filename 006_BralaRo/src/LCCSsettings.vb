@@ -232,7 +232,7 @@ Public Class LCCSsettings
         EditSettings = False
 
         ' check index
-        If (Index < 0) Or (Index > tLCCSsettings.Length) Then
+        If (Index < 0) Or (Index >= tLCCSsettings.Length) Then
             Exit Function
         End If
 
@@ -448,7 +448,7 @@ Public Class LCCSsettings
             Case LCCSsettingType.LCCSactive
                 GetCode = GetCode(tLCCSsettings(tLCCSactive))
             Case LCCSsettingType.LCCSreference
-                GetCode = GetCode(tLCCSsettings(tLCCSreference))
+                If tLCCSreference >= 0 Then GetCode = GetCode(tLCCSsettings(tLCCSreference))
         End Select
 
     End Function
@@ -486,7 +486,7 @@ Public Class LCCSsettings
             Case LCCSsettingType.LCCSactive
                 GetUser = GetUser(tLCCSsettings(tLCCSactive))
             Case LCCSsettingType.LCCSreference
-                GetUser = GetUser(tLCCSsettings(tLCCSreference))
+                If tLCCSreference >= 0 Then GetUser = GetUser(tLCCSsettings(tLCCSreference))
         End Select
 
     End Function
@@ -519,7 +519,7 @@ Public Class LCCSsettings
             Case LCCSsettingType.LCCSactive
                 GetPerc = GetPerc(tLCCSsettings(tLCCSactive))
             Case LCCSsettingType.LCCSreference
-                GetPerc = GetPerc(tLCCSsettings(tLCCSreference))
+                If tLCCSreference >= 0 Then GetPerc = GetPerc(tLCCSsettings(tLCCSreference))
         End Select
 
     End Function
@@ -552,7 +552,7 @@ Public Class LCCSsettings
             Case LCCSsettingType.LCCSactive
                 GetDiam = GetDiam(tLCCSsettings(tLCCSactive))
             Case LCCSsettingType.LCCSreference
-                GetDiam = GetDiam(tLCCSsettings(tLCCSreference))
+                If tLCCSreference >= 0 Then GetDiam = GetDiam(tLCCSsettings(tLCCSreference))
         End Select
 
     End Function
