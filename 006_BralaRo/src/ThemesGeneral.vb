@@ -22,8 +22,8 @@ Partial Public Class ThemesPRO
 
             ''' <summary>
             ''' Removes from the list only, never from the control, every theme whose type flag is
-            ''' True. Unknown themes always stay. Remaining themes keep their Index, so removing
-            ''' Index 2 of 1..3 leaves 1 and 3.
+            ''' True. Unknown themes always stay. Remaining themes are renumbered in order, so
+            ''' removing Index 2 of 1..3 leaves 1 and 2.
             ''' </summary>
             Public Sub Clear(Optional ByVal FlagVector As Boolean = True, Optional ByVal FlagRaster As Boolean = True, Optional ByVal FlagRDE As Boolean = True, Optional ByVal FlagReference As Boolean = True)
                   Dim VariousStuff As Object
@@ -43,7 +43,13 @@ Partial Public Class ThemesPRO
                   Next
                   If ColThms.Count > 0 Then
                         For Each VariousStuff In ColThms
+                              Dim RemovedIndex As Integer = tListThemes.Item(VariousStuff).Index
                               tListThemes.Remove(VariousStuff)
+                              For Each tmpKeyPair As KeyValuePair(Of String, Theme) In tListThemes
+                                    If tmpKeyPair.Value.Index > RemovedIndex Then
+                                          tmpKeyPair.Value.Index = tmpKeyPair.Value.Index - 1
+                                    End If
+                              Next
                         Next
                   End If
             End Sub
