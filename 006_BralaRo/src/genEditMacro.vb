@@ -145,7 +145,7 @@ Public Class genEditMacro
 
     Private Sub btNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btNew.Click
         ' Chiudi eventuale file aperto
-        CloseFile()
+        If CloseFile() Then FileTNL = String.Empty
 
     End Sub
 
@@ -351,6 +351,7 @@ Public Class genEditMacro
         rteTNL.Clear()
         ' Plain text keeps the macro from being read as RTF.
         rteTNL.LoadFile(FileTNL, RichTextBoxStreamType.PlainText)
+        Me.Text = My.Resources.MacroTitle & IIf(Trim(FileTNL) <> String.Empty, " - " & Trim(FileTNL), "")
         TestoChanged = False
 
     End Sub
