@@ -1076,7 +1076,7 @@ Partial Module MainInterface
                     Dim FieldsArray() As String : FieldsArray = Split(MainForm.ShArcMF.TNLrequest("THEME_ATTRIBUTE_NAMES |" & CurTheme & "| POLYGON"), ",")
                     '--------------------------------------------
                     'SELEZIONE PER SE LIMITARE O MENO ALLO STESSO PERIMETRO IN LINEA
-                    If FieldsArray.Length >= 1 Then
+                    If FieldsArray.Length >= 1 AndAlso FieldsArray(0) <> "" Then
                         '-------------------------------
                         madSelectionLimit.listAttribute.Items.Clear()
                         Dim itemK As String
