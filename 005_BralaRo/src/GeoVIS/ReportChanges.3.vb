@@ -363,8 +363,8 @@ Partial Module ReportChanges
 
             For RecCounter = 1 To UBound(matYear23, 1) - 1
                 'ci---(Tot, colonna, 1), (Tot, colonna, 3), (Tot,Tot,1), (Tot,Tot,3) non ha senso perche tra colonne e righe abbiamo tempi 2 distinti
-                matYear23(UBound(matYear23, 1), RecCounter, 1) = matYear23(UBound(matYear23, 1), RecCounter, 0) / matYear23(UBound(matYear23, 1), UBound(matYear23, 1), 0)
-                matYear23(UBound(matYear23, 1), RecCounter, 3) = matYear23(UBound(matYear23, 1), RecCounter, 2) / matYear23(UBound(matYear23, 1), UBound(matYear23, 1), 2)
+                matYear23(UBound(matYear23, 1), RecCounter, 1) = If(matYear23(UBound(matYear23, 1), UBound(matYear23, 1), 0) <> 0, matYear23(UBound(matYear23, 1), RecCounter, 0) / matYear23(UBound(matYear23, 1), UBound(matYear23, 1), 0), 0.0#)
+                matYear23(UBound(matYear23, 1), RecCounter, 3) = If(matYear23(UBound(matYear23, 1), UBound(matYear23, 1), 2) <> 0, matYear23(UBound(matYear23, 1), RecCounter, 2) / matYear23(UBound(matYear23, 1), UBound(matYear23, 1), 2), 0.0#)
 
                 'ci=---(RecCounter, colonna(num. poligoni di tutta la riga), 1) = (RecCounter, colonna, 0) / (RAttributeCODE_Current.ClassCounter, Tot, 0)
             Next
@@ -503,8 +503,8 @@ Partial Module ReportChanges
 
             For RecCounter = 1 To UBound(matYear34, 1) - 1
                 'ci---(Tot, colonna, 1), (Tot, colonna, 3), (Tot,Tot,1), (Tot,Tot,3) non ha senso perche tra colonne e righe abbiamo tempi 2 distinti
-                matYear34(UBound(matYear34, 1), RecCounter, 1) = matYear34(UBound(matYear34, 1), RecCounter, 0) / matYear34(UBound(matYear34, 1), UBound(matYear34, 1), 0)
-                matYear34(UBound(matYear34, 1), RecCounter, 3) = matYear34(UBound(matYear34, 1), RecCounter, 2) / matYear34(UBound(matYear34, 1), UBound(matYear34, 1), 2)
+                matYear34(UBound(matYear34, 1), RecCounter, 1) = If(matYear34(UBound(matYear34, 1), UBound(matYear34, 1), 0) <> 0, matYear34(UBound(matYear34, 1), RecCounter, 0) / matYear34(UBound(matYear34, 1), UBound(matYear34, 1), 0), 0.0#)
+                matYear34(UBound(matYear34, 1), RecCounter, 3) = If(matYear34(UBound(matYear34, 1), UBound(matYear34, 1), 2) <> 0, matYear34(UBound(matYear34, 1), RecCounter, 2) / matYear34(UBound(matYear34, 1), UBound(matYear34, 1), 2), 0.0#)
 
                 'ci=---(RecCounter, colonna(num. poligoni di tutta la riga), 1) = (RecCounter, colonna, 0) / (RAttributeCODE_Current.ClassCounter, Tot, 0)
             Next
