@@ -341,14 +341,14 @@ Partial Module ReportChanges
                         If AttributeCODE3 <> "" Then
                             SQLQuery(2) = "SELECT * FROM [" & Replace(My.Computer.FileSystem.GetName(FileServizio), ".dbf", "") & "]"
                             If AssumeNullEqualPreviousYear = True Then
-                                If AttributeCODE1 <> "" Then SQLQuery(2) = SQLQuery(2) & " WHERE [" & AttributeCODE1 & "] <> '" & "XX$$XX" & "'"
-                                If AttributeCODE2 <> "" Then SQLQuery(2) = SQLQuery(2) & " AND [" & AttributeCODE2 & "] <> '" & "XX$$XX" & "'"
+                                If AttributeCODE1 <> "" Then SQLQuery(2) = SQLQuery(2) & " WHERE ( [" & AttributeCODE1 & "] <> '" & "XX$$XX" & "' OR [" & AttributeCODE1 & "] IS NULL )"
+                                If AttributeCODE2 <> "" Then SQLQuery(2) = SQLQuery(2) & " AND ( [" & AttributeCODE2 & "] <> '" & "XX$$XX" & "' OR [" & AttributeCODE2 & "] IS NULL )"
                                 If AttributeCODE3 <> "" Then SQLQuery(2) = SQLQuery(2) & " AND [" & AttributeCODE3 & "] = '" & "XX$$XX" & "'"
                                 If AttributeCODE4 <> "" Then SQLQuery(2) = SQLQuery(2) & " AND ( [" & AttributeCODE4 & "] = '" & "XX$$XX" & "' OR [" & AttributeCODE4 & "] = " & "''" & " OR [" & AttributeCODE4 & "] IS NULL )"
                                 CodeFlagged(2) = True
                             Else
-                                If AttributeCODE1 <> "" Then SQLQuery(2) = SQLQuery(2) & " WHERE [" & AttributeCODE1 & "] <> '" & "XX$$XX" & "'"
-                                If AttributeCODE2 <> "" Then SQLQuery(2) = SQLQuery(2) & " AND [" & AttributeCODE2 & "] <> '" & "XX$$XX" & "'"
+                                If AttributeCODE1 <> "" Then SQLQuery(2) = SQLQuery(2) & " WHERE ( [" & AttributeCODE1 & "] <> '" & "XX$$XX" & "' OR [" & AttributeCODE1 & "] IS NULL )"
+                                If AttributeCODE2 <> "" Then SQLQuery(2) = SQLQuery(2) & " AND ( [" & AttributeCODE2 & "] <> '" & "XX$$XX" & "' OR [" & AttributeCODE2 & "] IS NULL )"
                                 If AttributeCODE3 <> "" Then SQLQuery(2) = SQLQuery(2) & " AND [" & AttributeCODE3 & "] = '" & "XX$$XX" & "'"
                                 If AttributeCODE4 <> "" Then SQLQuery(2) = SQLQuery(2) & " AND [" & AttributeCODE4 & "] = '" & "XX$$XX" & "'"
                                 CodeFlagged(2) = True
@@ -593,7 +593,6 @@ StartCalc:
                         SQLQuery(0) = "SELECT * FROM [" & Replace(My.Computer.FileSystem.GetName(FileServizio), ".dbf", "") & "]"
                         SQLQuery(0) = SQLQuery(0) & " WHERE ( [" & AttributeCODE1 & "] = " & "''" & " OR [" & AttributeCODE1 & "] IS NULL )"
                         SQLQuery(0) = SQLQuery(0) & " AND ( [" & AttributeCODE2 & "] = " & "''" & " OR [" & AttributeCODE2 & "] IS NULL )"
-                        SQLQuery(0) = SQLQuery(0) & " AND ( [" & AttributeCODE3 & "] = " & "''" & " OR [" & AttributeCODE3 & "] IS NULL )"
 
                     Else
                         SQLQuery(0) = "SELECT * FROM [" & Replace(My.Computer.FileSystem.GetName(FileServizio), ".dbf", "") & "]"
@@ -728,7 +727,6 @@ StartCalc:
                         SQLQuery(0) = SQLQuery(0) & " WHERE ( [" & AttributeCODE1 & "] = " & "''" & " OR [" & AttributeCODE1 & "] IS NULL )"
                         SQLQuery(0) = SQLQuery(0) & " AND ( [" & AttributeCODE2 & "] = " & "''" & " OR [" & AttributeCODE2 & "] IS NULL )"
                         SQLQuery(0) = SQLQuery(0) & " AND ( [" & AttributeCODE3 & "] = " & "''" & " OR [" & AttributeCODE3 & "] IS NULL )"
-                        SQLQuery(0) = SQLQuery(0) & " AND ( [" & AttributeCODE4 & "] = " & "''" & " OR [" & AttributeCODE4 & "] IS NULL )"
                     Else
                         SQLQuery(0) = "SELECT * FROM [" & Replace(My.Computer.FileSystem.GetName(FileServizio), ".dbf", "") & "]"
                         SQLQuery(0) = SQLQuery(0) & " WHERE [" & AttributeCODE3 & "] = " & "''" & " OR [" & AttributeCODE3 & "] IS NULL"
