@@ -117,11 +117,10 @@ Partial Module MainInterface
                         Settings.GeneralThemes.Item(sNome).Path = sResult
                         ' sCodiceTheme is always empty at this point, so the lookup always runs.
                         ' It first tries with True and falls back to False. The first five
-                        ' characters of the theme name are taken, which needs a name at least five
-                        ' characters long.
-                        If sCodiceTheme = String.Empty Then sCodiceTheme = GetRasterShortName(sResult, IO.Path.GetFileName(sNome).Substring(0, 5), True)
+                        ' characters of the theme name are taken, or the whole name when shorter.
+                        If sCodiceTheme = String.Empty Then sCodiceTheme = GetRasterShortName(sResult, IO.Path.GetFileName(sNome).Substring(0, Math.Min(5, IO.Path.GetFileName(sNome).Length)), True)
                         If sCodiceTheme = String.Empty Then
-                            sCodiceTheme = GetRasterShortName(sResult, IO.Path.GetFileName(sNome).Substring(0, 5), False)
+                            sCodiceTheme = GetRasterShortName(sResult, IO.Path.GetFileName(sNome).Substring(0, Math.Min(5, IO.Path.GetFileName(sNome).Length)), False)
                         End If
                         Settings.GeneralThemes.Item(sNome).ShortName = sCodiceTheme
                         ' sDataReference is always empty here, so the date is always derived from

@@ -816,9 +816,9 @@ TestEmpty:
             While ShortName.IndexOf(" ") > 0
                 ShortName = ShortName.Replace(" ", "")
             End While
-            ' An empty answer from the user returns the first five characters of the file name,
-            ' without the uniqueness check.
-            If ShortName = String.Empty Then Return System.IO.Path.GetFileName(RasterName).Substring(0, 5)
+            ' An empty answer from the user returns the first five characters of the file name, or
+            ' the whole name when shorter, without the uniqueness check.
+            If ShortName = String.Empty Then Return System.IO.Path.GetFileName(RasterName).Substring(0, Math.Min(5, System.IO.Path.GetFileName(RasterName).Length))
         End If
 
         ' calcolo controllo del valore delle lunghezza inferiore a 5
