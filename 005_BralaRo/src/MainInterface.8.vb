@@ -456,6 +456,7 @@ Partial Module MainInterface
 
         ' Closing flushes the writers. Until then, the pages the browsers load are incomplete.
         Finally
+            If [IN] IsNot Nothing Then [IN].Close()
             OUT_Action.Close()
             OUT_Browser.Close()
         End Try
