@@ -245,6 +245,7 @@ Module MainInterface
 
 			' The control is late-bound, so any control with an Items collection works here. Only
 			' a ListView also has its groups cleared.
+			If TypeOf wToolControl Is System.Windows.Forms.ToolStrip Then MenuImagesRelease(wToolControl.Items)
 			wToolControl.Items.Clear()
 
 			If TypeOf wToolControl Is System.Windows.Forms.ListView Then
