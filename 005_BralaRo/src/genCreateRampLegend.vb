@@ -51,7 +51,10 @@ Public Class genCreateRampLegend
 
     Private Sub genCreateRampLegend_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Closing is refused until OK or Cancel sets CanClose, so the title-bar close box does not
-        ' close the dialog.
+        ' close the dialog; the owner closing, the application exiting and Windows shutting down
+        ' still close it.
+        If e.CloseReason = CloseReason.FormOwnerClosing Or e.CloseReason = CloseReason.ApplicationExitCall Or _
+            e.CloseReason = CloseReason.WindowsShutDown Then Return
         e.Cancel = Not CanClose
     End Sub
 

@@ -12,6 +12,8 @@ Public Class genSelectAttribute
     End Sub
 
     Private Sub genSelectAttribute_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason = CloseReason.FormOwnerClosing Or e.CloseReason = CloseReason.ApplicationExitCall Or _
+            e.CloseReason = CloseReason.WindowsShutDown Then Return
         e.Cancel = Not Me.CanClose
     End Sub
 
