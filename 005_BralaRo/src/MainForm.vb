@@ -920,15 +920,15 @@ Public Class MainForm
         ' selected polygon of CurTheme. When nothing is selected, PolID, PolCODE and PolMods keep
         ' the values the caller passed in. The function always returns True.
         Dim ItemXYfinestra As String    'coordinate xy pixel finestra
-        Dim l As Integer                'lato quadratino in pixel
+        Dim l As Double                 'lato quadratino in pixel
         Dim RW As String                'rettangolo in coordinate mondo
         Dim MyTheme As String           'active theme name
         Dim mx As String                'coord mondo pixel 1,1
         Dim mx2 As String               'coord mondo pixel 2,1
-        Dim x1 As Integer               'coordinate retgangolo in coordinate pixel schermo
-        Dim x2 As Integer
-        Dim y1 As Integer
-        Dim y2 As Integer
+        Dim x1 As Double                'coordinate retgangolo in coordinate pixel schermo
+        Dim x2 As Double
+        Dim y1 As Double
+        Dim y2 As Double
         Dim Numeric As Boolean = False  'risultato funzione
 
         MyTheme = ShArcMF.TNLrequest("THEME_ACTIVE")
@@ -939,16 +939,14 @@ Public Class MainForm
         ' (1,1) and pixel (2,1). For example, pixel 1 at X 500000 and pixel 2 at X 500004 gives l
         ' = 4. The next line halves it to 2, so the square spans 2 units on each side of the
         ' click.
-        l = Math.Abs(Utilities.ToLong((Split(mx2, " "))(0)) - Utilities.ToDouble((Split(mx, " "))(0), -1))   'meters mojo(1 pixel)
-        ' l is an Integer, so a pixel narrower than about one world unit can round l to 0, and the
-        ' rectangle then shrinks to the clicked point.
-        l = CInt(l / 2)
+        l = Math.Abs(Utilities.ToDouble((Split(mx2, " "))(0), -1) - Utilities.ToDouble((Split(mx, " "))(0), -1))   'meters mojo(1 pixel)
+        l = l / 2
         ItemXYfinestra = ShArcMF.TNLrequest("PIXEL2WORLD " & X & " " & Y) 'coordinate click to tegeo xy
-        x1 = CInt(Utilities.ToLong((Split(ItemXYfinestra, " "))(0)) - l)
-        y1 = CInt(Utilities.ToLong((Split(ItemXYfinestra, " "))(1)) - l)
+        x1 = Utilities.ToDouble((Split(ItemXYfinestra, " "))(0), -1) - l
+        y1 = Utilities.ToDouble((Split(ItemXYfinestra, " "))(1), -1) - l
         x2 = x1 + (l * 2)
         y2 = y1 + (l * 2)
-        RW = "THEME_SELECTION_BYRECT |" & MyTheme & "| POLYGON " & x1 & " " & y1 & " " & x2 & " " & y2 & " NEW"
+        RW = "THEME_SELECTION_BYRECT |" & MyTheme & "| POLYGON " & GeoVIS.Utility.TNLFormat("{0} {1} {2} {3}", x1, y1, x2, y2) & " NEW"
         ' Redraw is turned off in both the viewer and the editor while the selection is replaced.
         ' Both are turned back on after the attributes are read.
         ShArcMultiViewerMain.SuspendRedraw = True
