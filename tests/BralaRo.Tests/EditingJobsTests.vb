@@ -181,6 +181,20 @@ Public Class EditingJobsTests
         Assert.Equal("1,3", ProgramHost.Request("THEME_SELECTED_FEATUREID |" & Settings.LayerMain & "| POLYGON"))
     End Sub
 
+    <Fact>
+    Public Sub LayerWithNoAttributesHasNoneToSliceOrToLimitTheRubber()
+        Dim folder As String = NewProjectWithSquares()
+        ProgramHost.Run(Sub() ProgramHost.Main.ShArcMF.TNLexecute("THEME_LOADSHAPE |" & Settings.LayerMain & "| |" & TestShapefile.Write(folder, "bare", New String() {}, New String() {}) & "| POLYGON"))
+        JobSteps.Said.Clear()
+        JobSteps.AnswerMessage(DialogResult.OK)
+        ProgramHost.Execute("POLSselectSLICING")
+        Assert.Equal({BralaRo.My.Resources.ErrorNoAttributeAvailable}, JobSteps.Said)
+        ' the rubber starts without the limit dialog
+        ProgramHost.Run(Sub() FlagShowSelectionLimit = True)
+        ProgramHost.Execute("POLSselectBYRUBBER")
+        Assert.Equal("113", ProgramHost.Request("INTERACT_STATE"))
+    End Sub
+
     ' ------------------------------------------------------------------- J16 identify, find, measure
 
     <Fact>
@@ -207,6 +221,36 @@ Public Class EditingJobsTests
         ProgramHost.Run(Sub() ProgramHost.Main.ShArcMF.TNLexecute("GOOGLE_INTERFACE OFF"))
         Assert.StartsWith("Distance = " & vbTab & vbTab & Format(QUARELIO.CoordUtilities.RealDistance_FromMercator(50, 20), "#,##0.000"), shown)
         Assert.Contains("Mercator factor", shown)
+    End Sub
+
+    <Fact>
+    Public Sub PolygonMeasureOverTheOverlayIsCorrectedAtTheCentreOfTheView()
+        NewProjectWithSquares()
+        ' the view 5000 km north of the equator, still one world unit a pixel
+        Dim centre As Double = ProgramHost.Run(Function()
+                                                   Dim map As Control = ProgramHost.Main.ShArcMF.Controls(0)
+                                                   ProgramHost.Main.ShArcMF.TNLexecute("ZOOM_WINDOW 0 5000000 " & map.ClientSize.Width & " " & (5000000 + map.ClientSize.Height))
+                                                   ProgramHost.Main.ShArcMF.TNLexecute("GOOGLE_INTERFACE ON")
+                                                   Return 5000000 + map.ClientSize.Height / 2
+                                               End Function)
+        ProgramHost.Execute("MEASpoly")
+        Dim shown As String = ClickPolygon(True, 0, 0, 30, 0, 30, 40)
+        ProgramHost.Run(Sub() ProgramHost.Main.ShArcMF.TNLexecute("GOOGLE_INTERFACE OFF"))
+        Assert.StartsWith("Area = " & vbTab & vbTab & vbTab & Format(QUARELIO.CoordUtilities.RealArea_FromMercator(600, centre), "#,##0.000"), shown)
+    End Sub
+
+    <Fact>
+    Public Sub CoordinatesNearTheOriginOfAMapInDegreesAreShownAsTheyAre()
+        NewProjectWithSquares()
+        Dim unit As Double = 1 / 65536   ' a pixel, in degrees
+        ' the mouse, no button pressed, over the first pixel from the origin; the status bar read at once
+        Dim shown As String = ProgramHost.Run(Function()
+                                                  Dim map As Control = ProgramHost.Main.ShArcMF.Controls(0)
+                                                  ProgramHost.Main.ShArcMF.TNLexecute(String.Format(Globalization.CultureInfo.InvariantCulture, "ZOOM_WINDOW 0 0 {0:R} {1:R}", map.ClientSize.Width * unit, map.ClientSize.Height * unit))
+                                                  GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(map, {New MouseEventArgs(MouseButtons.None, 0, 1, map.ClientSize.Height - 1, 0)})
+                                                  Return ProgramHost.Main.CoordinateShow.Text
+                                              End Function)
+        Assert.Equal(unit & " , " & unit, shown)
     End Sub
 
     ' ------------------------------------------------------------------------ J17 editing polygons
@@ -280,6 +324,16 @@ Public Class EditingJobsTests
         ProgramHost.Answer(DialogResult.OK)
         ProgramHost.Execute("POLSdissolve")
         Assert.Equal("33295", ProgramHost.Request("EXECUTE_MENU_COMMAND_ID"))
+        Assert.Equal(4, PolygonsInMain())
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheSelectedArcsWhenNoPolygonIsSelected()
+        NewProjectWithSquares()
+        ProgramHost.Run(Sub() ProgramHost.Main.ShArcMF.TNLexecute("THEME_POLY2ARCS |" & Settings.LayerMain & "|"))
+        ProgramHost.Execute("ARCSselectAll")
+        ProgramHost.Execute("IACTdelete")
+        Assert.Equal(0, Count("THEME_NUMARCS |" & Settings.LayerMain & "|"))
         Assert.Equal(4, PolygonsInMain())
     End Sub
 

@@ -206,6 +206,8 @@ Public Class LegendJobsTests
                                                               labels = editor.workClasses.Cast(Of velmelinEditLegend.VelmelinClasses).Select(Function(c) c.UserLabel).ToArray()
                                                               editor.listClasses.SelectedItems.Clear() ' added last
                                                               editor.butAdd.PerformClick()
+                                                              editor.txtClassifiers.Text = "Trees" ' typed into the new class's empty box
+                                                              editor.txtCode.Text = "" ' cleared: the box takes the class's own code back
                                                               editor.butSave.PerformClick()
                                                           End Sub)))
         LayerJobsTests.AnswerText("P3")
@@ -214,6 +216,90 @@ Public Class LegendJobsTests
         Assert.Equal({"User label 1", "User label 2"}, labels)
         ' edited a second time, the classes left untouched keep their map codes
         Assert.Equal({"User label 1", "User label 2", "User label 3"}, ProgramHost.Run(Function() Legend().tvClasses.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()))
+        ' the classifiers typed into the added class's box were saved with it
+        Assert.Equal("Trees", ProgramHost.Run(Function() ClassCollection.ClassCollectionGetClassByInfo(General.VelmelinCollFindType.ByCode, "1P3").Classifiers))
+    End Sub
+
+    ''' <summary>LCCSstyleOPEN of a legend database, not copied into the project, on its first legend with code field LC_CODE.</summary>
+    Private Shared Sub OpenLegendDatabase(ByVal database As String)
+        ProgramHost.AnswerFile(database)
+        ProgramHost.Answer(DialogResult.No) ' not copied into the project folder
+        ProgramHost.Answer(Sub(f)
+                               Dim o = CType(f, velmelinOpenLegend)
+                               o.lstLegends.Items(0).Selected = True
+                               PickLegendFields(o, "LC_CODE")
+                           End Sub)
+        ProgramHost.Execute("LCCSstyleOPEN")
+    End Sub
+
+    <Fact>
+    Public Sub ProjectOpensWhenTheTableOfItsLegendIsGoneFromTheDatabase()
+        Dim dir As String = NewProject({"LC_CODE"}, {""})
+        Dim land As String = Path.Combine(dir, "land.mdb")
+        WriteLegendDatabase(land, {"Urban", "5U1", "5U2"})
+        OpenLegendDatabase(land)
+        ProgramHost.Answer(DialogResult.No) ' the legend not copied into the project
+        ProgramHost.Answer(DialogResult.OK)
+        ProgramHost.Execute("PROJsave")
+        Using db As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & land & ";Pooling=False"), command = db.CreateCommand()
+            db.Open()
+            command.CommandText = "DROP TABLE [Urban]"
+            command.ExecuteNonQuery()
+        End Using
+        ' the legend table and the user-defined one are both missing: the project still opens
+        ProgramHost.AnswerFile(Path.Combine(dir, "p.geovis"))
+        ProgramHost.Execute("PROJopen")
+        Assert.Equal(land, ProgramHost.Run(Function() Pro.VELMELIN.LCCSpath))
+    End Sub
+
+    <Fact>
+    Public Sub LegendDatabaseGivesEachClassItsModifiableObject()
+        Dim dir As String = NewProject({"LC_CODE"}, {""})
+        WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Urban", "5U1", "5U2"})
+        OpenLegendDatabase(Path.Combine(dir, "land.mdb"))
+        ' each class keeps the object its modifiers are looked up in
+        Assert.Equal(General.VelmelinClassesModifyObjectShape.UserDefined, ProgramHost.Run(Function() ClassCollection.ClassCollectionGetClassByInfo(General.VelmelinCollFindType.ByCode, "5U1").ModifiableObjects(0).ShapeSingleObject))
+    End Sub
+
+    <Fact>
+    Public Sub ShowChangesWithTheReferenceSettingClearedOpensTheSettings()
+        ForestProject()
+        ProgramHost.Answer(Sub(f)
+                               Dim s = CType(f, velmelinChangeSettings)
+                               s.cmbCode2.SelectedItem = "NAME" : s.cmbUser2.SelectedItem = "LC_USLB" : s.cmbPerc2.SelectedItem = "LC_MODS"
+                               s.ref2.Checked = True
+                               s.btApply.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("LCCSchangeSettings")
+        ' the reference box is then cleared again
+        ProgramHost.Answer(Sub(f)
+                               CType(f, velmelinChangeSettings).ref2.Checked = False
+                               CType(f, velmelinChangeSettings).btApply.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("LCCSchangeSettings")
+        Dim opened As Boolean = False
+        ProgramHost.Answer(DialogResult.OK) ' the message that no reference setting is defined
+        ProgramHost.Answer(Sub(f)
+                               opened = TypeOf f Is velmelinChangeSettings
+                               f.Close()
+                           End Sub)
+        ProgramHost.Execute("LCCSshowChanges")
+        Assert.True(opened)
+        Assert.DoesNotContain("Changed", ProgramHost.Request("THEME_ATTRIBUTE_NAMES |" & Settings.LayerMain & "| POLYGON").Split(","c))
+    End Sub
+
+    <Fact>
+    Public Sub CtrlClickOnAClassBeforeAnyPlainClickCodesNothingAndTheNextClickIsPlain()
+        ForestProject()
+        Tnl("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON NAME = c NEW")
+        ProgramHost.Run(Sub()
+                            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Legend().tvClasses, {New KeyEventArgs(Keys.ControlKey Or Keys.Control)})
+                            ClickNode(Legend().tvClasses, Legend().tvClasses.Nodes.Find("B2", True)(0))
+                        End Sub)
+        ' no current class yet to add it to: nothing is coded, and the next click is a plain one
+        Assert.Equal("", Attr("LC_CODE", 3))
+        ProgramHost.Run(Sub() ClickNode(Legend().tvClasses, Legend().tvClasses.Nodes.Find("B2", True)(0)))
+        Assert.Equal("B2", Attr("LC_CODE", 3))
     End Sub
 
     <Fact>
@@ -428,6 +514,182 @@ Public Class LegendJobsTests
         Assert.Contains("[COVERAGE INTERVALS]", File.ReadAllLines(Path.Combine(dir, "p", "forest.lccus")))
         ProgramHost.Execute("RTLScodeByTemplate")
         Assert.False(ProgramHost.Run(Function() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate.Visible))
+    End Sub
+
+    ''' <summary>A trackbar dragged to a value: Scroll is raised, as a drag raises it.</summary>
+    Private Shared Sub Slide(ByVal bar As TrackBar, ByVal value As Integer)
+        bar.Value = value
+        GetType(TrackBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The cover classes of the settings dialog, "from-to" each.</summary>
+    Private Shared Function CoverClasses(ByVal s As velmelinSetCoverSettings) As String
+        Return String.Join(" ", s.tvCoverageIntervals.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "-" & i.SubItems(1).Text))
+    End Function
+
+    ''' <summary>Answers the modifiers dialog with Settings, then Close; the settings dialog is answered by the next answer.</summary>
+    Private Shared Sub AnswerModifiersWithSettings(Optional ByVal shown As Action(Of velmelinModifyClass) = Nothing)
+        ProgramHost.Answer(Sub(f)
+                               Dim m = CType(f, velmelinModifyClass)
+                               If shown IsNot Nothing Then shown(m)
+                               f.BeginInvoke(New Action(Sub()
+                                                            m.btSettings.PerformClick()
+                                                            m.btCancel.PerformClick()
+                                                        End Sub))
+                           End Sub)
+    End Sub
+
+    ''' <summary>Answers the cover settings with diameter classes of the slider's tenths, then Apply.</summary>
+    Private Shared Sub AnswerDiameterClasses(ByVal tenths As Integer)
+        ProgramHost.Answer(Sub(f)
+                               Dim s = CType(f, velmelinSetCoverSettings)
+                               s.chkDiameter.Checked = False
+                               Slide(s.tbDiameter, tenths)
+                               s.btApply.PerformClick()
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DiameterClassesSetInTheCoverSettingsAreKeptWhenTheModifiersOpenAgain()
+        ForestProject()
+        ProgramHost.Execute("RTLScodeByTemplate")
+        Dim template = ProgramHost.Run(Function() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate)
+        Dim was As String = ProgramHost.Run(Function() template.txtDiam.Text)
+        Try
+            ProgramHost.Run(Sub()
+                                template.txtDiam.Text = "13"
+                                template.btCode.PerformClick()
+                            End Sub)
+            AnswerModifiersWithSettings()
+            AnswerDiameterClasses(25)
+            ClickMap(15, 5)
+            ' opened again, the trees take the class of 2.5 around 13 (then classes of 10 again)
+            Dim diameter As String = Nothing
+            AnswerModifiersWithSettings(Sub(m)
+                                            ClickNode(m.tvMods, m.tvMods.Nodes.Find("EV1", True)(0))
+                                            diameter = m.txtSaveDiam.Text
+                                        End Sub)
+            AnswerDiameterClasses(100)
+            ClickMap(15, 5)
+            Assert.Equal("12.5 15.0", diameter)
+        Finally
+            ProgramHost.Run(Sub() template.txtDiam.Text = was) ' the template's diameter is kept for the next start
+            ProgramHost.Execute("RTLScodeByTemplate")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CoverSettingsSplitTheLastCoverClassAndRefuseAFromBelowThePreviousClass()
+        ForestProject()
+        ProgramHost.Execute("RTLScodeByTemplate")
+        ProgramHost.Run(Sub() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate.btCode.PerformClick())
+        Dim split As String = Nothing, updated As String = Nothing
+        AnswerModifiersWithSettings()
+        ProgramHost.Answer(Sub(f)
+                               Dim s = CType(f, velmelinSetCoverSettings)
+                               s.chkCoverage.Checked = False
+                               Slide(s.tbCoverage, 4)
+                               s.tvCoverageIntervals.Items(3).Selected = True
+                               s.btSplit.PerformClick()
+                               split = CoverClasses(s)
+                               ' the last class made to start below the class before it
+                               s.tvCoverageIntervals.Items(4).Selected = True
+                               s.txtFrom.Text = "60"
+                               s.btUpdate.PerformClick()
+                               updated = CoverClasses(s)
+                               s.btCancel.PerformClick()
+                           End Sub)
+        ClickMap(15, 5)
+        Assert.Equal("0.0-25.0 25.0-50.0 50.0-75.0 75.0-87.5 87.5-100.0", split)
+        Assert.Equal(split, updated)
+        ProgramHost.Execute("RTLScodeByTemplate")
+    End Sub
+
+    <Fact>
+    Public Sub CoverSettingsConfirmedInALegendDatabaseProjectKeepTheTemplateValues()
+        Dim dir As String = NewProject({"NAME", "LC_CODE"}, {"a", ""}, {"b", "1C2"})
+        WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Vegetation", "2F1", "1C2"})
+        OpenLegend(Path.Combine(dir, "land.mdb"))
+        ProgramHost.Execute("RTLScodeByTemplate")
+        ProgramHost.Run(Sub() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate.btCode.PerformClick())
+        Dim shown As String = Nothing, confirmed As String = Nothing
+        ProgramHost.Answer(Sub(f)
+                               Dim m = CType(f, velmelinModifyClass)
+                               shown = m.txtSaveDiam.Text
+                               f.BeginInvoke(New Action(Sub()
+                                                            m.btSettings.PerformClick()
+                                                            confirmed = m.txtSaveDiam.Text
+                                                            m.btCancel.PerformClick()
+                                                        End Sub))
+                           End Sub)
+        ProgramHost.Answer(Sub(f) CType(f, velmelinSetCoverSettings).btApply.PerformClick())
+        ClickMap(15, 5)
+        ' a legend database codes the diameter itself, not its class
+        Assert.Equal(shown, confirmed)
+        ProgramHost.Execute("RTLScodeByTemplate")
+    End Sub
+
+    <Fact>
+    Public Sub CodeByTemplatePreviewShowsTheCoverDrawnAtFullCover()
+        ForestProject()
+        ProgramHost.Execute("RTLScodeByTemplate")
+        Dim template = ProgramHost.Run(Function() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate)
+        Dim was As String() = ProgramHost.Run(Function() {template.txtPerc.Text, template.txtDiam.Text})
+        Try
+            ' trees of 1, each in a square of its own to cover it all
+            ProgramHost.Run(Sub()
+                                template.txtDiam.Text = "1"
+                                template.txtPerc.Text = "100"
+                            End Sub)
+            Assert.StartsWith("100.0 %", ProgramHost.Run(Function() template.lblError.Text))
+        Finally
+            ' the template's values are kept for the next start
+            ProgramHost.Run(Sub()
+                                template.txtPerc.Text = was(0)
+                                template.txtDiam.Text = was(1)
+                            End Sub)
+            ProgramHost.Execute("RTLScodeByTemplate")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AClassPickedCodesOnlyThePolygonClickedBesideAnEdge()
+        ForestProject()
+        ProgramHost.Run(Sub() ClickNode(Legend().tvClasses, Legend().tvClasses.Nodes.Find("B2", True)(0)))
+        ClickMap(20.4, 5)
+        Assert.Equal({"A1", "B2"}, {Attr("LC_CODE", 2), Attr("LC_CODE", 3)})
+    End Sub
+
+    <Fact>
+    Public Sub ModifiersOfAPolygonMixedByTheUserOpenWithAModificationOfAClassNotInTheLegend()
+        ForestProject()
+        Tnl("THEME_SELECTION_BYVALUE |" & Settings.LayerMain & "| POLYGON NAME = c NEW")
+        Tnl("THEME_ATTRIBSET |" & Settings.LayerMain & "| POLYGON LC_CODE A1/B2 ONLYSELECTED")
+        Tnl("THEME_ATTRIBSET |" & Settings.LayerMain & "| POLYGON LC_MODS C3#MCOV#30 ONLYSELECTED")
+        ProgramHost.Execute("LCCSeditMods")
+        Dim components As String = Nothing
+        ProgramHost.Answer(Sub(f)
+                               components = String.Join(" ", CType(f, velmelinModifyClass).tvMods.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                               CType(f, velmelinModifyClass).btCancel.PerformClick()
+                           End Sub)
+        ClickMap(25, 5)
+        Assert.Equal("A1 B2", components)
+    End Sub
+
+    <Fact>
+    Public Sub CodeByPolygonsTakesACodeFieldOfFewerThanFourLetters()
+        Dim dir As String = NewProject({"NAME"}, {"a"}, {"b"})
+        ProgramHost.AnswerFile(TestShapefile.Write(dir, "coded", {"LC"}, {"A1"}, {"B2"}))
+        ProgramHost.Execute("MCELload")
+        ProgramHost.Answer(Sub(f)
+                               Dim g = CType(f, genCodePolByPol)
+                               g.cmbTargetTheme.SelectedItem = Settings.LayerMain
+                               g.cmbSourceTheme.SelectedItem = Settings.LayerExtra
+                               g.cmbCODE.SelectedItem = "LC"
+                               g.butOpen.PerformClick()
+                           End Sub)
+        ProgramHost.Execute("POLScodeByPols")
+        Assert.Equal({"A1", "B2"}, {Attr("LC", 1), Attr("LC", 2)})
     End Sub
 
     <Fact>

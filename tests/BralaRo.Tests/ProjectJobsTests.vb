@@ -260,6 +260,18 @@ Public Class ProjectJobsTests
             ProgramHost.Execute("GENEoptions")
         Next
         Assert.True(ProgramHost.Run(Function() Views()(0).IsLinked))
+        ' synchronised on the centre, the view of the editor keeps its window
+        ProgramHost.Run(Sub() ProgramHost.Main.ShArcMF.TNLexecute("ZOOM_WINDOW 0 0 100 100"))
+        Dim centred As String = Nothing
+        For Each radio As String In {"radioSyncroCenter", "radioSyncroFull"}
+            ProgramHost.Answer(Sub(f)
+                                   CType(ProgramHost.AllControls(f).First(Function(c) c.Name = radio), RadioButton).Checked = True
+                                   f.Close()
+                               End Sub)
+            ProgramHost.Execute("GENEoptions")
+            If centred Is Nothing Then centred = ProgramHost.Request("ZOOM_CURREXTREME")
+        Next
+        Assert.Equal(" 0 0 100 100", centred)
     End Sub
 
     <Fact>

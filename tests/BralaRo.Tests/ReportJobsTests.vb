@@ -30,6 +30,47 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
+    Public Sub ShortChangeReportCountsTheLegendClassesThatNoCodingUses()
+        Dim dir As String = JobSteps.NewMainLayer({"CODE1", "USER1", "PERC1", "CODE2", "USER2", "PERC2"},
+                                                  {"1A", "", "", "1A", "", ""}, {"1A", "", "", "2B", "", ""})
+        LegendJobsTests.WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Land", "1A", "2B", "3C"})
+        ProgramHost.Run(Sub()
+                            Settings.ProjectFolder = dir
+                            Pro.VELMELIN.EditSettings({"CODE1 USER1 PERC1", "CODE2 USER2 PERC2"})
+                            Pro.VELMELIN.LCCSpath = Path.Combine(dir, "land.mdb")
+                            Pro.VELMELIN.LCCSlegendName = "Land"
+                        End Sub)
+        JobSteps.AnswerMessage(DialogResult.OK) ' the legend classes not coded
+        JobSteps.AnswerMessage(DialogResult.No) ' no export
+        ProgramHost.Answer(DialogResult.Cancel) ' the report window
+        ProgramHost.Execute("LCCSshowReportShort")
+        ' 2B, coded only in the second year, is used: 3C alone is missing, of 3 classes
+        Assert.Equal(BralaRo.My.Resources.ErrorReportNumClassNotPresent.Replace("%n1%", "1").Replace("%n2%", "3") & " !", JobSteps.Said.First())
+    End Sub
+
+    <Fact>
+    Public Sub ChangeReportCountsUncodedPolygonsCodedLaterAsLostFromTheUncodedClass()
+        Dim dir As String = JobSteps.NewMainLayer({"CODE1", "USER1", "PERC1", "CODE2", "USER2", "PERC2", "CODE3", "USER3", "PERC3"},
+                                                  {"", "", "", "1A", "", "", "1A", "", ""}, {"", "", "", "", "", "", "1A", "", ""})
+        LegendJobsTests.WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Land", "1A"})
+        ProgramHost.Run(Sub()
+                            Settings.ProjectFolder = dir
+                            Pro.VELMELIN.EditSettings({"CODE1 USER1 PERC1", "CODE2 USER2 PERC2", "CODE3 USER3 PERC3"})
+                            Pro.VELMELIN.LCCSpath = Path.Combine(dir, "land.mdb")
+                            Pro.VELMELIN.LCCSlegendName = "Land"
+                        End Sub)
+        JobSteps.AnswerMessage(DialogResult.No) ' no export
+        ProgramHost.Answer(DialogResult.Cancel) ' the report window
+        ProgramHost.Execute("LCCSshowReportShort")
+        ' a blank coding keeps the previous one: the first polygon leaves NC in year 2, the second in year 3
+        Dim nc As DichiarazioniGeoVIS.ClassStatistics = ProgramHost.Run(Function() CType(ClassStatList("NC"), DichiarazioniGeoVIS.ClassStatistics))
+        Assert.Equal(100.0, nc.Year2LostArea)
+        Assert.Equal({"1A"}, nc.Year2ChangesTo.Cast(Of DichiarazioniGeoVIS.ClassVariations).Select(Function(c) c.ClassCode).ToArray())
+        Assert.Equal(100.0, nc.Year3LostArea)
+        Assert.Equal({"1A"}, nc.Year3ChangesTo.Cast(Of DichiarazioniGeoVIS.ClassVariations).Select(Function(c) c.ClassCode).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub ExportNeedsTwoCodings()
         Dim dir As String = JobSteps.NewMainLayer({"CODE1", "USER1", "PERC1"}, {"A", "a", "100"})
         ProgramHost.Run(Sub()
@@ -162,6 +203,18 @@ Public Class ReportJobsTests
         Assert.Equal("3 2/2", at())
         ProgramHost.Execute("MCMLfirstCur")
         Assert.Equal("1 1/2", at())
+        ' the position typed in the box of the progress bar: the last one
+        LayerJobsTests.AnswerText("2")
+        ProgramHost.Run(Sub() ProgramHost.Main.CURprogress.PerformClick())
+        Assert.Equal("3 2/2", at())
+        JobSteps.AnswerMessage(DialogResult.Yes)
+        ProgramHost.Execute("MCMLdelitemCur")
+        Assert.Equal("1 1/1", at())
+        ' the only entry left is deleted too: the list shows nothing
+        JobSteps.AnswerMessage(DialogResult.Yes)
+        ProgramHost.Execute("MCMLdelitemCur")
+        ProgramHost.Execute("MCMLshowCur")
+        Assert.Equal("0", ProgramHost.Request("THEME_SELECTED_NUMBER |" & JobSteps.MainLayer & "| POLYGON"))
     End Sub
 
     <Fact>

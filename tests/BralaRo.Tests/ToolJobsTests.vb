@@ -63,7 +63,8 @@ Public Class ToolJobsTests
     <Fact>
     Public Sub MacroManagerSavesAndRunsANewMacroAndOpensItsHelp()
         Dim tnl As String = Path.Combine(ProgramHost.NewFolder(), "print.tnl")
-        Dim help As Form = Nothing, listed As String = Nothing
+        Dim other As String = Path.Combine(Path.GetDirectoryName(tnl), "zoom.tnl")
+        Dim help As Form = Nothing, listed As String = Nothing, title As String = Nothing
         ProgramHost.Run(Sub() Settings.MacroTNL = "")
         ' the editor's buttons are pressed once this answer is over, so that the dialogs they open get theirs
         ProgramHost.Answer(Sub(f) f.BeginInvoke(Sub()
@@ -73,6 +74,12 @@ Public Class ToolJobsTests
                                                     editor.btSaveAs.PerformClick()
                                                     editor.btRun.PerformClick()
                                                     editor.btHelp.PerformClick()
+                                                    ' a new macro is saved under a name of its own; the macro loaded gives its name to the title
+                                                    editor.btNew.PerformClick()
+                                                    editor.rteTNL.AppendText("ZOOM_PROJECT" & vbCrLf)
+                                                    editor.btSave.PerformClick()
+                                                    editor.btLoad.PerformClick()
+                                                    title = editor.Text
                                                     editor.Close()
                                                 End Sub))
         JobSteps.AnswerFileName(tnl)
@@ -80,6 +87,8 @@ Public Class ToolJobsTests
                                help = f
                                f.Close()
                            End Sub)
+        JobSteps.AnswerFileName(other)
+        JobSteps.AnswerFileName(tnl)
         Dim sent() As String = JobSteps.Recorded("MACROmanager")
         Assert.StartsWith(File.ReadAllLines(Path.Combine(ProgramHost.Run(Function() Settings.DirSupport), "TNLhead.txt"))(0), File.ReadAllText(tnl))
         JobSteps.AssertSent(sent, "APPLICATION_RUN |" & tnl & "|", "PRINT NO")
@@ -87,6 +96,26 @@ Public Class ToolJobsTests
         Assert.Equal("ZOOM_WINDOW value value value value;ZOOM_CURRSCALE", listed)
         Assert.IsType(Of genBrowser)(help)
         Assert.Equal(BralaRo.My.Resources.MacroHelp, help.Text)
+        Assert.Equal("ZOOM_PROJECT", File.ReadAllText(other).Trim())
+        Assert.Contains("PRINT NO", File.ReadAllText(tnl))
+        Assert.Equal(BralaRo.My.Resources.MacroTitle & " - " & tnl, title)
+    End Sub
+
+    <Fact>
+    Public Sub CodeByTemplateTakesACoverTypedUpToTheDecimalPoint()
+        JobSteps.NewMainLayer({"CODE"}, {"A"})
+        ProgramHost.Execute("RTLScodeByTemplate")
+        Dim template = ProgramHost.Run(Function() BralaRo.My.MyProject.Forms.velmelinSetCoverByTemplate)
+        Dim was As String = ProgramHost.Run(Function() template.txtPerc.Text)
+        Dim shown As String = ProgramHost.Run(Function()
+                                                   template.txtPerc.Text = "30."
+                                                   Return template.txtPerc.Text
+                                               End Function)
+        Dim saved As String = ProgramHost.Run(Function() MainInterface.LoadSetting("Interface", "PercCover", ""))
+        ProgramHost.Run(Sub() template.txtPerc.Text = was) ' the template's cover is kept for the next start
+        ProgramHost.Execute("RTLScodeByTemplate")
+        Assert.Equal("30", shown)
+        Assert.Equal("30", saved)
     End Sub
 
     <Fact>
