@@ -1,6 +1,6 @@
 // STAND-IN: the legends (symbology) of the map editor TNxeditor (part of its stand-in,
 // TNxeditor.cs): the items of a theme's legend as the program writes and reads them in .sho files
-// (layout at the top of 005_BralaRo/src/VELMELIN/SHOmanagement.vb): a header line
+// (layout at the top of BralaRo/src/VELMELIN/SHOmanagement.vb): a header line
 // "FEATURE COUNT ATTRIBUTE", then six lines an item: LOW, HIGH, the 14 symbol numbers
 // (WIDTH TYPE FR FG FB OR OG OB R3 G3 B3 R4 G4 B4), LABEL and two empty lines.
 //
