@@ -2,11 +2,11 @@ Imports System.Reflection
 Imports BralaRo.GeoVIS
 
 ''' <summary>
-''' Issue 9: selection, identify and measure, editing, clipboard, topology, attribute tables and
-''' symbology (J15-J19, J21, J22), run through ExecuteFunction as the menus, toolbars and the
-''' actions tree run them. Each test starts a new project whose main layer holds four squares of
-''' side 10 along x (CODE A, "", B, "" and NUM 1 to 4); the map shows one world unit a pixel, so
-''' the mouse is given in world coordinates.
+''' Selection, identify and measure, editing, clipboard, topology, attribute tables and
+''' symbology, run through ExecuteFunction as the menus, toolbars and the actions tree run them.
+''' Each test starts a new project whose main layer holds four squares of side 10 along x (CODE A,
+''' "", B, "" and NUM 1 to 4); the map shows one world unit a pixel, so the mouse is given in world
+''' coordinates.
 ''' </summary>
 Public Class EditingJobsTests
 
@@ -88,7 +88,7 @@ Public Class EditingJobsTests
                            End Sub)
     End Sub
 
-    ' ------------------------------------------------------------------------------ J15 selection
+    ' ------------------------------------------------------------------------------ selection
 
     <Fact>
     Public Sub BoxSelectionThenInvertAllAndNone()
@@ -195,7 +195,7 @@ Public Class EditingJobsTests
         Assert.Equal("113", ProgramHost.Request("INTERACT_STATE"))
     End Sub
 
-    ' ------------------------------------------------------------------- J16 identify, find, measure
+    ' ------------------------------------------------------------------- identify, find, measure
 
     <Fact>
     Public Sub MeasuresShowWhatTheEditorMeasured()
@@ -253,7 +253,7 @@ Public Class EditingJobsTests
         Assert.Equal(unit & " , " & unit, shown)
     End Sub
 
-    ' ------------------------------------------------------------------------ J17 editing polygons
+    ' ------------------------------------------------------------------------ editing polygons
 
     Private Shared Function PolygonsInMain() As Integer
         Return Count("THEME_NUMPOLYGONS |" & Settings.LayerMain & "|")
@@ -337,7 +337,7 @@ Public Class EditingJobsTests
         Assert.Equal(4, PolygonsInMain())
     End Sub
 
-    ' ------------------------------------------------------------ J18 clipboard, copy/move, training
+    ' ------------------------------------------------------------ clipboard, copy/move, training
 
     Private Shared Function PolygonsIn(ByVal layer As String) As Integer
         Return Count("THEME_NUMPOLYGONS |" & layer & "|")
@@ -399,7 +399,7 @@ Public Class EditingJobsTests
         Assert.Equal(Settings.LayerMain, ProgramHost.Request("THEME_ACTIVE"))
     End Sub
 
-    ' ------------------------------------------------------------------------- J19 topology repair
+    ' ------------------------------------------------------------------------- topology repair
 
     ''' <summary>Repairs the main layer, the check of the centroids on or off.</summary>
     Private Shared Sub RepairTopology(ByVal full As Boolean)
@@ -435,7 +435,7 @@ Public Class EditingJobsTests
         Assert.Equal("NoError", ProgramHost.Request("PROJECT_FIND_NEAREST_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON CleanNote 25 5"))
     End Sub
 
-    ' ------------------------------------------------------------------------ J21 attribute tables
+    ' ------------------------------------------------------------------------ attribute tables
 
     Private Shared Function ValueAt(ByVal attribute As String, ByVal x As Integer) As String
         Return ProgramHost.Request("PROJECT_FIND_NEAREST_ATTRIBUTE |" & Settings.LayerMain & "| POLYGON " & attribute & " " & x & " 5")
@@ -503,7 +503,7 @@ Public Class EditingJobsTests
         Assert.Equal(4, PolygonsInMain())
     End Sub
 
-    ' --------------------------------------------------------------------------------- J22 symbology
+    ' --------------------------------------------------------------------------------- symbology
 
     ''' <summary>The legend of the main layer as the editor saves it, line by line (onUi: called on the program's thread).</summary>
     Private Shared Function MainLegend(Optional ByVal onUi As Boolean = False) As String()

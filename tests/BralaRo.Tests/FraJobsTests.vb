@@ -1,8 +1,9 @@
 Imports BralaRo.GeoVIS
 
 ''' <summary>
-''' Issue 13: the FRA interface (J1 with -FRAinterface, J37-J39). The FRA commands run in the FRA
-''' interface: each test switches to it and back to MadCat at its end.
+''' The FRA interface: the start with -FRAinterface, new FRA projects, attributes and standard
+''' legends, change maps. The FRA commands run in the FRA interface: each test switches to it and
+''' back to MadCat at its end.
 ''' </summary>
 Public Class FraJobsTests
 
@@ -43,7 +44,7 @@ Public Class FraJobsTests
         Return ProgramHost.Request("THEME_ATTRIBUTE_NAMES |" & Settings.LayerMain & "| POLYGON")
     End Function
 
-    ' ---- J1 with -FRAinterface
+    ' ---- the start with -FRAinterface
 
     <Fact>
     Public Sub FraInterfaceHidesTheToolsOfItsHideList()
@@ -58,7 +59,7 @@ Public Class FraJobsTests
               End Sub)
     End Sub
 
-    ' ---- J37 new FRA project
+    ' ---- new FRA project
 
     <Fact>
     Public Sub NewFraProjectStandardizesTheSegmentationLoadsTheLegendAndIsSaved()
@@ -113,7 +114,7 @@ Public Class FraJobsTests
         Assert.Equal(Path.Combine(dir, "forest.velmelin"), ProgramHost.Run(Function() Pro.VELMELIN.LCCSpath))
     End Sub
 
-    ' ---- J38 attributes, standard legends, land cover to land use
+    ' ---- attributes, standard legends, land cover to land use
 
     <Fact>
     Public Sub StandardizeLandCoverMakesTheFieldsOfTheFourYearsAndKeepsTheCodes()
@@ -169,7 +170,7 @@ Public Class FraJobsTests
         Assert.Equal({"11", "12", "199"}, {1, 2, 3}.Select(Function(i) LegendJobsTests.Attr("co_lu_2000", i)).ToArray())
     End Sub
 
-    ' ---- J39 change maps
+    ' ---- change maps
 
     <Fact>
     Public Sub TreeCoverLostAddsTheFormulaAttributeOfTheYearsChosenWithItsLegend()

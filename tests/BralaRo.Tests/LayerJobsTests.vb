@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports BralaRo.GeoVIS
 Imports BralaRo.GeoVIS.DichiarazioniGeoVIS
 
-''' <summary>Issue 8: vector layers (J13), reference layers (J14), rasters (J10-J12), coordinates (J20).</summary>
+''' <summary>Vector layers, reference layers, rasters, coordinates.</summary>
 Public Class LayerJobsTests
 
     <Fact>

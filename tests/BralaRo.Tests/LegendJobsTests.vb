@@ -2,7 +2,7 @@ Imports BralaRo.GeoVIS
 Imports BralaRo.VELMELIN
 
 ''' <summary>
-''' Issue 10: land-cover legends and coding (J23-J27). Each test starts a project of its own: a
+''' Land-cover legends and coding. Each test starts a project of its own: a
 ''' segmentation of three squares (a, b, c side by side, x 0-30), saved, with the VELMELIN3 legend
 ''' "Forest" (classes A1 trees, B2 shrubs, mixed M1) opened on it with the code LC_CODE.
 ''' </summary>
@@ -92,7 +92,7 @@ Public Class LegendJobsTests
         Return BralaRo.My.MyProject.Forms.velmelinLegend
     End Function
 
-    ' ---- J23 legends
+    ' ---- legends
 
     <Fact>
     Public Sub OpenVelmelin3LegendLoadsItsClassesAndWritesTheShoBesideIt()
@@ -339,7 +339,7 @@ Public Class LegendJobsTests
         Assert.Equal(backup, File.ReadAllLines(loaded))
     End Sub
 
-    ' ---- J24 coding settings
+    ' ---- coding settings
 
     <Fact>
     Public Sub ChangeSettingsAddsTheFieldsOfANewSettingAndTheProjectKeepsIt()
@@ -402,7 +402,7 @@ Public Class LegendJobsTests
         Assert.Equal("LC_USLB,LC_CODE", ProgramHost.Request("THEME_TOOLTIPS |" & Settings.LayerMain & "| POLYGON"))
     End Sub
 
-    ' ---- J25 coding polygons
+    ' ---- coding polygons
 
     <Fact>
     Public Sub AClassPickedInTheLegendWindowCodesTheSelectedPolygons()
@@ -491,7 +491,7 @@ Public Class LegendJobsTests
         Assert.Equal({"A1", "B2", "B2", "Shrubs"}, {Attr("LCCODE", 1), Attr("LCCODE", 2), Attr("LCCODE", 3), Attr("LCUSER", 3)})
     End Sub
 
-    ' ---- J26 assisted coding
+    ' ---- assisted coding
 
     <Fact>
     Public Sub CodeByTemplateOpensTheModifiersOfTheClickedPolygonWithTheTemplateValues()
@@ -739,7 +739,7 @@ Public Class LegendJobsTests
         Assert.Equal("1", ProgramHost.Request("THEME_POINTSVISIBLE |" & Settings.LayerExtra & "|"))
     End Sub
 
-    ' ---- J27 changes
+    ' ---- changes
 
     Friend Shared Sub PickAttribute(ByVal name As String)
         ProgramHost.Answer(Sub(f)

@@ -1,7 +1,7 @@
 Imports BralaRo.GeoVIS
 
 ''' <summary>
-''' Issue 7: interface switch, projects, project information, options, actions tree, multiple
+''' Interface switch, projects, project information, options, actions tree, multiple
 ''' views, zoom and layers, driven through ExecuteFunction as the menus, toolbars and tree do.
 ''' </summary>
 Public Class ProjectJobsTests

@@ -2,9 +2,8 @@ Imports System.Reflection
 Imports BralaRo.GeoVIS
 
 ''' <summary>
-''' Issue 11: change reports and export (J28), regions of interest and the review cursor (J29),
-''' segmentation and raster classification (J30), polygon classification (J31), change detection
-''' (J32).
+''' Change reports and export, regions of interest and the review cursor, segmentation and raster
+''' classification, polygon classification, change detection.
 ''' </summary>
 Public Class ReportJobsTests
 

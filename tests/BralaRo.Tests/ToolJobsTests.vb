@@ -2,8 +2,7 @@ Imports System.Net.Sockets
 Imports BralaRo.GeoVIS
 
 ''' <summary>
-''' Issue 12: Google overlay (J33), macros (J34), printing (J35), help, about and the upgrade check
-''' (J36), the DEBUG utilities (J40).
+''' Google overlay, macros, printing, help, about and the upgrade check, the DEBUG utilities.
 ''' </summary>
 Public Class ToolJobsTests
 
