@@ -241,7 +241,7 @@ Public Class velmelinEditLegend
         End If
         Me.FlagSelecting = False
     End Sub
-    Private Sub txtCode_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserLabel.TextChanged, txtUserDescription.TextChanged, txtCode.TextChanged, txtClassifiers.TextChanged, txtVELMELINLabel.TextChanged
+    Private Sub ClassBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserLabel.TextChanged, txtUserDescription.TextChanged, txtCode.TextChanged, txtClassifiers.TextChanged, txtVELMELINLabel.TextChanged
         Dim toDB As VelmelinClasses
         ' Each box's Tag holds its last accepted value; with no class selected, or none loaded into
         ' the boxes yet (Load leaves listClasses.Tag blank), the change is not stored.

@@ -27,13 +27,13 @@ Public Class genPresetSymbology
     ''' Only btClose sets CanClose, so other attempts to close are refused while it is False, except
     ''' when the owner closes, the application exits or Windows shuts down.
     ''' </summary>
-    Private Sub genAdditionalSymbology_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub genPresetSymbology_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason = CloseReason.FormOwnerClosing Or e.CloseReason = CloseReason.ApplicationExitCall Or _
             e.CloseReason = CloseReason.WindowsShutDown Then Return
         e.Cancel = Not Me.CanClose
     End Sub
 
-    Private Sub genAdditionalSymbology_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub genPresetSymbology_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This is paired with GOOGLE_RESET_OWNER in FormClosed and uses the same window handle.
         ' Keep the two calls matched.
         My.Forms.MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & CInt(Me.Handle))

@@ -17,7 +17,7 @@ Public Class genSelectAttribute
         e.Cancel = Not Me.CanClose
     End Sub
 
-    Private Sub genSelectTheme_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub genSelectAttribute_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
 
         Me.Icon = BralaRo.GeoVIS.DichiarazioniGeoVIS.Settings.AppIcon

@@ -8,7 +8,7 @@ Public Class madGoogleSegmentation
 
     End Sub
 
-    Private Sub madGoogleSegmentatio_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub madGoogleSegmentation_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
 
         ' The owner set here by window handle is reset in FormClosed; keep both calls paired.

@@ -10,7 +10,7 @@ Public Class madReferenceManager
         MainForm.ShArcMultiViewerMain.Refresh()
     End Sub
 
-    Private Sub genSelectTheme_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub madReferenceManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Registers this form's handle as owner; FormClosed sends the matching reset with the same
         ' handle.
         MainForm.ShArcMF.TNLexecute("GOOGLE_SET_OWNER " & Me.Handle.ToString)
