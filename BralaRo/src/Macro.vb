@@ -123,7 +123,7 @@ Public Class Macro
         tShArc.TNLexecute("GOOGLE_RESET_OWNER " & gbEditor.Handle.ToString)
 
         'Sblocca comandi    
-        tShArc.DoCommandID(32854)
+        tShArc.DoCommandID(CMD_ZOOMREDRAW)
         ' Reaching this line always gives True; any failure above surfaces as an exception
         ' instead.
         RETOK = True

@@ -68,7 +68,7 @@ Partial Module MainInterface
                 ResetInterfaccia(InterfaceType.FRA, False)
 
             Case "GENEpageSetup"
-                MainForm.ShArcMF.DoCommandID(32894)
+                MainForm.ShArcMF.DoCommandID(CMD_PAGESETUP)
 
             Case "GENEprinterSetup"
                 MainForm.ShArcMF.TNLexecute("PRINT_SETUP")
@@ -212,13 +212,13 @@ Partial Module MainInterface
                 Cursor.Current = Cursors.Default
 
             Case "IACTcut"
-                MainForm.ShArcMF.DoCommandID(57635)
+                MainForm.ShArcMF.DoCommandID(CMD_CUT)
 
             Case "IACTcopy"
-                MainForm.ShArcMF.DoCommandID(57634)
+                MainForm.ShArcMF.DoCommandID(CMD_COPY)
 
             Case "IACTpaste"
-                MainForm.ShArcMF.DoCommandID(57637)
+                MainForm.ShArcMF.DoCommandID(CMD_PASTE)
 
             Case "IACTdelete"
                 Call FeaturesDelete(FeatureTypeToDel.Auto)
@@ -237,10 +237,10 @@ Partial Module MainInterface
                 End If
 
             Case "GENEundo"
-                MainForm.ShArcMF.DoCommandID(57643)
+                MainForm.ShArcMF.DoCommandID(CMD_UNDO)
 
             Case "GENEredo"
-                MainForm.ShArcMF.DoCommandID(57644)
+                MainForm.ShArcMF.DoCommandID(CMD_REDO)
 
             Case "GOGLshow"
                 ' The toggle follows the open state reported by the engine; GoogleInterface is
@@ -265,7 +265,7 @@ Partial Module MainInterface
                     ToolMenuEnable("GOGLheavy", False)
                     ' After closing, the same command as ZOOMRECT runs and its menu item is
                     ' checked, so the map is left in rectangle zoom.
-                    MainForm.ShArcMF.DoCommandID(32769)
+                    MainForm.ShArcMF.DoCommandID(CMD_ZOOMRECT)
                     ToolMenuCheck("ZOOMrect", True)
                 Else
                     If GoogleLimitation Then
@@ -333,10 +333,10 @@ Partial Module MainInterface
                 End If
 
             Case "GOGLfind"
-                MainForm.ShArcMF.DoCommandID(33688)
+                MainForm.ShArcMF.DoCommandID(CMD_GOOGLE_FIND)
 
             Case "GOGLalpha"
-                MainForm.ShArcMF.DoCommandID(33687)
+                MainForm.ShArcMF.DoCommandID(CMD_GOOGLE_ALPHA)
 
             Case "GOGLlight"
                 ' Lighter lowers alpha by 10, clamped at 0: 100 gives 90, 7 gives 0.
@@ -400,7 +400,7 @@ Partial Module MainInterface
                 End If
 
             Case "PROJcoordConv"
-                MainForm.ShArcMF.DoCommandID(32828)
+                MainForm.ShArcMF.DoCommandID(CMD_COORDCONV)
 
             Case "PROJcoordTraslate"
                 ' Digitizing is stopped, together with the overlay interaction if one is running,
@@ -415,7 +415,7 @@ Partial Module MainInterface
                     MainForm.ShArcMF.TNLexecute("DIGIT_STOP")
                 End If
                 MainForm.ShArcMF.TNLexecute("SET_CURSOR")
-                MainForm.ShArcMF.DoCommandID(32825)
+                MainForm.ShArcMF.DoCommandID(CMD_TRASLA)
 
             Case "PROJcoordRotate"
                 If GoogleInterface Then
@@ -428,22 +428,22 @@ Partial Module MainInterface
                     MainForm.ShArcMF.TNLexecute("DIGIT_STOP")
                 End If
                 MainForm.ShArcMF.TNLexecute("SET_CURSOR")
-                MainForm.ShArcMF.DoCommandID(32826)
+                MainForm.ShArcMF.DoCommandID(CMD_RUOTA)
 
             Case "ZOOMALL"
-                MainForm.ShArcMF.DoCommandID(32927)
+                MainForm.ShArcMF.DoCommandID(CMD_ZOOMALL)
 
             Case "ZOOMSELECT"
-                MainForm.ShArcMF.DoCommandID(33052)
+                MainForm.ShArcMF.DoCommandID(CMD_ZOOMSELECT)
 
             Case "ZOOMIN"
-                MainForm.ShArcMF.DoCommandID(33065)
+                MainForm.ShArcMF.DoCommandID(CMD_ZOOMINCENTER)
 
             Case "ZOOMOUT"
-                MainForm.ShArcMF.DoCommandID(33066)
+                MainForm.ShArcMF.DoCommandID(CMD_ZOOMOUTCENTER)
 
             Case "ZOOMSCALE"
-                MainForm.ShArcMF.DoCommandID(32893)
+                MainForm.ShArcMF.DoCommandID(CMD_ZOOMSCALE)
 
             Case "ZOOMBACK"
                 ZoomBack()
@@ -456,13 +456,13 @@ Partial Module MainInterface
                 MainForm.Focus()
 
             Case "ZOOMRECT"
-                MainForm.ShArcMF.DoCommandID(32769)
+                MainForm.ShArcMF.DoCommandID(CMD_ZOOMRECT)
 
             Case "ZOOMPAN"
-                MainForm.ShArcMF.DoCommandID(33525)
+                MainForm.ShArcMF.DoCommandID(CMD_ZOOMPAN)
 
             Case "ZOOMINOUT"
-                MainForm.ShArcMF.DoCommandID(32768)
+                MainForm.ShArcMF.DoCommandID(CMD_ZOOMINOUT)
 
             ' Pans by a tenth of the view width. The engine reports the current window as four
             ' numbers: indexes 0 and 2 move together for east and west, 1 and 3 for north and
@@ -519,30 +519,30 @@ Partial Module MainInterface
                 End Select
 
             Case "MEASDIST"
-                MainForm.ShArcMF.DoCommandID(32858)
+                MainForm.ShArcMF.DoCommandID(CMD_MISURALINEA)
 
             Case "MEASRECT"
-                MainForm.ShArcMF.DoCommandID(32859)
+                MainForm.ShArcMF.DoCommandID(CMD_MISURARECT)
 
             Case "MEASPOLY"
-                MainForm.ShArcMF.DoCommandID(32860)
+                MainForm.ShArcMF.DoCommandID(CMD_MISURAPOLY)
 
             Case "IACTidentify"
-                MainForm.ShArcMF.DoCommandID(33374)
+                MainForm.ShArcMF.DoCommandID(CMD_IDENTIFY)
                 ManageInteractState(ShArcStateEnum.tnIdentify, False)
 
             Case "IACTfind"
-                MainForm.ShArcMF.DoCommandID(33375)
+                MainForm.ShArcMF.DoCommandID(CMD_FIND)
 
             Case "PROJgeneralInformation"
-                MainForm.ShArcMF.DoCommandID(32781)
+                MainForm.ShArcMF.DoCommandID(CMD_PROJECTSTATUS)
 
             Case "PROJhistory"
                 genShowHtml.WebBrowserHtml.Tag = "%%BROWSER%%" & Settings.ProjectFolder & "\History.txt"
                 genShowHtml.ShowDialog(MainForm)
 
             Case "PROJprojectOptions"
-                MainForm.ShArcMF.DoCommandID(33083)
+                MainForm.ShArcMF.DoCommandID(CMD_PROJECTPROPERTIES)
 
             Case "PROJdefaultColors"
                 ' Confirmation comes first; answering No leaves the colours untouched.
@@ -555,7 +555,7 @@ Partial Module MainInterface
                 ' during this command reloads the legend. The fill type is refreshed only for the
                 ' main layer.
                 FlagSymbologyEdited = False
-                MainForm.ShArcMF.DoCommandID(32779)
+                MainForm.ShArcMF.DoCommandID(CMD_DEFAULTCOLORS)
                 If FlagSymbologyEdited Then
                     '-----------------------------------------
                     LoadLegendSHO(CurTheme, FeatureType.Polygons, General.VELMELINLegendType.StandardSingle, "")
@@ -563,7 +563,7 @@ Partial Module MainInterface
                 End If
 
             Case "PROJdrawingAndEditingOptions"
-                MainForm.ShArcMF.DoCommandID(32782)
+                MainForm.ShArcMF.DoCommandID(CMD_THEMEOPTIONS)
 
             Case "PROJmagicWandOptions"
                 ' The wand needs a visible raster in the active view; afterwards the combo's theme
@@ -573,7 +573,7 @@ Partial Module MainInterface
                     MsgBox(My.Resources.ErrorNoRasterVisible)
                 Else
                     '-----------------------------------------
-                    MainForm.ShArcMF.DoCommandID(33613)
+                    MainForm.ShArcMF.DoCommandID(CMD_POLYWANDSETTINGS)
                     SetActiveTheme(ThemeActivationType.ByCombo, "", True, True, True, True, False)
                 End If
 
@@ -1162,19 +1162,19 @@ OKslicing:
                 If Cmd = "POLSselectAll" Or Cmd = "POLSselectInv" Or Cmd = "POLSselectNone" Then MainForm.ShArcMF.TNLexecute("APPLICATION_REDRAW")
 
             Case "POLSadd"
-                MainForm.ShArcMF.DoCommandID(33025)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYADD)
 
             Case "POLSaddVertex"
-                MainForm.ShArcMF.DoCommandID(33026)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYADDVERTEX)
 
             Case "POLSdelVertex"
-                MainForm.ShArcMF.DoCommandID(33027)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYDELVERTEX)
 
             Case "POLSsplit"
-                MainForm.ShArcMF.DoCommandID(33028)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSPLIT)
 
             Case "POLSmerge"
-                MainForm.ShArcMF.DoCommandID(33029)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYMERGE)
 
             Case "POLSdel"
                 FeaturesDelete(FeatureTypeToDel.Polygons)
@@ -1189,18 +1189,18 @@ OKslicing:
                     '-----------------------------
                     If MainForm.ShArcMF.TNLrequest("MAGICWAND_DLG_ISOPEN") <> "1" Then
                         '---------------------------------------
-                        MainForm.ShArcMF.DoCommandID(33613)
+                        MainForm.ShArcMF.DoCommandID(CMD_POLYWANDSETTINGS)
                     End If
                     MainForm.ShArcMF.TNLexecute("MAGICWAND_VISIBLEMODE 1")
                     SetActiveTheme(ThemeActivationType.ByCombo, "", True, True, True, True, False)
-                    MainForm.ShArcMF.DoCommandID(33612)
+                    MainForm.ShArcMF.DoCommandID(CMD_POLYWAND)
                 End If
 
             Case "POLSdelAll"
-                MainForm.ShArcMF.DoCommandID(33033)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYDELALL)
 
             Case "POLSdelSmall"
-                MainForm.ShArcMF.DoCommandID(33245)
+                MainForm.ShArcMF.DoCommandID(CMD_TOPODELSMALLPOL)
 
             Case "POLSdissolve"
                 Dim NumPolyTot, NumSelection As Long
@@ -1221,7 +1221,7 @@ OKslicing:
                     End If
                 Else
                     MsgBox(My.Resources.MadCatDissolve, MsgBoxStyle.Exclamation)
-                    MainForm.ShArcMF.DoCommandID(33295) ' DISSOLVE
+                    MainForm.ShArcMF.DoCommandID(CMD_TOPODISSOLVEPOL) ' DISSOLVE
                 End If
 
             Case "POLScodeByPols"
@@ -1478,7 +1478,7 @@ OKslicing:
                 ' £TOPOFIX£ was the active theme and has just been deleted, so the theme chosen in
                 ' the combo is activated again.
                 SetActiveTheme(ThemeActivationType.ByCombo, "", True, True, True, True, False)
-                MainForm.ShArcMF.DoCommandID(33021) ' SHOW TABLE
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSHOWTABLE) ' SHOW TABLE
                 Cursor.Current = Cursors.Default
                 tmpMsg = tmpMsg & vbCr & "END: " & Now.ToString & " (" & DateDiff(DateInterval.Second, tmpNow, Now).ToString & " seconds)"
                 MsgBox(tmpMsg, MsgBoxStyle.Information)
@@ -1589,7 +1589,7 @@ OKslicing:
                 '############################################
                 Dim savedTheme As String : savedTheme = CurTheme
                 '***GESTIONE COPY POLYGON- ARCS - POINT SELEZIONATE
-                MainForm.ShArcMF.DoCommandID(57634) 'CLIPBOARD COPY
+                MainForm.ShArcMF.DoCommandID(CMD_COPY) 'CLIPBOARD COPY
                 ' The features are already on the clipboard when the user picks the target. Each
                 ' source layer passes False in its own slot of the three layer flags (main,
                 ' samples, extra). A theme outside these three gets no prompt and is pasted back
@@ -1620,7 +1620,7 @@ OKslicing:
 
                 '-------------------
                 'REFRESH
-                MainForm.ShArcMF.DoCommandID(57637) 'CLIPBOARD PASTE
+                MainForm.ShArcMF.DoCommandID(CMD_PASTE) 'CLIPBOARD PASTE
                 MainForm.ShArcMF.TNLexecute("CLIPBOARD_EMPTY")
                 ' The clipboard is emptied after the paste so a later paste cannot repeat it, and
                 ' the source theme becomes active again.
@@ -1645,7 +1645,7 @@ OKslicing:
                 '############################################
                 Dim savedTheme As String : savedTheme = CurTheme
                 ' Cut removes the features from the source before the target is chosen.
-                MainForm.ShArcMF.DoCommandID(57635) ' CLIPBOARD CUT
+                MainForm.ShArcMF.DoCommandID(CMD_CUT) ' CLIPBOARD CUT
                 Select Case savedTheme
                     Case Settings.LayerMain
                         ' On cancel the cut features are pasted back raw and the clipboard is
@@ -1676,20 +1676,20 @@ OKslicing:
                 End Select
                 '-------------------
                 'REFRESH
-                MainForm.ShArcMF.DoCommandID(57637) 'CLIPBOARD PASTE
+                MainForm.ShArcMF.DoCommandID(CMD_PASTE) 'CLIPBOARD PASTE
                 MainForm.ShArcMF.TNLexecute("CLIPBOARD_EMPTY")
                 SetActiveTheme(ThemeActivationType.Direct, savedTheme, True, True, True, True, False)
 
             Case "POLSsymbology"
                 FlagSymbologyEdited = False
-                MainForm.ShArcMF.DoCommandID(33015) 'Edit Symbology
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL) 'Edit Symbology
                 SHOmanagement.SHOupdateColorsAfterAnyChange()
 
             Case "POLSdefineTable"
-                MainForm.ShArcMF.DoCommandID(33020) 'item Attribute
+                MainForm.ShArcMF.DoCommandID(CMD_POLYDEFTABLE) 'item Attribute
 
             Case "POLSshowTable"
-                MainForm.ShArcMF.DoCommandID(33021) 'Attribute Table
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSHOWTABLE) 'Attribute Table
 
             Case "POLSqueryTable"
                 MainForm.ShArcMF.TNLexecute("QUERY_WINDOW POLYGON")

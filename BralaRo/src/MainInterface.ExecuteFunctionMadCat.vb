@@ -201,7 +201,7 @@ Partial Module MainInterface
                 End If
 
                 MainForm.ShArcMF.TNLexecute("STRETCHING_MEDIANA 1")
-                MainForm.ShArcMF.DoCommandID(32829)  ' STRETCHING_MEDIANA "|" 1 0 1 1
+                MainForm.ShArcMF.DoCommandID(CMD_RASTERSTRETCH)  ' STRETCHING_MEDIANA "|" 1 0 1 1
                 SetActiveTheme(ThemeActivationType.ByCombo)
 
             Case "RTLSfilterRaster"
@@ -233,7 +233,7 @@ Partial Module MainInterface
                 ' is sent again without a name after it. The same pairing recurs for every
                 ' image-processing tool below, so keep each pair around its command.
                 MainForm.ShArcMF.TNLexecute("RASTER_CAPTURE_RASTER |" & sNomeTheme & "|")
-                MainForm.ShArcMF.DoCommandID(33664)
+                MainForm.ShArcMF.DoCommandID(CMD_RASTER_CAPTURE)
                 MainForm.ShArcMF.TNLexecute("RASTER_CAPTURE_RASTER")
 
                 ' A dialog result of 1 means the tool ran. Otherwise the empty theme created for
@@ -262,13 +262,13 @@ Partial Module MainInterface
                 End If
 
                 MainForm.ShArcMF.TNLexecute("RASTERS_ARITHMETIC_RASTER |" & sNomeTheme & "|")
-                MainForm.ShArcMF.DoCommandID(33675)
+                MainForm.ShArcMF.DoCommandID(CMD_RASTERS_ARITHMETIC)
                 MainForm.ShArcMF.TNLexecute("RASTERS_ARITHMETIC_RASTER")
 
                 If CDbl(MainForm.ShArcMF.TNLrequest("IMAGEPROCESSING_DIALOG_RESULT RasterArithmetic")) = 1 Then
                     ComponentSetVisibility(ActiveViewIndex(), sNomeTheme, VisibilityCompTypeSet.RasterHideOther, True)
                     ' A confirmed arithmetic result is stretched automatically before display.
-                    MainForm.ShArcMF.DoCommandID(33529)      ' THEME_RASTER_AUTOSTRETCH
+                    MainForm.ShArcMF.DoCommandID(CMD_RASTER8TO24)      ' THEME_RASTER_AUTOSTRETCH
                     MainForm.ShArcMF.TNLexecute("THEME_RASTER_AUTOSTRETCH |" & sNomeTheme & "|")
                 Else
                     ThemeDelete(sNomeTheme)
@@ -321,7 +321,7 @@ Partial Module MainInterface
 
                 MainForm.ShArcMF.TNLexecute("THEME_SELECTION_NONE |" & Theme.CurTheme & "| POLYGON")
                 MainForm.ShArcMF.TNLexecute("RASTER_AVERAGE_TO_POLYGON_ATTRIBUTE " & strRasterComb & strAttribute)
-                MainForm.ShArcMF.DoCommandID(33021)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSHOWTABLE)
 
             Case "RTLSclip"
 
@@ -340,7 +340,7 @@ Partial Module MainInterface
                     Exit Select
                 End If
 
-                MainForm.ShArcMF.DoCommandID(33196)  ' RASTER_CLIP
+                MainForm.ShArcMF.DoCommandID(CMD_RASTERCLIPRECT)  ' RASTER_CLIP
 
             Case "MCMLload" ' CARICA IL POLY ISTITUZIONALE
 
@@ -412,11 +412,11 @@ Partial Module MainInterface
 
             Case "MCMLdefineTable" ' MODIFICA DELLA TABELLA
 
-                MainForm.ShArcMF.DoCommandID(33020)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYDEFTABLE)
 
             Case "MCMLshowTable" ' APRI LA TABELLA
 
-                MainForm.ShArcMF.DoCommandID(33021)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSHOWTABLE)
 
             Case "MCMLqueryTable" ' INTERROGA TABELLA
 
@@ -442,11 +442,11 @@ Partial Module MainInterface
                 ' The current theme name is saved so it can be reactivated after the features are
                 ' moved into the samples layer. The clipboard is emptied afterwards.
                 sCodiceTheme = Theme.CurTheme
-                MainForm.ShArcMF.DoCommandID(57634) ' copy selection
+                MainForm.ShArcMF.DoCommandID(CMD_COPY) ' copy selection
 
                 SetActiveTheme(ThemeActivationType.Direct, My.Resources.Resources.ThemeMadCatSamplesLayer, False, True, False)
 
-                MainForm.ShArcMF.DoCommandID(57637)
+                MainForm.ShArcMF.DoCommandID(CMD_PASTE)
                 MainForm.ShArcMF.TNLexecute("CLIPBOARD_EMPTY")
 
                 SetActiveTheme(ThemeActivationType.Direct, sCodiceTheme)
@@ -476,7 +476,7 @@ Partial Module MainInterface
                 If genPresetSymbology.Visible = True Then
                     Select Case Cmd
                         Case "MCMLsymbology" ' EDITOR SIMBOLOGIA
-                            MainForm.ShArcMF.DoCommandID(33015)
+                            MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL)
                             SHOupdateColorsAfterAnyChange()
 
                         Case "MCMLsymbStrokedDefault", "MCMLsymbFilledUnique", "MCMLsymbFilledRamp"
@@ -600,7 +600,7 @@ Partial Module MainInterface
                     ' The flag is cleared before the editor opens. The legend is reloaded only if
                     ' the flag is set again while the editor runs.
                     FlagSymbologyEdited = False
-                    MainForm.ShArcMF.DoCommandID(33015)
+                    MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL)
                     If FlagSymbologyEdited = True Then
                         ' An VELMELIN legend in use is closed first, and the reload keeps the VELMELIN or
                         ' standard legend kind currently active.
@@ -620,7 +620,7 @@ Partial Module MainInterface
             Case "MCMLsymbAdditional" ' EDITOR SIMBOLOGIA
 
                 FlagSymbologyEdited = False
-                MainForm.ShArcMF.DoCommandID(33680)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOLOVER)
 
 
             Case "MCMLfillSolidNormOutline"
@@ -883,7 +883,7 @@ Partial Module MainInterface
 
                 ' avvia dialogo
 
-                MainForm.ShArcMF.DoCommandID(33665)
+                MainForm.ShArcMF.DoCommandID(CMD_RASTER_SEGMENTATION)
                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_RASTER")
                 MainForm.ShArcMF.TNLexecute("RASTERS_SEGMENTATION_POLIGONI")
 
@@ -952,7 +952,7 @@ Partial Module MainInterface
 
                 ' avvia dialogo
 
-                MainForm.ShArcMF.DoCommandID(33666)
+                MainForm.ShArcMF.DoCommandID(CMD_RASTER_CLASSIFY)
                 MainForm.ShArcMF.TNLexecute("RASTERS_CLASSIFY_FIRME")
                 MainForm.ShArcMF.TNLexecute("RASTERS_CLASSIFY_RASTER")
                 MainForm.ShArcMF.TNLexecute("RASTERS_CLASSIFY_POLIGONI")
@@ -985,7 +985,7 @@ Partial Module MainInterface
 
                 ' Raster-to-polygon output goes to the extra layer.
                 MainForm.ShArcMF.TNLexecute("RASTER2POLYGONS_POLIGONI |" & Settings.LayerExtra & "|")
-                MainForm.ShArcMF.DoCommandID(33669)
+                MainForm.ShArcMF.DoCommandID(CMD_RASTER_TO_POLYGONS)
                 MainForm.ShArcMF.TNLexecute("RASTER2POLYGONS_POLIGONI")
 
                 MsgBox(My.Resources.Resources.InfoElapsedTime & ": " & CStr(DateDiff(DateInterval.Second, dTempoTrascorso, Now)) & " " & VB.LCase(My.Resources.Resources.InfoSecond), vbExclamation)
@@ -1075,15 +1075,15 @@ Partial Module MainInterface
                     ' editor.
                     If Theme.ThemeNumPoints(ThemeType.ReferenceLayer, CStr(madReferenceManager.Tag)) > 0 Then
                         FlagSymbologyEdited = False
-                        MainForm.ShArcMF.DoCommandID(33013) ' editor simbologia puntuale
+                        MainForm.ShArcMF.DoCommandID(CMD_POINTSYMBOL) ' editor simbologia puntuale
                         LoadLegendSHO(CStr(madReferenceManager.Tag), FeatureType.Points)
                     ElseIf Theme.ThemeNumArcs(ThemeType.ReferenceLayer, CStr(madReferenceManager.Tag)) > 0 Then
                         FlagSymbologyEdited = False
-                        MainForm.ShArcMF.DoCommandID(33012) ' editor simbologia lineare
+                        MainForm.ShArcMF.DoCommandID(CMD_ARCSYMBOL) ' editor simbologia lineare
                         LoadLegendSHO(CStr(madReferenceManager.Tag), FeatureType.Arcs)
                     ElseIf Theme.ThemeNumPolygons(ThemeType.ReferenceLayer, CStr(madReferenceManager.Tag)) > 0 Then
                         FlagSymbologyEdited = False
-                        MainForm.ShArcMF.DoCommandID(33015) ' editor simbologia areale
+                        MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL) ' editor simbologia areale
                         LoadLegendSHO(CStr(madReferenceManager.Tag), FeatureType.Polygons)
                     End If
                     SetActiveTheme(ThemeActivationType.ByCombo)
@@ -1094,14 +1094,14 @@ Partial Module MainInterface
                         If Not genSelectTheme.Tag = String.Empty Then
                             MainForm.ShArcMF.TNLexecute("THEME_ACTIVATE |" & genSelectTheme.Tag & "|")
                             If Theme.ThemeNumPoints(ThemeType.ReferenceLayer, CStr(genSelectTheme.Tag)) > 0 Then
-                                MainForm.ShArcMF.DoCommandID(33013)
+                                MainForm.ShArcMF.DoCommandID(CMD_POINTSYMBOL)
                                 LoadLegendSHO(CStr(genSelectTheme.Tag), FeatureType.Points)
                             ElseIf Theme.ThemeNumArcs(ThemeType.ReferenceLayer, CStr(genSelectTheme.Tag)) > 0 Then
-                                MainForm.ShArcMF.DoCommandID(33012)
+                                MainForm.ShArcMF.DoCommandID(CMD_ARCSYMBOL)
                                 LoadLegendSHO(CStr(genSelectTheme.Tag), FeatureType.Arcs)
                             ElseIf Theme.ThemeNumPolygons(ThemeType.ReferenceLayer, CStr(genSelectTheme.Tag)) > 0 Then
                                 FlagSymbologyEdited = False
-                                MainForm.ShArcMF.DoCommandID(33015)
+                                MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL)
                                 LoadLegendSHO(CStr(genSelectTheme.Tag), FeatureType.Polygons)
                             End If
                             SetActiveTheme(ThemeActivationType.ByCombo)
@@ -1440,11 +1440,11 @@ Partial Module MainInterface
 
             Case "MCSLdefineTable" ' MODIFICA DELLA TABELLA
 
-                MainForm.ShArcMF.DoCommandID(33020)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYDEFTABLE)
 
             Case "MCSLshowTable" ' APRI LA TABELLA
 
-                MainForm.ShArcMF.DoCommandID(33021)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSHOWTABLE)
 
             Case "MCSLqueryTable" ' INTERROGA TABELLA
 
@@ -1478,7 +1478,7 @@ Partial Module MainInterface
                     Select Case Cmd
                         Case "MCSLsymbology" ' EDITOR SIMBOLOGIA
                             FlagSymbologyEdited = False
-                            MainForm.ShArcMF.DoCommandID(33015)
+                            MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL)
                             LoadLegendSHO(Settings.LayerSamples, FeatureType.Polygons)
 
                         Case "MCSLsymbStrokedDefault" ' SIMBOLOGIA STANDARD
@@ -1527,7 +1527,7 @@ Partial Module MainInterface
                     End Select
                 Else
                     FlagSymbologyEdited = False
-                    MainForm.ShArcMF.DoCommandID(33015)
+                    MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL)
                     LoadLegendSHO(Settings.LayerSamples, FeatureType.Polygons)
                 End If
 
@@ -1565,7 +1565,7 @@ Partial Module MainInterface
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME |" & Settings.LayerSamples & "|")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_POLIGONI |" & Settings.LayerMain & "|")
 
-                MainForm.ShArcMF.DoCommandID(33671)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYGON_CLASSIFY_PIXEL)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_POLIGONI")
 
@@ -1619,7 +1619,7 @@ Partial Module MainInterface
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME |" & Settings.LayerSamples & "|")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_POLIGONI |" & Settings.LayerMain & "|")
 
-                MainForm.ShArcMF.DoCommandID(33670)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYGON_CLASSIFY_OBJECT)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_FIRME")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLASSIFY_POLIGONI")
 
@@ -1664,7 +1664,7 @@ Partial Module MainInterface
 
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLUSTER_POLIGONI |" & Settings.LayerMain & "|")
 
-                MainForm.ShArcMF.DoCommandID(33668)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYGON_CLUSTER)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CLUSTER_POLIGONI")
 
                 If CDbl(MainForm.ShArcMF.TNLrequest("IMAGEPROCESSING_DIALOG_RESULT PolygonsCluster")) = 1 Then
@@ -1721,7 +1721,7 @@ Partial Module MainInterface
 
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_POLIGONI |" & Settings.LayerMain & "|")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_RASTER |" & sLayer & "|")
-                MainForm.ShArcMF.DoCommandID(33673)
+                MainForm.ShArcMF.DoCommandID(CMD_CHANGE_DETECTION_PIXEL)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_POLIGONI")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_RASTER")
 
@@ -1758,7 +1758,7 @@ Partial Module MainInterface
                 End If
 
                 MainForm.ShArcMF.TNLexecute("POLYGONS_TEXTURAL_FEATURES_POLIGONI |" & Settings.LayerMain & "|")
-                MainForm.ShArcMF.DoCommandID(33678)
+                MainForm.ShArcMF.DoCommandID(CMD_PATTERN_RECOGNITION)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_TEXTURAL_FEATURES_POLIGONI")
                 SetActiveTheme(ThemeActivationType.ByCombo)
 
@@ -1785,7 +1785,7 @@ Partial Module MainInterface
 
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_CROSS_POLIGONI |" & Settings.LayerMain & "|")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_CROSS_RASTER |" & sLayer & "|")
-                MainForm.ShArcMF.DoCommandID(33679)
+                MainForm.ShArcMF.DoCommandID(CMD_CROSS_CORRELATION)
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_CROSS_POLIGONI")
                 MainForm.ShArcMF.TNLexecute("POLYGONS_CHANGE_DETECTION_CROSS_RASTER")
 
@@ -1822,7 +1822,7 @@ Partial Module MainInterface
 
             Case "RTLSsmartLabeling" ' SMART LABELING
 
-                MainForm.ShArcMF.DoCommandID(33677)
+                MainForm.ShArcMF.DoCommandID(CMD_SMART_LABELING)
 
             Case "LCCSeditMods"
 
@@ -1864,14 +1864,14 @@ Partial Module MainInterface
 
 
                 MainForm.ShArcMF.TNLexecute("DOTGRID_IMPORT_FROM_POLYGONS |" & Settings.LayerMain & "|")                   ' Alloca automaticamente a partire dai poligoni del tema principale
-                MainForm.ShArcMF.DoCommandID(33676)                                             ' Strumento griglia regolare
+                MainForm.ShArcMF.DoCommandID(CMD_DOT_GRID)                                             ' Strumento griglia regolare
 
             Case "RTLSdotDelAll" ' CANCELLA GRIGLIA
 
                 ' The grid command runs on the extra layer, then the main layer is made current
                 ' again.
                 SetActiveTheme(ThemeActivationType.Direct, My.Resources.Resources.ThemeMadCatExtraLayer, , True)
-                MainForm.ShArcMF.DoCommandID(32823)
+                MainForm.ShArcMF.DoCommandID(CMD_POINTDELALL)
                 SetActiveTheme(ThemeActivationType.Direct, My.Resources.Resources.ThemeMadCatMainLayer, , True)
                 If MadThemesManager.Visible Then
                     MadThemesManager.ResetInterfaccia(ActiveViewIndex(), True)
@@ -1964,11 +1964,11 @@ Partial Module MainInterface
 
             Case "MCELdefineTable" ' MODIFICA DELLA TABELLA
 
-                MainForm.ShArcMF.DoCommandID(33020)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYDEFTABLE)
 
             Case "MCELshowTable" ' APRI LA TABELLA
 
-                MainForm.ShArcMF.DoCommandID(33021)
+                MainForm.ShArcMF.DoCommandID(CMD_POLYSHOWTABLE)
 
             Case "MCELqueryTable" ' INTERROGA TABELLA
 
@@ -2002,7 +2002,7 @@ Partial Module MainInterface
                     Select Case Cmd
                         Case "MCELsymbology" ' EDITOR SIMBOLOGIA
                             FlagSymbologyEdited = False
-                            MainForm.ShArcMF.DoCommandID(33015)
+                            MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL)
                             LoadLegendSHO(Settings.LayerExtra, FeatureType.Polygons)
 
                         Case "MCELsymbStrokedDefault" ' SIMBOLOGIA STANDARD
@@ -2051,7 +2051,7 @@ Partial Module MainInterface
                     End Select
                 Else
                     FlagSymbologyEdited = False
-                    MainForm.ShArcMF.DoCommandID(33015)
+                    MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOL)
                     LoadLegendSHO(Settings.LayerExtra, FeatureType.Polygons)
                 End If
 

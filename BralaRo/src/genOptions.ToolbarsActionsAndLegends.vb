@@ -37,7 +37,7 @@ Partial Public Class genOptions
             ApplyFromRegistry(Me.TabGeneral)
         End If
         ' Runs even when the dialog is cancelled.
-        MainForm.ShArcMF.DoCommandID(32854)
+        MainForm.ShArcMF.DoCommandID(CMD_ZOOMREDRAW)
     End Sub
     Private Sub SelectionCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radioOutline.CheckedChanged, radioTransparent.CheckedChanged, radioFill.CheckedChanged
         If Not sender.Checked Then Exit Sub
@@ -49,7 +49,7 @@ Partial Public Class genOptions
             SaveSetting("Interface", "SelectionSymbology", "Fill")
         End If
         ApplyFromRegistry(Me.TabGeneral)
-        MainForm.ShArcMF.DoCommandID(32854)
+        MainForm.ShArcMF.DoCommandID(CMD_ZOOMREDRAW)
     End Sub
     Private Sub sldOutlineSelSize_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles sldOutlineSelSize.MouseUp
         ' I valori della registry sono molto semplici per semplificare il compito della funzione LoadFromRegistry

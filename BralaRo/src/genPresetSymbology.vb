@@ -353,7 +353,7 @@ Public Class genPresetSymbology
             If tvSymbologyOver.SelectedNode.Text = My.Resources.ToolMadCatEditSymbologyOver Then
                 ' The edited flag is cleared before the overlay editor command runs.
                 FlagSymbologyEdited = False
-                My.Forms.MainForm.ShArcMF.DoCommandID(33680)
+                My.Forms.MainForm.ShArcMF.DoCommandID(CMD_POLYSYMBOLOVER)
             Else
                 Beep()
             End If

@@ -166,7 +166,7 @@ Public Class madRasterManager
         Invpath = MainForm.ShArcMF.TNLrequest("THEME_RASTERNAME |" & ChannelName & "|")
         ' The raster name is read before and after this command. Only a difference between the two
         ' readings changes the stored path and possibly the theme name.
-        Call MainForm.ShArcMF.DoCommandID(33046)
+        Call MainForm.ShArcMF.DoCommandID(CMD_RASTERSAVEAS)
         Pathname = MainForm.ShArcMF.TNLrequest("THEME_RASTERNAME |" & ChannelName & "|")
 
         'update interfaccia - si mantiene ActiveTheme.IntName = ChannelName

@@ -659,7 +659,7 @@ Module Servizio
                 ' Returns False when nothing is selected, and nothing is refreshed or stopped.
                 If dr > 0 Then
                     ' delete polygons selected
-                    MainForm.ShArcMF.DoCommandID(33032)
+                    MainForm.ShArcMF.DoCommandID(CMD_POLYDEL)
                     ' refresh views
                     MainForm.ShArcMultiViewerMain.Refresh()
                     MainForm.ShArcMF.TNLexecute("DIGIT_STOP")
@@ -672,7 +672,7 @@ Module Servizio
 
                 If dr > 0 Then
                     ' delete points selected
-                    MainForm.ShArcMF.DoCommandID(33032)
+                    MainForm.ShArcMF.DoCommandID(CMD_POLYDEL)
                     ' refresh views
                     MainForm.ShArcMultiViewerMain.Refresh()
                     MainForm.ShArcMF.TNLexecute("DIGIT_STOP")
@@ -685,7 +685,7 @@ Module Servizio
 
                 If dr > 0 Then
                     ' delete arcs selected
-                    MainForm.ShArcMF.DoCommandID(32784)
+                    MainForm.ShArcMF.DoCommandID(CMD_ARCDEL)
                     ' refresh views
                     MainForm.ShArcMultiViewerMain.Refresh()
                     MainForm.ShArcMF.TNLexecute("DIGIT_STOP")

@@ -213,7 +213,7 @@ Module Theme
                 ' On failure the handler at ERR_ERR shows a message, runs the same command again
                 ' and resumes after the statement that failed.
                 On Error GoTo ERR_ERR
-                MainForm.ShArcMF.DoCommandID(32807)
+                MainForm.ShArcMF.DoCommandID(CMD_RASTERLOAD)
                 On Error GoTo 0
                 Settings.GeneralThemes.Item(ThemeRasterUnique).Portion = MainForm.ShArcMF.TNLrequest("RASTER_PORTION")
                 Settings.GeneralThemes.Item(ThemeRasterUnique).ChosenBands = MainForm.ShArcMF.TNLrequest("LOADRASTER_TRANSLATE")
@@ -341,7 +341,7 @@ Module Theme
         Exit Function
 ERR_ERR:
         MsgBox(My.Resources.ErrorRasterUseShift, vbOKOnly + vbExclamation)
-        MainForm.ShArcMF.DoCommandID(32807)
+        MainForm.ShArcMF.DoCommandID(CMD_RASTERLOAD)
         Resume Next
     End Function
 End Module

@@ -157,7 +157,7 @@ Partial Public Class genOptions
                 radioView3.Checked = False
                 radioView3.Checked = True
             End If
-            My.Forms.MainForm.ShArcMF.DoCommandID(32854)
+            My.Forms.MainForm.ShArcMF.DoCommandID(CMD_ZOOMREDRAW)
         End If
 
         If aTab Is Nothing Or aTab Is TabSpecific Then

@@ -298,7 +298,7 @@ Partial Public Class genOptions
             ApplyFromRegistry(TabGeneral)
         End If
         ' This runs even when the color dialog is cancelled.
-        MainForm.ShArcMF.DoCommandID(32854)
+        MainForm.ShArcMF.DoCommandID(CMD_ZOOMREDRAW)
     End Sub
 
 
