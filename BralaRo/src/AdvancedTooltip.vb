@@ -414,11 +414,11 @@ Partial Friend Class AdvancedTooltip
             result = Not lastCaption.Equals(projectTooltip)
             If result Then
                 ' The caption is stored before the count is checked. A text whose fourth line is
-                ' not a positive number still returns True but leaves the labels and values
-                ' unchanged.
+                ' not a positive number, or whose count is more than the lines after it hold,
+                ' returns False and leaves the labels and values unchanged.
                 m_info.Caption = projectTooltip
                 Dim count As Integer
-                If Integer.TryParse(stringArray(3), count) AndAlso count > 0 Then
+                If Integer.TryParse(stringArray(3), count) AndAlso count > 0 AndAlso stringArray.Length >= 4 + 2 * count Then
                     Dim EntityLabels As New List(Of String)(count)
                     Dim EntityValues As New List(Of String)(count)
                     Dim i As Integer
@@ -429,6 +429,8 @@ Partial Friend Class AdvancedTooltip
                         EntityValues.Add(value_i)
                     Next
                     BuildTooltip(projectTooltip, EntityLabels.ToArray(), EntityValues.ToArray())
+                Else
+                    result = False
                 End If
             End If
         Else
@@ -589,15 +591,15 @@ Partial Friend Class AdvancedTooltip
     Public Sub [SetTooltip](ByVal control As Control, ByVal caption As String)
         If control Is Nothing Then Return
 
-        ' Handlers are removed from a control other than the stored one first, so the AddHandler
-        ' calls below attach them to it once.
-        If control IsNot m_info.control Then
-            RemoveHandler control.MouseMove, AddressOf ControlMouseMove
-            RemoveHandler control.MouseLeave, AddressOf ControlMouseLeave
+        ' Handlers are removed from the stored control first when another control asks, so they
+        ' stay on one control only.
+        If control IsNot m_info.control AndAlso TypeOf m_info.control Is Control Then
+            RemoveHandler CType(m_info.control, Control).MouseMove, AddressOf ControlMouseMove
+            RemoveHandler CType(m_info.control, Control).MouseLeave, AddressOf ControlMouseLeave
         End If
 
         ' A Nothing or empty caption stops any pending show and clears all saved tooltip state.
-        ' Handlers on the stored control stay attached.
+        ' Handlers on the stored control stay attached when that control asks.
         If [String].IsNullOrEmpty(caption) Then
             If m_timer IsNot Nothing Then
                 stopTooltipTimer()
@@ -617,6 +619,9 @@ Partial Friend Class AdvancedTooltip
                 stopTooltipTimer()
             End If
 
+            ' Removed before they are added, so a control asking again gets each handler once.
+            RemoveHandler control.MouseMove, AddressOf ControlMouseMove
+            RemoveHandler control.MouseLeave, AddressOf ControlMouseLeave
             AddHandler control.MouseMove, AddressOf ControlMouseMove
             AddHandler control.MouseLeave, AddressOf ControlMouseLeave
             'store control

@@ -480,7 +480,7 @@ Partial Module MainInterface
                 ' The step is one tenth of the width (index 2 minus index 0) and is used for both
                 ' directions. Example: 100 200 600 500 gives a step of 50, so a north pan sends
                 ' 100 250 600 550.
-                tmpString = CStr((Val(Extremes(2)) - Val(Extremes(0))) / 10)
+                tmpString = Replace(CStr((Val(Extremes(2)) - Val(Extremes(0))) / 10), ",", ".")
                 ' Cmd is compared as passed, not upper-cased; Option Compare Text still lets these
                 ' labels match.
                 Select Case Cmd
@@ -1093,9 +1093,10 @@ Partial Module MainInterface
                             '----------------------------
                             madSelectionLimit.ShowDialog(MainForm)
                             ' "cancel" in the dialog's Tag, in any case, aborts the rubber
-                            ' selection after a redraw.
+                            ' selection after redrawing is switched back on and the map redrawn.
                             If LCase(madSelectionLimit.Tag) = "cancel" Then
                                 '-----------------------------------------
+                                MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW ON")
                                 MainForm.ShArcMF.TNLexecute("APPLICATION_REDRAW")
                                 ExecuteFunction_Base = True
                                 Exit Function
@@ -1143,13 +1144,13 @@ Partial Module MainInterface
                                 '------------------------
 
                         End Select
-                        AudioUtilities.Beep() : ExecuteFunction_Base = True : Exit Function
+                        AudioUtilities.Beep() : MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW ON") : ExecuteFunction_Base = True : Exit Function
 OKslicing:
                         ' The dialog is shown modeless, so the function returns while it stays
                         ' open.
                         madDensitySlicing.Show(MainForm)
                     Else
-                        ExecuteFunction_Base = True : Exit Function
+                        MainForm.ShArcMF.TNLexecute("APPLICATION_FLAGREDRAW ON") : ExecuteFunction_Base = True : Exit Function
                     End If
                 ElseIf Cmd = "POLSselectAll" Then
                     MainForm.ShArcMF.TNLexecute("THEME_SELECTION_ALL |" & CurTheme & "| POLYGON")

@@ -229,8 +229,8 @@ Public Class Projects
             tShArc.TNLexecute("PROJECT_SETMODIFIED OFF")
             Ok = True
         End If
-        ' This also runs when the user chose Yes but the save was cancelled.
-        tVELMELIN.ResetSettings()
+        ' A save cancelled after Yes leaves the project open, so its settings stay.
+        If Ok Then tVELMELIN.ResetSettings()
 
         If Trim(BatchFile) <> String.Empty Then
             tShArc.TNLexecute("BATCH_START |" & BatchFile & "|")

@@ -140,6 +140,7 @@ Public Class EditingJobsTests
         ProgramHost.Answer(Sub(f As Form) f.Close())
         ProgramHost.Execute("POLSselectBYBLINDRUBBER")
         Assert.NotEqual("113", ProgramHost.Request("INTERACT_STATE"))
+        Assert.True(ProgramHost.Run(Function() ProgramHost.Main.ShArcMF.Redraw))
         ProgramHost.Answer(Sub(f As Form) Find(Of Button)(f, "btDoNotApply").PerformClick())
         ProgramHost.Execute("POLSselectBYBLINDRUBBER")
         Assert.Equal("113", ProgramHost.Request("INTERACT_STATE"))
@@ -189,6 +190,7 @@ Public Class EditingJobsTests
         JobSteps.AnswerMessage(DialogResult.OK)
         ProgramHost.Execute("POLSselectSLICING")
         Assert.Equal({BralaRo.My.Resources.ErrorNoAttributeAvailable}, JobSteps.Said)
+        Assert.True(ProgramHost.Run(Function() ProgramHost.Main.ShArcMF.Redraw))
         ' the rubber starts without the limit dialog
         ProgramHost.Run(Sub() FlagShowSelectionLimit = True)
         ProgramHost.Execute("POLSselectBYRUBBER")
@@ -196,6 +198,21 @@ Public Class EditingJobsTests
     End Sub
 
     ' ------------------------------------------------------------------- identify, find, measure
+
+    <Fact>
+    Public Sub TooltipShowsTheLabelsAndValuesOfTheMapOrElseItsText()
+        Dim shown = Function(caption As String) ProgramHost.Run(Function()
+                                                                    Dim view As DeviceContext = CType(ProgramHost.Main.ShArcMultiViewerMain(1).getControl(), DeviceContext)
+                                                                    view.tooltipIdentify.SetTooltip(view, caption)
+                                                                    Return view.tooltipIdentify.GetLabels() & "=" & view.tooltipIdentify.GetValues()
+                                                                End Function)
+        Assert.Equal("NAME=a", shown("Title" & vbLf & "x" & vbLf & "y" & vbLf & "1" & vbLf & "NAME" & vbLf & "a"))
+        ' a fourth line that is no count, or a count the lines after it do not hold
+        Dim noCount As String = "Title" & vbLf & "x" & vbLf & "y" & vbLf & "z"
+        Assert.Equal(noCount & "=", shown(noCount))
+        Dim tooFew As String = "Title" & vbLf & "x" & vbLf & "y" & vbLf & "2" & vbLf & "NAME" & vbLf & "a"
+        Assert.Equal(tooFew & "=", shown(tooFew))
+    End Sub
 
     <Fact>
     Public Sub MeasuresShowWhatTheEditorMeasured()

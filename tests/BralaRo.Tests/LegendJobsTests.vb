@@ -255,8 +255,10 @@ Public Class LegendJobsTests
     <Fact>
     Public Sub LegendDatabaseGivesEachClassItsModifiableObject()
         Dim dir As String = NewProject({"LC_CODE"}, {""})
-        WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Urban", "5U1", "5U2"})
+        ' a code that stands twice in the table loads once, and the classes after it still load
+        WriteLegendDatabase(Path.Combine(dir, "land.mdb"), {"Urban", "5U2", "5U1", "5U1"})
         OpenLegendDatabase(Path.Combine(dir, "land.mdb"))
+        Assert.Equal({"5U1", "5U2"}, ProgramHost.Run(Function() General.LCCSlegendClasses.Cast(Of General.VelmelinClasses).Select(Function(c) c.Code).ToArray()))
         ' each class keeps the object its modifiers are looked up in
         Assert.Equal(General.VelmelinClassesModifyObjectShape.UserDefined, ProgramHost.Run(Function() ClassCollection.ClassCollectionGetClassByInfo(General.VelmelinCollFindType.ByCode, "5U1").ModifiableObjects(0).ShapeSingleObject))
     End Sub

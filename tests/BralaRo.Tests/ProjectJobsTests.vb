@@ -166,6 +166,12 @@ Public Class ProjectJobsTests
         ProgramHost.Answer(DialogResult.Cancel)
         ProgramHost.Execute("PROJnew")
         Assert.Equal("1", ProgramHost.Request("THEME_NUMPOLYGONS |roads|"))
+        ' Yes, then the save dialog cancelled: the project stays open with its legend settings
+        ProgramHost.Run(Sub() Pro.VELMELIN.EditSettings(1, "Y1Code UserLabel Y1Perc Y1Diam"))
+        ProgramHost.Answer(DialogResult.Yes)
+        ProgramHost.Answer(DialogResult.Cancel)
+        Assert.False(ProgramHost.Run(Function() Project.CloseProject()))
+        Assert.Equal("Y1Code", ProgramHost.Run(Function() Pro.VELMELIN.GetCode(1)))
         ' closing (window or File > Exit) saves a never-saved project where the user says
         Dim closed As String = Path.Combine(dir, "closed.geovis")
         ProgramHost.Answer(DialogResult.Yes)
@@ -358,6 +364,17 @@ Public Class ProjectJobsTests
         Assert.Equal("1:" & Int(Val(ProgramHost.Request("ZOOM_CURRSCALE")) + 0.5), ProgramHost.Run(Function() ProgramHost.Main.ScaleShow.Text))
         ProgramHost.Execute("ZOOMpanN")
         Assert.Equal(" 37.5 40 62.5 65", ProgramHost.Request("ZOOM_CURREXTREME"))
+        ' where the decimal separator is a comma, the step keeps its fraction
+        ProgramHost.Run(Sub()
+                            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+                            Try
+                                MainInterface.ExecuteFunction("ZOOMpanN", "Test")
+                            Finally
+                                Threading.Thread.CurrentThread.CurrentCulture = culture
+                            End Try
+                        End Sub)
+        Assert.Equal(" 37.5 42.5 62.5 67.5", ProgramHost.Request("ZOOM_CURREXTREME"))
     End Sub
 
     <Fact>

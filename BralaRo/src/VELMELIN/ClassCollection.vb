@@ -239,8 +239,8 @@ Namespace VELMELIN
                 If lbdREA("LCCOwnDescr") IsNot System.DBNull.Value Then vLCCSownDescr = CStr(lbdREA("LCCOwnDescr"))
                 If lbdREA("LCCLabel") IsNot System.DBNull.Value Then vLCCSlabel = CStr(lbdREA("LCCLabel"))
                 If lbdREA("MapCode") IsNot System.DBNull.Value Then vLCCSmapCode = CStr(lbdREA("MapCode"))
-                ' The level column is passed as the classifiers argument. Rows with an empty code
-                ' are dropped by ClassCollectionAddClass, and its result is not checked here.
+                ' The level column is passed as the classifiers argument. Rows with an empty code,
+                ' or a code already loaded, are dropped by ClassCollectionAddClass, and its result is not checked here.
                 ClassCollectionAddClass(vLCCScode, vLCCSlevel, vLCCSownLabel, vLCCSownDescr, vLCCSlabel, vLCCSmapCode)
             End While
             On Error GoTo 0
@@ -328,6 +328,8 @@ CloseReader:
                 velmelinClasses.Symbol.BitmapOutlines = aVelmelinSymbol.BitmapOutlines
             End If
 
+            ' A map code already in the legend is skipped, and the function returns False.
+            If LCCSlegendClasses.Contains(velmelinClasses.Key) Then Return False
             LCCSlegendClasses.Add(velmelinClasses, velmelinClasses.Key)
 
             LastManagedClass = velmelinClasses
@@ -418,8 +420,8 @@ CloseReader:
                 velmelinClasses.Symbol.BitmapOutlines = aVelmelinSymbol.BitmapOutlines
             End If
 
-            ' Collection.Add raises an error on a duplicate key, so a code already in the legend
-            ' is not added twice.
+            ' A code already in the legend is skipped, and the function returns -1.
+            If LCCSlegendClasses.Contains(velmelinClasses.Key) Then Exit Function
             LCCSlegendClasses.Add(velmelinClasses, velmelinClasses.Key)
 
             LastManagedClass = velmelinClasses
