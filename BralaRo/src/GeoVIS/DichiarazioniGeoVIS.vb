@@ -1205,7 +1205,7 @@ Module DichiarazioniGeoVIS
     Public ReadOnly Property Xcen As Double
       Get
         Dim Out As Double
-        Out = (Xmax - tXmin) / 2
+        Out = (Xmax + tXmin) / 2
         Return Out
       End Get
     End Property
@@ -1213,7 +1213,7 @@ Module DichiarazioniGeoVIS
     Public ReadOnly Property Ycen As Double
       Get
         Dim Out As Double
-        Out = (Ymax - tYmin) / 2
+        Out = (Ymax + tYmin) / 2
         Return Out
       End Get
     End Property

@@ -102,6 +102,7 @@ Public Class genReclassTableValue
         ThmFeature = CType(aFeatureType, FeatureType)
         cmbAttribute.Items.Clear()
         cmbOutAttribute.Items.Clear()
+        AttrColl.Clear()
         For Each StrAttribDef In ColAttr
             ' k counts every attribute, including skipped ones, so it stays the 1-based position
             ' used by THEME_ATTRIBUTE.
@@ -128,6 +129,8 @@ Public Class genReclassTableValue
                 End If
             End If
         Next StrAttribDef
+        ' With no attribute offered there is nothing to reclassify, and the function returns False.
+        If cmbAttribute.Items.Count = 0 Then Exit Function
         If cmbAttribute.Text = String.Empty Then
             ' "START" lets cmbAttribute_TextChanged accept this programmatic text.
             cmbAttribute.Tag = "START"
